@@ -423,4 +423,10 @@ Namespace XMLConverter
 
     End Class
 
+    ' PLACEHOLDER: to be written (issue 8)
+    Public Class DataGridComboBoxColumnStyle : Inherits DataGridTextBoxColumn
+        Public Sub New(ByVal dt As DataTable, ByVal displayIndex As Integer, ByVal valueIndex As Integer)
+        End Sub
+    End Class
+
 End Namespace

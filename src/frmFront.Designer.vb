@@ -25,5 +25,8 @@ Partial Class frmFront
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents lnkLabel As System.Windows.Forms.LinkLabel
     Friend WithEvents Label4 As System.Windows.Forms.Label
+    ' PLACEHOLDER: to be written
+    Private Sub InitializeComponent()
+    End Sub
 End Class
 End Namespace

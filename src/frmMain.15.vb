@@ -213,5 +213,10 @@ Partial Public Class frmMain
     End Function
 	
     
+    ' PLACEHOLDER: to be written (issue 5)
+    Public Function Xls2Mdb() As Boolean
+        Return False
+    End Function
+
 End Class
 End Namespace

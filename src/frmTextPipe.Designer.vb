@@ -28,5 +28,8 @@ Partial Class frmTextPipe
 	'Required by the Windows Form Designer
 	Private components As System.ComponentModel.IContainer
 #End Region
+    ' PLACEHOLDER: to be written
+    Private Sub InitializeComponent()
+    End Sub
 End Class
 End Namespace

@@ -98,5 +98,8 @@ Partial Class frmXSLSetup
     Friend WithEvents Button2 As XMLConverter.XPButton
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents ProgressBar2 As System.Windows.Forms.ProgressBar
+    ' PLACEHOLDER: to be written
+    Private Sub InitializeComponent()
+    End Sub
 End Class
 End Namespace

@@ -1,0 +1,17 @@
+Namespace XMLConverter
+''' <summary>
+''' The script box of the XML editor: a RichTextBox that can reset the back colour of its whole
+''' text, which clears the red mark that Validate XML puts at an error.
+''' </summary>
+Public Class RSRichTextBox
+    Inherits System.Windows.Forms.RichTextBox
+
+    Public Sub TextBackColorSet(ByVal clr As Color)
+        Dim selStart As Integer = SelectionStart
+        Dim selLength As Integer = SelectionLength
+        SelectAll()
+        SelectionBackColor = clr
+        [Select](selStart, selLength)
+    End Sub
+End Class
+End Namespace
