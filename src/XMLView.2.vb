@@ -9,6 +9,29 @@ Partial Public Class XMLView
 
 #Region " Windows Form Designer generated code "
 
+    ''' <summary>
+    ''' Blank placeholder art for every toolbar image: a 1x1 GIF without a colour table, so all of
+    ''' its bytes are below 128 and survive StringImage's trip through Encoding.Default.
+    ''' </summary>
+    Private Shared ReadOnly BlankGif As String = "GIF89a" & ChrW(1) & ChrW(0) & ChrW(1) & ChrW(0) & ChrW(0) & ChrW(0) & ChrW(0) & _
+        "," & New String(ChrW(0), 4) & ChrW(1) & ChrW(0) & ChrW(1) & ChrW(0) & ChrW(0) & ChrW(2) & ChrW(2) & ChrW(68) & ChrW(1) & ChrW(0) & ";"
+
+    Public Sub New()
+        MyBase.New()
+        gif = BlankGif : gifE = BlankGif : gif1625 = BlankGif : gif1622 = BlankGif : gif776 = BlankGif
+        gif0 = BlankGif : gif1 = BlankGif : gif11 = BlankGif : gif10 = BlankGif : gif2 = BlankGif : gif20 = BlankGif : gif21 = BlankGif
+        gif3 = BlankGif : gif30 = BlankGif : gif31 = BlankGif : gif4 = BlankGif : gif40 = BlankGif : gif41 = BlankGif
+        gifCut = BlankGif : gifCut0 = BlankGif : gifCut1 = BlankGif : gifCopy = BlankGif : gifCopy0 = BlankGif : gifCopy1 = BlankGif
+        gifPaste = BlankGif : gifPaste0 = BlankGif : gifPaste1 = BlankGif : gifUndo = BlankGif : gifUndo0 = BlankGif : gifUndo1 = BlankGif
+        gifFind = BlankGif : gifFind0 = BlankGif : gifFind1 = BlankGif : gifReplace = BlankGif : gifReplace0 = BlankGif : gifReplace1 = BlankGif
+        gifFont = BlankGif : gifFont0 = BlankGif : gifFont1 = BlankGif
+        InitializeComponent()
+        Me.XMLTrVw = New XMLConverter.DBTreeView
+        Me.menuEdit = New System.Windows.Forms.ContextMenu
+        AddHandler Me.Resize, AddressOf Me_Resize
+        AddHandler Me.Disposed, AddressOf XMLView_Disposed
+    End Sub
+
     Private Sub XMLView_Disposed(ByVal sender As System.Object, _
     ByVal e As System.EventArgs)
         ' Stores the left panel width as text under the XMLView/Positions settings key, so a later

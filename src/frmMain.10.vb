@@ -210,9 +210,8 @@ Partial Public Class frmMain
         pnlRight.Visible = True
         pnlRight.Controls.Add(XMLVw)
         XMLVw.cSize = pnlRight.Size
-        MainMenu1.MenuItems.AddRange(New MenuItem() {XMLVw.MenuItemEdit})
-        ' The Edit menu is appended last, then moved to the second position.
-        MainMenu1.MenuItems.Item(MainMenu1.MenuItems.Count - 1).Index = 1
+        ' The Edit menu goes in at the second position.
+        MainMenu1.MenuItems.Add(1, XMLVw.MenuItemEdit)
         Dim mnu As MenuItem
         For Each mnu In MenuItemOracleView.MenuItems
             ' Clones are added because a menu item can belong to only one menu. The originals stay
