@@ -43,7 +43,7 @@ Public Class frmAbout
     End Sub
 
     Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        lblVersion.Text = "Version " & Application.ProductVersion
+        lblVersion.Text = "Version " & GetType(frmAbout).Assembly.GetName().Version.ToString()
     End Sub
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click

@@ -17,5 +17,32 @@ Public Class StartTests
         Assert.Equal("XML Converter - Evaluation version", title)
         Assert.Equal("File,Edit XML Script,Convert,Database,Tools,Help", menus)
     End Sub
+
+    <Fact>
+    Public Sub PaneButtonsHideAndRestoreAndTheSplitterResizes()
+        Ui.Run(Sub()
+                   Dim main = Ui.OpenMain()
+                   Dim width As Integer = main.pnlLeft.Width
+                   main.btnLeft.PerformClick()
+                   Assert.False(main.pnlLeft.Visible)
+                   Assert.Equal("Source", main.btnSourceTarget.Text)
+                   Assert.True(main.pnlRight.Width > width)
+                   main.btnSourceTarget.PerformClick()
+                   Assert.True(main.pnlLeft.Visible)
+                   Assert.Equal(width, main.pnlLeft.Width)
+                   main.btnRght.PerformClick()
+                   Assert.False(main.pnlRight.Visible)
+                   Assert.Equal("Target", main.btnSourceTarget.Text)
+                   main.btnSourceTarget.PerformClick()
+                   Assert.True(main.pnlRight.Visible)
+                   Dim drag As New MouseEventArgs(MouseButtons.Left, 1, -50, 5, 0)
+                   Ui.Invoke(main, "spltrCenter_MouseDown", main.spltrCenter, drag)
+                   Ui.Invoke(main, "spltrCenter_MouseMove", main.spltrCenter, drag)
+                   Ui.Invoke(main, "spltrCenter_MouseUp", main.spltrCenter, drag)
+                   Assert.Equal(main.spltrCenter.Left - 1, main.pnlLeft.Width)
+                   Assert.True(main.pnlLeft.Width < width)
+                   main.Close()
+               End Sub)
+    End Sub
 End Class
 End Namespace
