@@ -51,7 +51,8 @@ Partial Public Class frmMain
             cReturn = tvwData.SelectedNode.Tag
         Catch ex As Exception
         End Try
-        Select Case cReturn
+        ' A SQL Server table's tag carries its id ("Table1977058079"), so only the prefix is matched.
+        Select Case IIf(Mid(cReturn, 1, 5) = "Table", "Table", cReturn)
             Case "DBTables"
                 cMenu.MenuItems.Item(0).Enabled = True
             Case "Table"
@@ -501,8 +502,8 @@ Partial Public Class frmMain
                         .ExecuteNonQuery()
                         .Cancel()
                         cmd3 = New OleDb.OleDbCommand("COMMIT", dsConn)
-                        .ExecuteNonQuery()
-                        .Cancel()
+                        cmd3.ExecuteNonQuery()
+                        cmd3.Cancel()
                     End With
                 Catch Excp As Exception
                     MessageBox.Show(Excp.Message, "Oracle Database Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -236,8 +236,8 @@ Partial Public Class frmMain
                             Dim oraComTableCommit As New OleDbCommand("COMMIT", dsConn)
 
                             ' Execute the OleDbCommand against the database
-                            .ExecuteNonQuery()
-                            .Cancel()
+                            oraComTableCommit.ExecuteNonQuery()
+                            oraComTableCommit.Cancel()
 
                         End If
 
@@ -259,8 +259,8 @@ Partial Public Class frmMain
                         ' "ALTER VIEW "V1" AS select 1".
                         If UCase(Mid(rchScript.Text, 1, 12)) = "CREATE VIEW " Then
 
-                            arrViewText(UBound(arrViewText)) = _
-                            "ALTER VIEW " & Mid(arrViewText(UBound(arrViewText)), 13)
+                            arrViewText(lblScript.Tag) = _
+                            "ALTER VIEW " & Mid(arrViewText(lblScript.Tag), 13)
 
                             rchScript.Text = "ALTER VIEW " & Mid(rchScript.Text, 13)
 
@@ -544,16 +544,16 @@ Partial Public Class frmMain
 
                     OpenDB(True)
 
+                    'Expands the table node right away
+                    tvwData.Nodes.Item(0).Nodes.Item(iTableNode).Expand()
+                    ' SQL Server tags carry the table's id ("Table1977058079"), so the tag prefix is matched.
                     For Each TableNode In tvwData.Nodes.Item(0).Nodes.Item(iTableNode).Nodes
-                        If TableNode.Tag = "Table" And TableNode.Text = strNewTableName Then
+                        If Mid(TableNode.Tag, 1, 5) = "Table" And TableNode.Text = strNewTableName Then
+                            TableNode.Checked = True
+                            TableNode.Expand()
                             Exit For
                         End If
                     Next
-
-                    'Expands the table node right away
-                    tvwData.Nodes.Item(0).Nodes.Item(iTableNode).Expand()
-                    TableNode.Checked = True
-                    TableNode.Expand()
                 Else
 
                     Exit Sub

@@ -76,9 +76,9 @@ Partial Public Class frmMain
 			ElseIf dbType = DatabaseType.MSSQL Then  
 				fType = Frm_Type.frmMSSQL_Type
 				strConn = "Provider=SQLOLEDB.1;Password=" & db_Password & ";" & "Persist Security Info=True;User ID=" & db_UserName & ";Initial Catalog=" & db_InitCtlg & ";" & "Data Source=" & db_ConnStr & ";Extended Properties='Trusted_Connection=yes';"
-				' Appends the catalog to the name, or "Master" when none is given. Example:
-				' "srv.sa" with catalog "Northwind" becomes "srv.sa.Northwind".
-				DatabaseXMLName = DatabaseXMLName & IIf(Mid(DatabaseXMLName, 1, 1) = ".", "", ".") & IIf(db_InitCtlg = "", "Master", db_InitCtlg)
+				' Appends the catalog to the name, or "Master" when none is given, once per dialog
+				' open. Example: "srv.sa" with catalog "Northwind" becomes "srv.sa.Northwind".
+				If Not mode Then DatabaseXMLName = DatabaseXMLName & IIf(Mid(DatabaseXMLName, 1, 1) = ".", "", ".") & IIf(db_InitCtlg = "", "Master", db_InitCtlg)
 			ElseIf dbType = DatabaseType.MySQL Then 
 				fType = Frm_Type.frmMySQL_Type
 				strConn = "Provider=MySqlProv;Data Source=" & db_ConnStr & ";Integrated Security=;Password=" & db_Password & ";User ID=" & db_UserName & ";Location=" & db_InitCtlg & ";Extended Properties="

@@ -17,9 +17,9 @@ Partial Public Class frmMain
 
     Private Function DefineCheckedTbls() As Integer
         Dim i As Integer = 0
-        ' The upper bound of SheetsCount gives SheetsCount + 1 slots, so every checked sheet fits.
+        ' One slot for every node of the tree, so every checked table, view or synonym fits.
         ' Only entries 0 to the returned count minus one are filled for this call.
-        ReDim tblNames(SheetsCount)
+        ReDim tblNames(tvwData.GetNodeCount(True))
         Dim n As Integer
         Dim nodeSub, child As TreeNode
         ' For file sources (fType below 5), child 0 of the root is skipped and every other checked

@@ -652,7 +652,7 @@ Partial Public Class frmMain
                     If e.Node.Nodes.Count = 0 Then
                         ' Skips "Properties" (10 letters) and one separator character.
                         tableName = Mid(e.Node.Tag, 12)
-                        If fType = 4 Then
+                        If fType = 5 Then
                             ConnectToOracle()
                         Else
                             ConnectToData()
