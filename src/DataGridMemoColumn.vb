@@ -10,6 +10,9 @@ Public Class DataGridMemoColumn
     Inherits DataGridColumnStyle
 
     Dim Caption As String = ""
+    ' The cell whose editor waits to open (see Edit); -1 when none.
+    Dim EditSource As CurrencyManager
+    Dim EditRow As Integer = -1
 
     Public Sub New(Optional ByVal MemoCaption As String = "Edit Memo")
 
@@ -45,26 +48,37 @@ Public Class DataGridMemoColumn
     End Function
 
     ''' <summary>
-    ''' Nothing happens for a cell that is not visible.
+    ''' Nothing happens for a cell that is not visible. Mono's DataGrid calls Edit several times for
+    ''' one click, the first before CurrentCellChanged records the cell's old value, so the editor
+    ''' opens once, after the click has been handled.
     ''' </summary>
     Protected Overrides Sub Edit(ByVal Source As CurrencyManager, ByVal Rownum As Integer, ByVal Bounds As Rectangle, ByVal [ReadOnly] As Boolean, ByVal InstantText As String, ByVal CellIsVisible As Boolean)
-        If CellIsVisible Then
-            Dim d As New frmMemoTxtBox
-            d.Text = Caption
-            ' A DBNull value opens as NullText, which the check below turns back into DBNull.
-            d.rchtbMemo.Text = Me.GetText(Me.GetColumnValueAtRow(Source, Rownum))
-            d.ShowDialog()
-            ' The text is read before Dispose, while the control still exists.
-            Dim s As String = d.rchtbMemo.Text
-            d.Dispose()
-            Dim o As Object = s
-            ' Text equal to NullText, whether untouched or typed, is stored as DBNull, so that
-            ' literal text can never be saved.
-            If NullText.Equals(o) Then
-                o = System.DBNull.Value
-            End If
-            Me.SetColumnValueAtRow(Source, Rownum, o)
+        If CellIsVisible And EditRow < 0 Then
+            EditSource = Source
+            EditRow = Rownum
+            Me.DataGridTableStyle.DataGrid.BeginInvoke(New MethodInvoker(AddressOf EditMemo))
         End If
+    End Sub
+
+    Private Sub EditMemo()
+        Dim Source As CurrencyManager = EditSource
+        Dim Rownum As Integer = EditRow
+        Dim d As New frmMemoTxtBox
+        d.Text = Caption
+        ' A DBNull value opens as NullText, which the check below turns back into DBNull.
+        d.rchtbMemo.Text = Me.GetText(Me.GetColumnValueAtRow(Source, Rownum))
+        d.ShowDialog()
+        ' The text is read before Dispose, while the control still exists.
+        Dim s As String = d.rchtbMemo.Text
+        d.Dispose()
+        Dim o As Object = s
+        ' Text equal to NullText, whether untouched or typed, is stored as DBNull, so that
+        ' literal text can never be saved.
+        If NullText.Equals(o) Then
+            o = System.DBNull.Value
+        End If
+        Me.SetColumnValueAtRow(Source, Rownum, o)
+        EditRow = -1
     End Sub
 
 

@@ -439,6 +439,8 @@ Partial Public Class frmMain
             If DataGridRowSelected <> DataGrid1.CurrentRowIndex Then DataGrid1.UnSelect(DataGridRowSelected)
             ' While the current row is selected as a whole, the grid is read-only.
             DataGrid1.ReadOnly = DataGrid1.IsSelected(DataGrid1.CurrentRowIndex)
+            ' A selected row takes the keys (Delete) from the hidden cell editor.
+            If DataGrid1.ReadOnly Then DataGrid1.Focus()
             DataGridRowSelected = DataGrid1.CurrentRowIndex
         Catch excp As Exception
         End Try
@@ -467,6 +469,12 @@ Partial Public Class frmMain
             MessageBox.Show(Excp.Message, "Oracle Database Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
 
+    End Sub
+
+    Private Sub DataGrid1_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles DataGrid1.PreviewKeyDown
+        ' Mono's DataGrid takes Delete as a dialog key and removes the selected rows from the grid
+        ' only, so KeyDown never sees it; as an input key it reaches DataGrid1_KeyDown.
+        If e.KeyCode = Keys.Delete Then e.IsInputKey = True
     End Sub
 
     Private Sub DataGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGrid1.KeyDown
