@@ -297,13 +297,14 @@ Partial Public Class frmMain
         Me.pnlScript.Controls.AddRange(New System.Windows.Forms.Control() {Me.rchScript, Me.btnScript, Me.lblScript})
         Me.pnlScript.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlScript.Name = "pnlScript"
+        Me.pnlScript.Size = New System.Drawing.Size(300, 103)
         Me.lblScript.Location = New System.Drawing.Point(0, 3)
         Me.lblScript.Name = "lblScript"
         Me.lblScript.Size = New System.Drawing.Size(220, 18)
         Me.btnScript.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.btnScript.Location = New System.Drawing.Point(226, 0)
         Me.btnScript.Name = "btnScript"
-        Me.btnScript.Size = New System.Drawing.Size(70, 21)
+        Me.btnScript.Size = New System.Drawing.Size(70, 23)
         Me.btnScript.Text = "Run Script"
         Me.btnScript.ButtonTipText = "Run the changed script"
         Me.rchScript.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)

@@ -206,7 +206,7 @@ Partial Class frmOpenDB
         '
         Me.chbSaveInfo.Location = New System.Drawing.Point(85, 180)
         Me.chbSaveInfo.Name = "chbSaveInfo"
-        Me.chbSaveInfo.Size = New System.Drawing.Size(128, 13)
+        Me.chbSaveInfo.Size = New System.Drawing.Size(128, 16)
         Me.chbSaveInfo.TabIndex = 5
         Me.chbSaveInfo.Text = "Save connection info"
         '
