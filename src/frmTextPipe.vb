@@ -83,6 +83,7 @@ Partial Public Class frmTextPipe
 	
 	Private Sub chbxFilter_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chbxFilter.CheckedChanged
 		If chbxFilter.Checked Then
+			filterFile = ""
 			txbxFilter.Text = ""
 			txbxFilter.Enabled = False
 			btnFilter.Enabled = False

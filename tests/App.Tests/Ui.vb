@@ -123,6 +123,8 @@ Public Module Ui
             End SyncLock
             If act IsNot Nothing Then
                 handled.Add(f)
+                ' A dialog shown again (a file dialog keeps its form) is a new opening.
+                AddHandler f.VisibleChanged, Sub() handled.Remove(f)
                 Try
                     act(f)
                 Catch ex As Exception
