@@ -213,9 +213,148 @@ Partial Public Class frmMain
     End Function
 	
     
-    ' PLACEHOLDER: to be written (issue 5)
+    '*****************************************************************************************
+    ' Xls2Mdb: the detailed converting mode. Each sheet of the workbook becomes a table of a
+    ' fresh TEMP_XLS.mdb whose columns are all text, so a column that mixes numbers, dates and
+    ' text keeps every value. Column names come from the first row when allowHdr is on, else
+    ' from the sheet's column letters. Returns False when the workbook cannot be read.
+    '*****************************************************************************************
     Public Function Xls2Mdb() As Boolean
-        Return False
+        Dim sheetNames As New ArrayList     'name of each sheet
+        Dim sheetRows As New ArrayList      'rows of each sheet, each row an array of cell texts
+        Dim rows As ArrayList
+        Dim cells() As String
+        Dim col_names() As String
+        Dim col_types() As String
+        Dim tblName As String
+        Dim strSQL As String
+        Dim colCount As Integer
+        Dim i, k, n As Integer
+        Dim xr As ExcelDataReader.IExcelDataReader
+        Dim fs As System.IO.FileStream
+        Dim dbCmd As System.Data.OleDb.OleDbCommand
+
+        '-- read every sheet, every cell as text
+        Try
+            fs = New System.IO.FileStream(strPath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+            Try
+                xr = ExcelDataReader.ExcelReaderFactory.CreateReader(fs)
+                Do
+                    rows = New ArrayList
+                    Do While xr.Read()
+                        ReDim cells(xr.FieldCount - 1)
+                        For i = 0 To xr.FieldCount - 1
+                            cells(i) = CStr(xr.GetValue(i))
+                        Next i
+                        rows.Add(cells)
+                    Loop
+                    sheetNames.Add(xr.Name)
+                    sheetRows.Add(rows)
+                Loop While xr.NextResult()
+                xr.Close()
+            Finally
+                fs.Close()
+            End Try
+        Catch ex As Exception
+            Return False
+        End Try
+
+        Try
+            Refresh()
+            prgrBarValue(20)
+
+            'Copy empty DB to program loc
+            If System.IO.File.Exists(AppPath & "TEMP_XLS.mdb") Then
+                Try
+                    Kill(AppPath & "TEMP_XLS.mdb")
+                Catch File_Not_Found As Exception
+                End Try
+            End If
+
+            Dim oSourceFile As New System.IO.FileInfo(AppPath & "AccessXML.dll")
+            If Not oSourceFile.Exists Then
+                MessageBox.Show("The 'AccessXML.dll' library does not exist!", "XML Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return False
+            End If
+            oSourceFile.CopyTo(AppPath & "TEMP_XLS.mdb", True)
+        Catch mDBErr As Exception
+            MessageBox.Show(mDBErr.Message, "Error")
+            Return False
+        End Try
+
+        Dim conn As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=" & AppPath & "TEMP_XLS.mdb")
+        Try
+            Refresh()
+            prgrBarValue(30)
+            conn.Open()
+            Refresh()
+            prgrBarValue(50)
+
+            For n = 0 To sheetNames.Count - 1
+                rows = sheetRows(n)
+                colCount = 0
+                If rows.Count > 0 Then colCount = UBound(rows(0)) + 1
+                '-- an empty sheet has no column to make a table of
+                If colCount > 0 Then
+                    ReDim col_names(colCount - 1)
+                    ReDim col_types(colCount - 1)
+                    For i = 0 To colCount - 1
+                        If allowHdr Then col_names(i) = RightFieldName(rows(0)(i))
+                        If col_names(i) = "" Then col_names(i) = CellColName(i + 1)
+                        For k = 0 To i - 1
+                            If col_names(k) = col_names(i) Then
+                                col_names(i) = col_names(i) & "_" & CellColName(i + 1)
+                                Exit For
+                            End If
+                        Next k
+                        col_types(i) = "Text(255)"
+                        For k = 0 To rows.Count - 1
+                            If Len(rows(k)(i)) > 255 Then col_types(i) = "Memo"
+                        Next k
+                    Next i
+
+                    tblName = RightFieldName(sheetNames(n))
+                    strSQL = "Create table " & tblName & " ("
+                    For i = 0 To colCount - 1
+                        strSQL = strSQL & col_names(i) & " " & col_types(i) & IIf(i = colCount - 1, ")", ", ")
+                    Next i
+                    Try
+                        dbCmd = New System.Data.OleDb.OleDbCommand(strSQL, conn)
+                        dbCmd.ExecuteNonQuery()      'Add table
+                        dbCmd.Cancel()
+                    Catch dadErr As System.Data.OleDb.OleDbException    'name-exists error
+                        bOleDbException = True
+                        tblName = tblName & "_"      'Second try creates a different table name
+                        strSQL = "Create table " & tblName & " ("
+                        For i = 0 To colCount - 1
+                            strSQL = strSQL & col_names(i) & IIf(col_names(i).Length < 57, "_fielD_", "") & " " & col_types(i) & IIf(i = colCount - 1, ")", ", ")
+                        Next i
+                        dbCmd = New System.Data.OleDb.OleDbCommand(strSQL, conn)
+                        dbCmd.ExecuteNonQuery()
+                        dbCmd.Cancel()
+                    End Try
+
+                    '-- the rows, the first one left out when it holds the column names
+                    strSQL = "Insert into " & tblName & " values (?" & Replace(Space(colCount - 1), " ", ", ?") & ")"
+                    For k = IIf(allowHdr, 1, 0) To rows.Count - 1
+                        cells = rows(k)
+                        dbCmd = New System.Data.OleDb.OleDbCommand(strSQL, conn)
+                        For i = 0 To colCount - 1
+                            dbCmd.Parameters.AddWithValue("@p" & i, IIf(cells(i) = "", DBNull.Value, cells(i)))
+                        Next i
+                        dbCmd.ExecuteNonQuery()
+                        dbCmd.Cancel()
+                    Next k
+                End If
+            Next n
+            conn.Close()
+        Catch dbErr As Exception
+            conn.Close()
+            MessageBox.Show(dbErr.Message, "Error")
+            Return False
+        End Try
+
+        Return True
     End Function
 
 End Class

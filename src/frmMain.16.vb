@@ -277,6 +277,10 @@ Partial Public Class frmMain
 
             If Delimited = False Then
                 strSQL = strSQL & DatabaseDBName & " Text(255)"
+                'the one column, for the name-clash retry below
+                col_names(0) = DatabaseDBName
+                mytype(0) = "Text"
+                LenValues(0) = "255"
             Else
 
                 If rowCount <> 0 Then

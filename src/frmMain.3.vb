@@ -294,6 +294,7 @@ Partial Public Class frmMain
 
             End If
         Catch ex As Exception
+            tvwData.EndUpdate()    'a failed open must not leave the tree unpainted
             prgrBar.Visible = False
             lblPrg.Visible = False
             lblSource.ForeColor = SystemColors.ActiveCaption
