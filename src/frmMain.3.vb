@@ -297,6 +297,7 @@ Partial Public Class frmMain
             tvwData.EndUpdate()    'a failed open must not leave the tree unpainted
             prgrBar.Visible = False
             lblPrg.Visible = False
+            lblSource.Text = "Source"
             lblSource.ForeColor = SystemColors.ActiveCaption
             lblSource.BackColor = SystemColors.Control
             Refresh()
