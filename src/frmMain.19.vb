@@ -543,6 +543,8 @@ Partial Public Class frmMain
                     End With
 
                     OpenDB(True)
+                    ' OpenDB lists no MySQL tables, so there is no new table node to find.
+                    If dbType = 2 Then Exit Sub
 
                     For Each TableNode In tvwData.Nodes.Item(0).Nodes.Item(iTableNode).Nodes
                         If TableNode.Tag = "Table" And TableNode.Text = strNewTableName Then

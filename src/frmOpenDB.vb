@@ -209,6 +209,9 @@ Public Class frmOpenDB
 
     Private Sub rbMySQL_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbMySQL.CheckedChanged
         If rbMySQL.Checked Then
+            dbType = 2
+            txbxInitCtlg.Enabled = True
+            Label5.Enabled = True
             lblMySQL.Visible = True
             lblMySQL.Dock = DockStyle.Bottom
             ' Docked at the bottom and 158 pixels tall, it covers most of the lower part of the
