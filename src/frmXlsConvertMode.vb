@@ -1,5 +1,6 @@
 Namespace XMLConverter
 Public Class frmXlsConvertMode
+    Private shownFastXls As Boolean     'the mode when the dialog opened, kept again by Cancel
 
     Public Sub New()
         InitializeComponent()
@@ -8,6 +9,7 @@ Public Class frmXlsConvertMode
     Private Sub frmXlsConvertMode_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Setting Checked here raises CheckedChanged, which rewrites FastXls from rbFastXls1 with
         ' the same value it already holds.
+        shownFastXls = FastXls
         rbFastXls1.Checked = FastXls
         rbFastXls2.Checked = Not FastXls
         lblText()
@@ -36,6 +38,8 @@ Public Class frmXlsConvertMode
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        ' The buttons change FastXls as they are clicked, so Cancel puts the opening mode back.
+        FastXls = shownFastXls
         Me.Close()
     End Sub
 

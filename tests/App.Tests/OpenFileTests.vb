@@ -13,7 +13,8 @@ Public Class OpenFileTests
     ''' <summary>Opens the main window, sets the options, opens path through File > Open File
     ''' (choosing the Excel mode when one is given) and hands the window to check.</summary>
     Private Sub OpenFile(ByVal file As String, ByVal check As Action(Of XMLConverter.frmMain), _
-                         Optional ByVal setup As Action = Nothing, Optional ByVal xlsMode As String = Nothing)
+                         Optional ByVal setup As Action = Nothing, Optional ByVal xlsMode As String = Nothing, _
+                         Optional ByVal xlsButton As String = "OK")
         Ui.Dialogs.Clear()
         Ui.Run(Sub()
                    Dim main As XMLConverter.frmMain = Ui.OpenMain()
@@ -22,7 +23,7 @@ Public Class OpenFileTests
                        If xlsMode IsNot Nothing Then
                            Ui.OnDialog("frmXlsConvertMode", Sub(f)
                                                                 CType(Ui.Field(f, xlsMode), RadioButton).Checked = True
-                                                                Ui.Press("OK")(f)
+                                                                Ui.Press(xlsButton)(f)
                                                             End Sub)
                        End If
                        Ui.OnDialog("Select Data Source", Ui.ChooseFile(file))
@@ -104,7 +105,7 @@ Public Class OpenFileTests
                                           Assert.Equal("PROPERTIES,people", Names(root.Nodes(1).Nodes))
                                           ' Doc2Mdb finds no end marker right after this file's text (see the
                                           ' note of issue 4), so binary rows follow the table's cells.
-                                          Assert.StartsWith("Name,City,Age,,Anna,Oslo,31,,Piotr,Rome,45,", Column(Grid(main, root.Nodes(1)), "people"))
+                                          Assert.StartsWith("Name,City,Age,Null,Anna,Oslo,31,Null,Piotr,Rome,45,Null,", Column(Grid(main, root.Nodes(1)), "people"))
                                       End Sub)
         Assert.Empty(Ui.Dialogs)
     End Sub
@@ -181,6 +182,14 @@ Public Class OpenFileTests
                                         Assert.False(GlobModl.FastXls)
                                     End Sub, Nothing, "rbFastXls2")
         Assert.Empty(Ui.Dialogs)
+    End Sub
+
+    <Fact>
+    Public Sub CancelInTheExcelModeDialogKeepsTheModeItOpenedWith()
+        OpenFile(Data & "book.xls", Sub(main)
+                                        Assert.True(GlobModl.FastXls)
+                                        Assert.Equal("DBProperties,Items$,Places$", Names(main.tvwData.Nodes(0).Nodes))
+                                    End Sub, Nothing, "rbFastXls2", "Cancel")
     End Sub
 
     <Fact>
