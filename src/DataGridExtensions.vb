@@ -251,7 +251,7 @@ Namespace XMLConverter
             Me.PaintText(g, Bounds, Me.GetText(GetColumnValueAtRow(Source, RowNum)), AlignToRight)
         End Sub
 
-        Protected Overloads Sub Paint(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Source As CurrencyManager, ByVal RowNum As Integer, ByVal BackBrush As Brush, ByVal ForeBrush As Brush, ByVal AlignToRight As Boolean)
+        Protected Overrides Sub Paint(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Source As CurrencyManager, ByVal RowNum As Integer, ByVal BackBrush As Brush, ByVal ForeBrush As Brush, ByVal AlignToRight As Boolean)
             Dim o As Object = Me.GetColumnValueAtRow(Source, RowNum)
             Me.PaintText(g, Bounds, Me.GetText(GetColumnValueAtRow(Source, RowNum)), BackBrush, ForeBrush, AlignToRight)
         End Sub

@@ -94,7 +94,7 @@ Partial Class frmScenario
         Me.DataGrid1.HeaderForeColor = System.Drawing.SystemColors.ControlText
         Me.DataGrid1.Name = "DataGrid1"
         Me.DataGrid1.PreferredColumnWidth = 65
-        Me.DataGrid1.PreferredRowHeight = 18
+        Me.DataGrid1.PreferredRowHeight = 23
         Me.DataGrid1.RowHeaderWidth = 10
         Me.DataGrid1.Size = New System.Drawing.Size(633, 241)
         Me.DataGrid1.TabIndex = 3

@@ -108,21 +108,9 @@ Partial Class frmScenario
                 cnData.Close()
             End If
 
-            'Bind DataGrid to DataSet
-            With DataGrid1
-                .SetDataBinding(dsScnr, "ScnrSets")
-                .BackgroundColor = System.Drawing.Color.Lavender
-                .CaptionBackColor = System.Drawing.Color.SlateBlue
-                .CaptionForeColor = System.Drawing.Color.LemonChiffon
-                .ParentRowsBackColor = System.Drawing.Color.Lavender
-                .ParentRowsForeColor = System.Drawing.Color.SlateBlue
-                .CaptionText = "Scenario for table:" & tableName
-            End With
-
-            ' The grid's own CurrencyManager: the level buttons move its position and end its
-            ' edits. Its list is the view the grid shows, which takes no new rows.
-            Dim cm As CurrencyManager = BindingContext.Item(dsScnr, "ScnrSets")
-            CType(cm.List, DataView).AllowNew = False
+            ' A CurrencyManager of the table itself, not the grid's: the level buttons move its
+            ' position to read the row above, and the grid's current cell must not follow.
+            Dim cm As CurrencyManager = BindingContext.Item(dsScnr.Tables("ScnrSets"))
 
             'GridColumn Styles
             Dim ts As New DataGridTableStyle
@@ -219,6 +207,21 @@ Partial Class frmScenario
 
             ' The style is attached only after all its columns exist.
             DataGrid1.TableStyles.Add(ts)
+
+            ' The grid is bound only once its style is there, so it never edits a cell of a
+            ' default style.
+            With DataGrid1
+                .SetDataBinding(dsScnr, "ScnrSets")
+                .BackgroundColor = System.Drawing.Color.Lavender
+                .CaptionBackColor = System.Drawing.Color.SlateBlue
+                .CaptionForeColor = System.Drawing.Color.LemonChiffon
+                .ParentRowsBackColor = System.Drawing.Color.Lavender
+                .ParentRowsForeColor = System.Drawing.Color.SlateBlue
+                .CaptionText = "Scenario for table:" & tableName
+            End With
+
+            ' The grid's view takes no new rows: each row stands for a column of the table.
+            CType(CType(BindingContext.Item(dsScnr, "ScnrSets"), CurrencyManager).List, DataView).AllowNew = False
 
         Catch ex As Exception
             MessageBox.Show("Cannot open the Scenario settings." & vbLf & ex.Message, "XML Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
