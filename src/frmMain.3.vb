@@ -294,8 +294,10 @@ Partial Public Class frmMain
 
             End If
         Catch ex As Exception
+            tvwData.EndUpdate()    'a failed open must not leave the tree unpainted
             prgrBar.Visible = False
             lblPrg.Visible = False
+            lblSource.Text = "Source"
             lblSource.ForeColor = SystemColors.ActiveCaption
             lblSource.BackColor = SystemColors.Control
             Refresh()
