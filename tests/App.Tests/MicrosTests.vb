@@ -2,8 +2,8 @@ Imports Microsoft.Win32
 
 Namespace XMLConverter.Tests
 Public Class MicrosTests
-    ' The TextPipe stand-in, copied to the test folder; it appends each call to textpipe.log.
-    Private ReadOnly tpDir As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "textpipe") & Path.DirectorySeparatorChar
+    ' The TextPipe stand-in, copied beside the converter; it appends each call to textpipe.log.
+    Private ReadOnly tpDir As String = Ui.ExeDir & "textpipe" & Path.DirectorySeparatorChar
     Private ReadOnly tpLog As String = tpDir & "textpipe.log"
 
     ' A folder of the test's own: a file dialog in a folder of images (as /tmp may be) makes
