@@ -63,6 +63,10 @@ Public Class DataGridMemoColumn
     Private Sub EditMemo()
         Dim Source As CurrencyManager = EditSource
         Dim Rownum As Integer = EditRow
+        Dim Cell As DataGridCell = Me.DataGridTableStyle.DataGrid.CurrentCell
+        EditRow = -1
+        ' Mono also calls Edit for the cell that a click leaves, so only the current cell opens.
+        If Cell.RowNumber <> Rownum Or Cell.ColumnNumber <> Me.DataGridTableStyle.GridColumnStyles.IndexOf(Me) Then Exit Sub
         Dim d As New frmMemoTxtBox
         d.Text = Caption
         ' A DBNull value opens as NullText, which the check below turns back into DBNull.
@@ -78,7 +82,6 @@ Public Class DataGridMemoColumn
             o = System.DBNull.Value
         End If
         Me.SetColumnValueAtRow(Source, Rownum, o)
-        EditRow = -1
     End Sub
 
 
