@@ -28,6 +28,10 @@ Partial Public Class XMLView
         InitializeComponent()
         Me.XMLTrVw = New XMLConverter.DBTreeView
         Me.menuEdit = New System.Windows.Forms.ContextMenu
+        ' The script box's context menu holds the Edit menu's items.
+        Me.menuEdit.MergeMenu(Me.MenuItemEdit)
+        Me.rchTextBox.ContextMenu = Me.menuEdit
+        pnlLWidth = CInt(GetSetting("XMLView", "Positions", "pnlLWidth", "0"))
         AddHandler Me.Resize, AddressOf Me_Resize
         AddHandler Me.Disposed, AddressOf XMLView_Disposed
     End Sub
@@ -356,6 +360,7 @@ Partial Public Class XMLView
         '
         'rchTextBox
         '
+        Me.rchTextBox.HideSelection = False
         Me.rchTextBox.Name = "rchTextBox"
         Me.rchTextBox.Size = New System.Drawing.Size(304, 295)
         Me.rchTextBox.TabIndex = 2

@@ -63,10 +63,11 @@ Partial Public Class XMLView
             ' The type is picked from the last four characters of the trimmed name, ignoring case,
             ' so ".xml" and ".XML" take the same branch.
             If UCase(Microsoft.VisualBasic.Right(Trim(filename), 4)) = ".XML" Then
-                If Not Me.TabXML.Controls.Contains(Tab1) Then Me.TabXML.Controls.Add(Tab1)
-                If Not Me.TabXML.Controls.Contains(Tab2) Then Me.TabXML.Controls.Add(Tab2)
-                If Not Me.TabXML.Controls.Contains(Tab3) Then Me.TabXML.Controls.Add(Tab3)
-                If Not Me.TabXML.Controls.Contains(Tab4) Then Me.TabXML.Controls.Add(Tab4)
+                ' Tabs come back at their own places, as the code picks them by index.
+                If Not Me.TabXML.Controls.Contains(Tab1) Then Me.TabXML.TabPages.Insert(0, Tab1)
+                If Not Me.TabXML.Controls.Contains(Tab2) Then Me.TabXML.TabPages.Insert(1, Tab2)
+                If Not Me.TabXML.Controls.Contains(Tab3) Then Me.TabXML.TabPages.Insert(2, Tab3)
+                If Not Me.TabXML.Controls.Contains(Tab4) Then Me.TabXML.TabPages.Insert(3, Tab4)
 
                 Try
                     ' If Navigate throws, the rest of this block is skipped too. Validation stays
@@ -226,8 +227,8 @@ Partial Public Class XMLView
                 CompileSchema(0)
 
             ElseIf UCase(Microsoft.VisualBasic.Right(Trim(filename), 4)) = ".XSD" Then
-                If Not Me.TabXML.Controls.Contains(Tab1) Then Me.TabXML.Controls.Add(Tab1)
-                If Not Me.TabXML.Controls.Contains(Tab2) Then Me.TabXML.Controls.Add(Tab2)
+                If Not Me.TabXML.Controls.Contains(Tab1) Then Me.TabXML.TabPages.Insert(0, Tab1)
+                If Not Me.TabXML.Controls.Contains(Tab2) Then Me.TabXML.TabPages.Insert(1, Tab2)
                 If Me.TabXML.Controls.Contains(Tab3) Then Me.TabXML.Controls.Remove(Tab3)
                 If Me.TabXML.Controls.Contains(Tab4) Then Me.TabXML.Controls.Remove(Tab4)
 
@@ -255,12 +256,14 @@ Partial Public Class XMLView
                 Me.tvSchema.Visible = False
                 Me.rchTextBox.LoadFile(filename, RichTextBoxStreamType.PlainText)
                 XMLvaldt = False
-                pnlLWidth = 1
-                ' Changing Width raises the control's resize handling. Exit Sub leaves undo/redo,
-                ' the schema tree and the button images untouched.
+                ' Changing Width raises the control's resize handling, which gives the hidden tree
+                ' 1 pixel and keeps pnlLWidth for the next XML. Exit Sub leaves undo/redo, the
+                ' schema tree and the button images untouched.
                 Me.Width += 1
                 Exit Sub
             End If
+            ' The schema tree, shown again, takes back its width.
+            Me_Resize(Me, EventArgs.Empty)
 
             ' Undo and redo both start from the text as loaded.
             strUndo = Me.rchTextBox.Text

@@ -279,7 +279,7 @@ Partial Public Class XMLView
         Dim xmlF2 As Xml.XmlValidatingReader = Nothing
         Try
             Dim xmlPath As String = AppPath & "TempXML1.xml"
-            rchTextBox.SaveFile(xmlPath, RichTextBoxStreamType.PlainText)
+            System.IO.File.WriteAllText(xmlPath, rchTextBox.Text, System.Text.Encoding.Default)
             xmlF1 = New Xml.XmlTextReader(xmlPath)
             ' With no resolver, external DTDs and entities are not fetched while reading.
             xmlF1.XmlResolver = Nothing
@@ -315,9 +315,10 @@ Partial Public Class XMLView
                         .SelectionStart = iLength + ex.LinePosition - 1
                         .SelectionLength = 1
                         ' XMLvalEr is raised around the red highlight so rchTextBox_TextChanged
-                        ' does not store the recolouring as an undo step.
+                        ' does not store the recolouring as an undo step. Mono draws no back
+                        ' colour, so the character itself is marked red.
                         XMLvalEr = True
-                        .SelectionBackColor = System.Drawing.Color.Red
+                        .SelectionColor = System.Drawing.Color.Red
                         XMLvalEr = False
                         ' Remembered so that the next text change clears the red highlight.
                         errSelection = .SelectionStart
@@ -347,6 +348,9 @@ Partial Public Class XMLView
         Refresh()
         ' The selected tab is stored first and put back after PopulateTabs.
         FirstTab = TabXML.SelectedIndex
+        ' The Edit menu's shortcuts serve the Script tab only; elsewhere the keys go to the tab's
+        ' own boxes.
+        MenuPopup(MenuItemEdit)
         Dim ChangeFile As String = AppPath
         ' Only one view's edits are carried per switch, checked in order: text (tab 1), structured
         ' (tab 2), grid (tab 3). Switching onto the view that holds the edits carries nothing.
@@ -362,7 +366,7 @@ Partial Public Class XMLView
                 Catch ex As Exception
                     ChangeFile = AppPath & "Temp" & Replace(Replace(Now.TimeOfDay.ToString, ":", ""), ".", "") & ".xml"
                 End Try
-                rchTextBox.SaveFile(ChangeFile, RichTextBoxStreamType.PlainText)
+                System.IO.File.WriteAllText(ChangeFile, rchTextBox.Text, System.Text.Encoding.Default)
                 PopulateTabs(ChangeFile, 1, "")
                 TabXML.SelectedIndex = FirstTab
             End If
@@ -436,7 +440,8 @@ Partial Public Class XMLView
     Private Sub rchTextBox_SelectionChanged(sender As Object, e As EventArgs) Handles rchTextBox.SelectionChanged
         Try
             With rchTextBox
-                If Clipboard.GetDataObject.GetDataPresent(DataFormats.Text) Then    'show paste icon
+                ' Mono gives no data object for an empty clipboard.
+                If Not Clipboard.GetDataObject Is Nothing AndAlso Clipboard.GetDataObject.GetDataPresent(DataFormats.Text) Then    'show paste icon
                     btnPaste.Image = StringImage(gifPaste)
                     btnPaste.Tag = "1"
                 Else
@@ -454,6 +459,9 @@ Partial Public Class XMLView
                     btnCopy.Image = StringImage(gifCopy0)
                     btnCopy.Tag = ""
                 End If
+                ' The Edit menu's shortcuts follow at once: under Mono a key whose item is left
+                ' disabled goes to the box's own rich-text paste, which adds a line break.
+                MenuPopup(MenuItemEdit)
                 Dim lNum As Integer = .GetLineFromCharIndex(.SelectionStart) + 1
                 lblLineNumber.Text = "Ln " & lNum.ToString
                 ' The column is zero-based: the number of characters between the last line feed
@@ -481,14 +489,17 @@ Partial Public Class XMLView
                 strRedo = .Text
                 startRedo = .SelectionStart
             End If
-            ' Any edit after a validation error clears the red background with the window colour.
+            ' Any edit after a validation error clears the red mark: the whole text takes the
+            ' text colour again and is coloured anew.
             If errSelection > 0 Then
+                errSelection = 0
                 Dim SelStart As Integer
                 SelStart = .SelectionStart
-                .TextBackColorSet(System.Drawing.SystemColors.Window)
-                .SelectionStart = SelStart
+                .SelectAll()
+                .SelectionColor = .ForeColor
+                .Select(SelStart, 0)
+                ColorizeXML()
                 .Focus()
-                errSelection = 0
             End If
         End With
     End Sub
@@ -505,7 +516,7 @@ Partial Public Class XMLView
                 If .Text.Length > 5000 Then
                     Exit Sub
                 End If
-                Dim SelStart, SelLength, CurPos As Integer
+                Dim SelStart, SelLength, CurPos, RunLength As Integer
                 Dim ColorUse As Boolean
                 SelStart = .SelectionStart
                 SelLength = .SelectionLength
@@ -523,17 +534,22 @@ Partial Public Class XMLView
                         .SelectionColor = SystemColors.Highlight
                         .SelectionStart = CurPos + 1
                         .SelectionLength = 0
+                        RunLength = 0
                     Else
                         If ColorUse And .Text.Substring(CurPos, 1) = """" Then ColorUse = False
-                        If ColorUse Then .SelectionLength += 1
+                        ' The run length is counted here: Mono reports a line feed in the selection
+                        ' as two characters, so adding to SelectionLength overruns the run.
+                        If ColorUse Then
+                            RunLength += 1
+                            .SelectionLength = RunLength
+                        End If
                     End If
                 Next
                 .Enabled = True
                 .SelectionStart = SelStart
                 .SelectionLength = SelLength
-                ' Resetting Modified lets the next edit raise ModifiedChanged again, which
-                ' recolours.
-                .Modified = False
+                ' Modified stays as it is: a tab change carries the edited text only while it is
+                ' set, and the loading code clears it itself.
             End With
         Catch ex As Exception
         End Try
@@ -547,8 +563,10 @@ Partial Public Class XMLView
 
     'Save XML text file
     Public Sub Save(ByVal file As String)
-        ' Written as plain text, so the colouring is not saved.
-        rchTextBox.SaveFile(file, RichTextBoxStreamType.PlainText)
+        ' Written as plain text, so the colouring is not saved. The text is written itself, here and
+        ' wherever the box is saved: Mono's SaveFile breaks word-wrapped lines and writes non-ASCII
+        ' characters as "?".
+        System.IO.File.WriteAllText(file, rchTextBox.Text, System.Text.Encoding.Default)
     End Sub
 
 End Class

@@ -22,8 +22,8 @@ Partial Public Class XMLView
             Me.TabXML.Height = Me.tvSchema.Height
             ' The tree width is taken from pnlLWidth, which is only updated when the splitter is
             ' released. Integer fields start at 0, so until pnlLWidth is given a value, this sets
-            ' the tree to zero width.
-            Me.tvSchema.Width = pnlLWidth
+            ' the tree to zero width. A hidden tree (text other than XML or XSD) gets 1 pixel.
+            Me.tvSchema.Width = IIf(Me.tvSchema.Visible, pnlLWidth, 1)
             ' The editor starts 25 pixels down and is 70 shorter than the control, so with Height
             ' = 600 it spans 25..555.
             Me.rchTextBox.Height = Me.tvSchema.Height - 70

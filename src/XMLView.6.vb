@@ -311,9 +311,8 @@ Partial Public Class XMLView
     End Sub
 
     Private Sub btnCut_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCut.Click
-        ' SendKeys sends the shortcut to whichever control has focus, so the text box must hold
-        ' focus for this to act on it.
-        If sender.Tag = "1" Then SendKeys.Send("^X")
+        ' Acts on the text box itself: Mono's SendKeys reaches no control without an active window.
+        If sender.Tag = "1" Then rchTextBox.Cut()
     End Sub
 
     Private Sub btnCut_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCut.MouseEnter
@@ -325,7 +324,7 @@ Partial Public Class XMLView
     End Sub
 
     Private Sub btnCopy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCopy.Click
-        If sender.Tag = "1" Then SendKeys.Send("^C")
+        If sender.Tag = "1" Then rchTextBox.Copy()
     End Sub
 
     Private Sub btnCopy_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCopy.MouseEnter
@@ -337,7 +336,8 @@ Partial Public Class XMLView
     End Sub
 
     Private Sub btnPaste_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPaste.Click
-        If sender.Tag = "1" Then SendKeys.Send("^V")
+        ' Pasted as plain text: Mono's rich paste adds a line break.
+        If sender.Tag = "1" Then rchTextBox.Paste(DataFormats.GetFormat(DataFormats.Text))
     End Sub
 
     Private Sub btnPaste_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPaste.MouseEnter
@@ -418,15 +418,15 @@ Partial Public Class XMLView
     End Sub
 
     Private Sub MenuEditCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEditCut.Click
-        SendKeys.Send("^X")
+        rchTextBox.Cut()
     End Sub
 
     Private Sub MenuEditCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEditCopy.Click
-        SendKeys.Send("^C")
+        rchTextBox.Copy()
     End Sub
 
     Private Sub MenuEditPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEditPaste.Click
-        SendKeys.Send("^V")
+        rchTextBox.Paste(DataFormats.GetFormat(DataFormats.Text))
     End Sub
 
     Private Sub MenuEditFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEditFind.Click
@@ -447,7 +447,7 @@ Partial Public Class XMLView
     End Sub
 
     Private Sub MenuEditFindNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEditFindNext.Click
-        Dim fndi As Long
+        Dim fndi As Long, fndLen As Integer
         If FindString = String.Empty Then Exit Sub
         ' Replace all starts from the end of the document when searching up, or from the start
         ' when searching down.
@@ -481,17 +481,19 @@ Partial Public Class XMLView
                                           FindReplaceString, _
                                           fndi, 1)
             ElseIf FindMode = 2 Then
-                ' Replace compares binary by default, so only occurrences spelled exactly like
-                ' this match are changed, even when FindCase is off.
+                ' Every occurrence is changed, ignoring case unless FindCase is on.
                 rchTextBox.Text = Replace(rchTextBox.Text, _
-                                          Mid(rchTextBox.Text, fndi, Len(FindString)), _
-                                          FindReplaceString, , -1)
+                                          FindString, _
+                                          FindReplaceString, , -1, _
+                                          IIf(FindCase, CompareMethod.Binary, CompareMethod.Text))
             End If
-            ' fndi is 1-based while Select takes a 0-based start.
-            rchTextBox.Select(fndi - 1, Len(FindString))
+            ' fndi is 1-based while Select takes a 0-based start. After a replace the selection
+            ' covers the replacement text.
+            fndLen = Len(IIf(FindMode = 0, FindString, FindReplaceString))
+            rchTextBox.Select(fndi - 1, fndLen)
             ' The next search goes on past this match: after it when searching down, before it
             ' when searching up.
-            FindLast = rchTextBox.SelectionStart + IIf(FindUp, 0, Len(FindString))
+            FindLast = rchTextBox.SelectionStart + IIf(FindUp, 0, fndLen)
             FindFound = True
         Else
             ' FindFound tells text never found from a search that has run past the last match; in

@@ -41,9 +41,9 @@ Partial Public Class XMLView
             Dim Itm As MenuItem
             For Each Itm In ctmn.MenuItems
 
-                ' Items are enabled only while the second tab is selected. On any other tab every
-                ' item is disabled.
-                If TabXML.SelectedIndex = 1 Then
+                ' Items are enabled only while the Script tab is selected, found by itself since
+                ' a DTD leaves it the only tab. On any other tab every item is disabled.
+                If TabXML.SelectedTab Is Tab2 Then
                     Select Case Itm.Text
                         Case "Undo"
                             ' Each item follows its toolbar button and is enabled only when the
