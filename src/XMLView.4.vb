@@ -488,6 +488,9 @@ Partial Public Class XMLView
                 startUndo = startRedo
                 strRedo = .Text
                 startRedo = .SelectionStart
+                ' Text set by code (replace, toolbar, undo) is an edit too, which a tab change
+                ' carries only when Modified is set; loading clears it afterwards.
+                .Modified = True
             End If
             ' Any edit after a validation error clears the red mark: the whole text takes the
             ' text colour again and is coloured anew.

@@ -88,6 +88,10 @@ Public Class XMLViewTests
                    Assert.Equal(2, Split(xv.rchTextBox.Text, "<City>Leeds</City>").Length - 1)
                    Assert.DoesNotContain("YORK", xv.rchTextBox.Text)
                    FindDialog().Close()
+                   ' The Tree tab gets the replaced text.
+                   xv.TabXML.SelectedTab = xv.Tab3
+                   Dim trvw As DBTreeView = CType(Ui.Field(xv, "XMLTrVw"), DBTreeView)
+                   Assert.Equal("Leeds", trvw.DBtrVw.Nodes(0).Nodes(2).Nodes(2).Text)
                    main.Close()
                End Sub)
     End Sub
@@ -127,10 +131,9 @@ Public Class XMLViewTests
         Ui.Run(Sub()
                    Dim main As frmMain = Nothing
                    Dim xv As XMLView = OpenPane(main)
-                   ' Typed over "Jones": typing marks the text modified.
+                   ' Typed over "Jones".
                    xv.rchTextBox.Select(xv.rchTextBox.Text.IndexOf("Jones"), 5)
                    xv.rchTextBox.SelectedText = "Brontë"
-                   xv.rchTextBox.Modified = True
                    xv.TabXML.SelectedTab = xv.Tab3
                    Dim trvw As DBTreeView = CType(Ui.Field(xv, "XMLTrVw"), DBTreeView)
                    Assert.Equal("Brontë", trvw.DBtrVw.Nodes(0).Nodes(2).Nodes(1).Text)
