@@ -11,6 +11,8 @@ Public Class RSRichTextBox
         Dim selLength As Integer = SelectionLength
         SelectAll()
         SelectionBackColor = clr
+        ' Mono draws no back colour, so the mark is also in the text colour.
+        SelectionColor = ForeColor
         [Select](selStart, selLength)
     End Sub
 End Class

@@ -498,9 +498,8 @@ Partial Public Class XMLView
                 errSelection = 0
                 Dim SelStart As Integer
                 SelStart = .SelectionStart
-                .SelectAll()
-                .SelectionColor = .ForeColor
-                .Select(SelStart, 0)
+                .TextBackColorSet(System.Drawing.SystemColors.Window)
+                .SelectionStart = SelStart
                 ColorizeXML()
                 .Focus()
             End If
