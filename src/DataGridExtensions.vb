@@ -423,10 +423,247 @@ Namespace XMLConverter
 
     End Class
 
-    ' PLACEHOLDER: to be written (issue 8)
-    Public Class DataGridComboBoxColumnStyle : Inherits DataGridTextBoxColumn
-        Public Sub New(ByVal dt As DataTable, ByVal displayIndex As Integer, ByVal valueIndex As Integer)
+    ''' <summary>
+    ''' Column style that edits a cell with a DataGridComboBox holding the rows of a lookup table.
+    ''' The list shows the display column, and the chosen row's value column is written into the
+    ''' cell.
+    ''' </summary>
+    Public Class DataGridComboBoxColumnStyle : Inherits DataGridColumnStyle
+
+#Region " Variables Declaration "
+
+        Private xMargin As Integer = 1
+        Private yMargin As Integer = 1
+        Private WithEvents Cbo As DataGridComboBox
+
+        Private OldVal As String = String.Empty
+        Private InEdit As Boolean = False
+
+        Private _DisplayIndex As Integer
+        Private _ValueIndex As Integer
+        Private ListTable As DataTable
+
+        Private SourceTable As CurrencyManager
+        Private SourceRow As Integer = 0
+
+#End Region
+
+        ''' <summary>
+        ''' A choice from the list is written into the cell at once, as the button column does with
+        ''' its clicks, and the row is ended so that the data source holds it.
+        ''' </summary>
+        Private Sub Cbo_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cbo.SelectionChangeCommitted
+            If Cbo.SelectedIndex < 0 Or SourceTable Is Nothing Then
+                Exit Sub
+            End If
+            SourceTable.Position = SourceRow
+            Me.SetColumnValueAtRow(SourceTable, SourceRow, ChosenValue())
+            Invalidate()
+            SourceTable.EndCurrentEdit()
         End Sub
+
+        ''' <summary>
+        ''' The value column of the chosen row. A value equal to NullText is stored as DBNull, so the
+        ''' table's empty choice leaves the cell null.
+        ''' </summary>
+        Private Function ChosenValue() As Object
+            Dim newValue As Object = ListTable.Rows(Cbo.SelectedIndex)(_ValueIndex)
+            If NullText.Equals(newValue.ToString) Then
+                newValue = Convert.DBNull
+            End If
+            Return newValue
+        End Function
+
+#Region " Overrides "
+
+        Protected Overrides Sub Abort(ByVal RowNum As Integer)
+            Me.HideComboBox()
+            Me.EndEdit()
+        End Sub
+
+        ''' <summary>
+        ''' With no row chosen in the list, the cell keeps the value it had.
+        ''' </summary>
+        Protected Overrides Function Commit(ByVal DataSource As CurrencyManager, ByVal RowNum As Integer) As Boolean
+            Me.HideComboBox()
+            If Not Me.InEdit Then
+                Return True
+            End If
+
+            Try
+                If Cbo.SelectedIndex >= 0 Then
+                    Me.SetColumnValueAtRow(DataSource, RowNum, ChosenValue())
+                End If
+            Catch x As Exception
+                Return False
+            End Try
+
+            Me.EndEdit()
+            Return True
+        End Function
+
+        Protected Overrides Sub ConcedeFocus()
+            Me.Cbo.Visible = False
+        End Sub
+
+        ''' <summary>
+        ''' The list is laid over the cell and opens on the row whose value the cell holds; a value
+        ''' that is not in the list leaves nothing chosen.
+        ''' </summary>
+        Protected Overrides Sub Edit(ByVal Source As System.Windows.Forms.CurrencyManager, ByVal Rownum As Integer, ByVal Bounds As System.Drawing.Rectangle, ByVal [ReadOnly] As Boolean, ByVal InstantText As String, ByVal CellIsVisible As Boolean)
+
+            SourceTable = Source
+            SourceRow = Rownum
+            Me.OldVal = Me.GetText(GetColumnValueAtRow(Source, Rownum))
+
+            Dim originalRect As Rectangle = Bounds
+            If CellIsVisible And Not [ReadOnly] Then
+                Bounds.Offset(xMargin, yMargin)
+                Bounds.Width -= xMargin * 2
+                Bounds.Height -= yMargin
+                Cbo.Bounds = Bounds
+                Cbo.Visible = True
+            Else
+                Cbo.Bounds = originalRect
+                Cbo.Visible = False
+            End If
+
+            Cbo.SelectedIndex = Cbo.FindStringExact(Me.OldVal)
+            Cbo.RightToLeft = Me.DataGridTableStyle.DataGrid.RightToLeft
+            Cbo.Focus()
+            If Cbo.Visible Then
+                Me.DataGridTableStyle.DataGrid.Invalidate(originalRect)
+            End If
+            Me.InEdit = True
+        End Sub
+
+        Protected Overrides Function GetMinimumHeight() As Integer
+            Return Cbo.PreferredHeight + Me.yMargin
+        End Function
+
+        Protected Overrides Function GetPreferredHeight(ByVal g As System.Drawing.Graphics, ByVal Value As Object) As Integer
+            Return Cbo.PreferredHeight + Me.yMargin
+        End Function
+
+        Protected Overrides Function GetPreferredSize(ByVal g As System.Drawing.Graphics, ByVal Value As Object) As System.Drawing.Size
+            Dim s1 As Size = Size.Ceiling(g.MeasureString(Me.GetText(Value), DataGridTableStyle.DataGrid.Font))
+            s1.Width += xMargin * 2 + SystemInformation.VerticalScrollBarWidth
+            s1.Height = Cbo.PreferredHeight + yMargin
+            Return s1
+        End Function
+
+        Protected Overrides Sub Paint(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Source As CurrencyManager, ByVal RowNum As Integer)
+            Me.Paint(g, Bounds, Source, RowNum, False)
+        End Sub
+
+        Protected Overrides Sub Paint(ByVal g As System.Drawing.Graphics, ByVal Bounds As System.Drawing.Rectangle, ByVal Source As System.Windows.Forms.CurrencyManager, ByVal RowNum As Integer, ByVal AlignToRight As Boolean)
+            Dim backBrush As Brush = New SolidBrush(Me.DataGridTableStyle.BackColor)
+            Dim foreBrush As Brush = New SolidBrush(Me.DataGridTableStyle.ForeColor)
+            Me.Paint(g, Bounds, Source, RowNum, backBrush, foreBrush, AlignToRight)
+        End Sub
+
+        Protected Overrides Sub Paint(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Source As CurrencyManager, ByVal RowNum As Integer, ByVal BackBrush As Brush, ByVal ForeBrush As Brush, ByVal AlignToRight As Boolean)
+            Dim format As StringFormat = New StringFormat()
+            If AlignToRight Then
+                format.FormatFlags = StringFormatFlags.DirectionRightToLeft
+            End If
+            format.FormatFlags = format.FormatFlags Or StringFormatFlags.NoWrap
+            g.FillRectangle(BackBrush, Bounds)
+            Dim textRect As New RectangleF(Bounds.X + xMargin, Bounds.Y + yMargin, Bounds.Width - xMargin * 2, Bounds.Height - yMargin)
+            g.DrawString(Me.GetText(GetColumnValueAtRow(Source, RowNum)), DataGridTableStyle.DataGrid.Font, ForeBrush, textRect, format)
+            format.Dispose()
+        End Sub
+
+        Protected Overrides Sub SetDataGridInColumn(ByVal Value As DataGrid)
+            MyBase.SetDataGridInColumn(Value)
+            If Not (Cbo.Parent Is Value) Then
+                If Not Cbo.Parent Is Nothing Then
+                    Cbo.Parent.Controls.Remove(Cbo)
+                End If
+            End If
+
+            ' The grid hosts the DataGridComboBox, as it hosts the button column's button.
+            If Not Value Is Nothing Then
+                Value.Controls.Add(Cbo)
+            End If
+        End Sub
+
+        Protected Overrides Sub UpdateUI(ByVal Source As System.Windows.Forms.CurrencyManager, ByVal RowNum As Integer, ByVal InstantText As String)
+            Cbo.SelectedIndex = Cbo.FindStringExact(Me.GetText(GetColumnValueAtRow(Source, RowNum)))
+        End Sub
+
+#End Region
+
+#Region " Methods "
+
+        ''' <summary>
+        ''' dt is the lookup table: displayIndex is its column shown in the list, valueIndex the
+        ''' column whose value goes into the cell. The list holds dt's rows as they are now.
+        ''' </summary>
+        Public Sub New(ByVal dt As DataTable, ByVal displayIndex As Integer, ByVal valueIndex As Integer)
+            MyBase.New()
+            Me.Cbo = New DataGridComboBox()
+
+            ListTable = dt
+            _DisplayIndex = displayIndex
+            _ValueIndex = valueIndex
+
+            With Cbo
+                .Visible = False
+                .DropDownStyle = ComboBoxStyle.DropDownList
+                .ForeColor = System.Drawing.SystemColors.ControlText
+                .BackColor = System.Drawing.SystemColors.Window
+                For Each dr As DataRow In dt.Rows
+                    .Items.Add(dr(displayIndex).ToString)
+                Next
+            End With
+
+            Dim z1 As Boolean
+            Dim z2 As Boolean
+            Try
+                z1 = bConsoleAppExprd
+                z2 = bConsoleApp
+            Catch eX As Exception
+                Me.Dispose()
+            End Try
+
+        End Sub
+
+        Private Sub EndEdit()
+            Me.InEdit = False
+            Invalidate()
+        End Sub
+
+        ''' <summary>
+        ''' The text shown for a cell: the display column of the list row whose value the cell holds,
+        ''' or the value itself when no row has it. DBNull maps to NullText and Nothing to "".
+        ''' </summary>
+        Private Function GetText(ByVal Value As Object) As String
+
+            If Value Is DBNull.Value Then
+                Return Me.NullText
+            ElseIf Value Is Nothing Then
+                Return String.Empty
+            End If
+            For Each dr As DataRow In ListTable.Rows
+                If dr(_ValueIndex).ToString = Value.ToString Then
+                    Return dr(_DisplayIndex).ToString
+                End If
+            Next
+            Return Value.ToString
+
+        End Function
+
+        Private Sub HideComboBox()
+            ' Focus goes back to the grid first, so it does not stay on a hidden control.
+            If Cbo.Focused Then
+                DataGridTableStyle.DataGrid.Focus()
+            End If
+            Cbo.Visible = False
+        End Sub
+
+#End Region
+
     End Class
 
 End Namespace
