@@ -407,14 +407,13 @@ Partial Public Class frmMain
                         Tag = Tag & "<xsl:value-of select=""$Str-1""/>"
                         Tag = Tag & "<xsl:value-of select=""substring-before($String, $MnemCode)""/>"
                         Tag = Tag & "<xsl:choose>"
-                        ' Each when tests whether the seven-character code contains c padded to
-                        ' four digits and emits character reference c + 12. For example, c = 20
-                        ' tests '0020' and emits &#32;. xsl:choose takes the first true when, so
-                        ' the ascending order decides which number wins when several match. A code
-                        ' that matches none is dropped from the output.
+                        ' Each when tests whether the seven-character code contains the hex of
+                        ' c + 12 padded to four digits and emits character reference c + 12. For
+                        ' example, c = 20 tests '0020' and emits &#32;, and c = 53 tests '0041' and
+                        ' emits &#65;. A code that matches none is dropped from the output.
                         For c = 1 To 243
                             Tag = Tag & "<xsl:when test=""contains($MnemCode, '" & _
-                                        CStr(c).PadLeft(4, "0") & "')"">"
+                                        Hex(c + 12).PadLeft(4, "0") & "')"">"
                             Tag = Tag & "&#" & Trim(CStr(c + 12)) & ";"
                             Tag = Tag & "</xsl:when>"
                         Next

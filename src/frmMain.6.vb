@@ -371,7 +371,7 @@ Partial Public Class frmMain
                                     ' Double quotes in the query text become single quotes. Each
                                     ' line break is followed by three tabs so continuation lines
                                     ' sit under the query element.
-                                    XTable = XTable & vbLf & vbTab & vbTab & "<query " & _
+                                    XTable = XTable & ">" & vbLf & vbTab & vbTab & "<query>" & _
                                              Replace(Replace(DbRow.Item("Query").ToString, Chr(34), "'"), vbLf, vbLf & vbTab & vbTab & vbTab)
                                     XTable = XTable & vbLf & vbTab & vbTab & "</query>" & vbLf & vbTab & "</column>" & vbLf
                                 Else
