@@ -172,8 +172,8 @@ Partial Public Class frmMain
                 Else
                     dsNew = ds.Copy()
                 End If
-                ' One mapping is applied to every column. A MappMeth outside 1 to 4 keeps the
-                ' mapping as copied.
+                ' One mapping is applied to every column, but for MappMeth 3. A MappMeth outside 1
+                ' to 4 keeps the mapping as copied.
                 For Each setColumn In dsNew.Tables.Item(GlobModl.tableName).Columns
                     Select Case GlobModl.MappMeth
                         Case 1
@@ -181,7 +181,9 @@ Partial Public Class frmMain
                         Case 2
                             setColumn.ColumnMapping = MappingType.Attribute
                         Case 3
-                            setColumn.ColumnMapping = MappingType.SimpleContent
+                            ' A table takes one content column, and only once its other columns
+                            ' are attributes: the last column is the row's content.
+                            setColumn.ColumnMapping = IIf(setColumn.Ordinal < setColumn.Table.Columns.Count - 1, MappingType.Attribute, MappingType.SimpleContent)
                         Case 4
                             setColumn.ColumnMapping = MappingType.Hidden
                     End Select
@@ -232,8 +234,11 @@ Partial Public Class frmMain
                     Else
                         pos = InStr(Header, ">")
                         If pos > 0 Then
-                            tagTableName = Mid(Header, 3, pos - 3)
-                            strRd = "<" & StartTag(2, (k + 1), "") & ">"
+                            ' A DiffGram's root is no table: the table tag takes the table's name
+                            ' and keeps the root's namespaces, which its rows' attributes use.
+                            i = InStr(Mid(Header, 3, pos - 3), " ")
+                            tagTableName = IIf(i > 0, XmlConvert.EncodeName(GlobModl.tableName), Mid(Header, 3, pos - 3))
+                            strRd = "<" & StartTag(2, (k + 1), "") & IIf(i > 0, Mid(Header, 2 + i, pos - 2 - i), "") & ">"
                             ' For WritMeth 5, the text from createTransX is taken from
                             ' XMLVw.rchTextBox, and the rows are wrapped in <dataset>, which is
                             ' closed again before the table end tag.

@@ -21,10 +21,10 @@ Public Module Ui
     Private seenAt As New Dictionary(Of Form, Date)
     Private dialogFailure As Exception
 
-    ''' <summary>The folder of XMLConverter.exe, where the program keeps its own files.</summary>
+    ''' <summary>The folder of XMLConverter.exe (its CodeBase: xunit runs a shadow copy), where the program keeps its own files.</summary>
     Public ReadOnly Property ExeDir() As String
         Get
-            Return Path.GetDirectoryName(GetType(XMLConverter.frmMain).Assembly.Location) & Path.DirectorySeparatorChar
+            Return Path.GetDirectoryName(New Uri(GetType(XMLConverter.frmMain).Assembly.CodeBase).LocalPath) & Path.DirectorySeparatorChar
         End Get
     End Property
 
