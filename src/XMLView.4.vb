@@ -547,8 +547,9 @@ Partial Public Class XMLView
 
     'Save XML text file
     Public Sub Save(ByVal file As String)
-        ' Written as plain text, so the colouring is not saved.
-        rchTextBox.SaveFile(file, RichTextBoxStreamType.PlainText)
+        ' Written as plain text, so the colouring is not saved. The text is written as it is, in
+        ' UTF-8 as it was read: Mono's SaveFile breaks each wrapped line and writes ASCII.
+        System.IO.File.WriteAllText(file, rchTextBox.Text)
     End Sub
 
 End Class

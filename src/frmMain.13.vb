@@ -410,8 +410,9 @@ Partial Public Class frmMain
                         ' Each when tests whether the seven-character code contains the hex of
                         ' c + 12 padded to four digits and emits character reference c + 12. For
                         ' example, c = 20 tests '0020' and emits &#32;, and c = 53 tests '0041' and
-                        ' emits &#65;. A code that matches none is dropped from the output.
-                        For c = 1 To 243
+                        ' emits &#65;. The table starts at &#32;: control characters below it cannot
+                        ' be written in an XML stylesheet. A code that matches none is dropped.
+                        For c = 20 To 243
                             Tag = Tag & "<xsl:when test=""contains($MnemCode, '" & _
                                         Hex(c + 12).PadLeft(4, "0") & "')"">"
                             Tag = Tag & "&#" & Trim(CStr(c + 12)) & ";"

@@ -131,8 +131,8 @@ Partial Public Class frmMain
 
 
                 Try
-                    ' TempSet is emptied once before the table loop, and is created if the Delete
-                    ' fails.
+                    ' TempSet is created here if the Delete fails. It is emptied again for each
+                    ' table.
                     strSql = "Delete from TempSet"
                     DbCmTableSet = New OleDbCommand(strSql, DbTableSet)
                     DbCmTableSet.ExecuteNonQuery()
@@ -193,6 +193,9 @@ Partial Public Class frmMain
 
 
                 If SetTransX Then
+                    ' TempSet holds the settings of one table at a time.
+                    DbCmTableSet = New OleDbCommand("Delete from TempSet", DbTableSet)
+                    DbCmTableSet.ExecuteNonQuery()
                     Try
                         Dim DbDataSet As New DataSet
                         Dim DbDtAdapter As New OleDbDataAdapter
