@@ -218,10 +218,10 @@ Partial Public Class frmMain
         WindTop = CInt(sKey)
 
         'WindLeft
-        sKey = GetSetting("XMLConverter", "Positions", "Windleft")
+        sKey = GetSetting("XMLConverter", "Positions", "WindLeft")
         If sKey = "" Then
             sKey = "80"
-            SaveSetting("XMLConverter", "Positions", "Windleft", sKey)
+            SaveSetting("XMLConverter", "Positions", "WindLeft", sKey)
         End If
 
         WindLeft = CInt(sKey)

@@ -350,16 +350,17 @@ Public Class OutputTests
                    tags.chbRidDBtags.Checked = False
                    Ui.OnDialog("XML Converter", Ui.Press("No"))
                    tags.btnOk.PerformClick()
+                   main.Left = 123
                    main.Close()
                    ' A new run starts from the program's defaults and reads the saved settings.
                    Defaults()
                    OddBClr = "E9E9E9"
                    main = Ui.OpenMain()
-                   after = String.Join(",", WritMeth, MappMeth, EmptyTags, UTF8, allowXSL, OddBClr, tag1Record, tagEndRecord, RidDBtags)
+                   after = String.Join(",", WritMeth, MappMeth, EmptyTags, UTF8, allowXSL, OddBClr, tag1Record, tagEndRecord, RidDBtags, main.Left)
                    OddBClr = "E9E9E9"
                    CloseMain(main)
                End Sub)
-        Assert.Equal("2,2,True,False,True,yellow,row,row,False", after)
+        Assert.Equal("2,2,True,False,True,yellow,row,row,False,123", after)
         Assert.Empty(Ui.Dialogs)
     End Sub
 
