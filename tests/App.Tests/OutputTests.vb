@@ -170,14 +170,15 @@ Public Class OutputTests
     End Sub
 
     ''' <summary>
-    ''' With a stylesheet asked for (Options, XSL Setup), Save Target writes the XML and its .xsl
-    ''' beside it, and the stylesheet renders the saved rows; an expired trial gets frmRegister.
+    ''' With a stylesheet asked for (Options, XSL Setup and its sample page), Save Target writes the
+    ''' XML and its .xsl beside it, and the stylesheet renders the saved rows; an expired trial gets
+    ''' frmRegister.
     ''' </summary>
     <Fact>
     Public Sub SaveTargetWritesTheXmlAndItsStylesheet()
         Dim file As String = MakeSource()
         Dim saved As String = Path.Combine(Path.GetDirectoryName(file), "out.xml"), xml As String = Nothing
-        Dim registerShown As Boolean
+        Dim registerShown As Boolean, sample As String = Nothing
         Ui.Dialogs.Clear()
         Ui.Run(Sub()
                    Dim main As frmMain = OpenSource(file, "Items", "Shops")
@@ -188,6 +189,8 @@ Public Class OutputTests
                    Dim xsl As frmXSLSetup = Opened(Of frmXSLSetup)()
                    xsl.txtbxOddBClr.Text = "yellow"
                    xsl.chbx.Checked = True
+                   xsl.btnView.PerformClick()
+                   sample = IO.File.ReadAllText(AppPath & "XSLView.htm")
                    xsl.btnOk.PerformClick()
                    opt.btnOk.PerformClick()
                    main.MenuItem11.PerformClick()
@@ -216,6 +219,8 @@ Public Class OutputTests
         Dim cells As String = String.Join("|", System.Text.RegularExpressions.Regex.Matches(page.ToString, ">\s*([^<>]*?)\s*<").Cast(Of System.Text.RegularExpressions.Match)().Select(Function(m) m.Groups(1).Value).Where(Function(v) v <> ""))
         Assert.Equal("Id|Name|Price|Note|1|Pen|1.5|sizeA4|2|Pad &amp; Co|a/b|Code|City|S1|Tromsø", cells)
         Assert.Contains("background-color: yellow", page.ToString)
+        ' XSL Setup's sample view shows the colours as they are typed.
+        Assert.Contains("background-color: yellow; color: darkblue"">", sample)
         Assert.True(registerShown)
         Assert.Empty(Ui.Dialogs)
     End Sub
