@@ -531,6 +531,12 @@ Partial Public Class frmMain
                     End Try
                     temp1.WriteXml(AppPath & "Temp.xml", XmlWriteMode.WriteSchema)
                     ciFile.Close()
+                    ' The DataSet keeps no processing instruction: the stylesheet's goes back in
+                    ' after the declaration.
+                    If allowXSL = True Then
+                        strRd = File.ReadAllText(AppPath & "Temp.xml")
+                        File.WriteAllText(AppPath & "Temp.xml", Replace(strRd, "?>", "?>" & Chr(10) & "<?xml-stylesheet type=""text/xsl"" href=""" & XSLName & """?>", 1, 1))
+                    End If
                     temp1.Clear()
                 Catch ex4 As Exception
                     prgrBar.Visible = False
