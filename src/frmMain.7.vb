@@ -153,6 +153,8 @@ Partial Public Class frmMain
                             ' replacements after the header is built look for them as &#x1C; and
                             ' &#x1D;. A double quote becomes Chr(28) plus an apostrophe so it can
                             ' be told apart from a real apostrophe, which gets Chr(29).
+                            ' Only EmptyTags writes a null: else it stays null and is left out.
+                            If rowSource.IsNull(setColumn) And Not GlobModl.EmptyTags Then Continue For
                             strYes = IIf(rowSource.IsNull(setColumn), "Null" & Chr(28), rowSource(setColumn).ToString)
                             If GlobModl.EncodeLow Then
                                 strYes = Replace(strYes, Chr(10), Chr(29) & Chr(10))

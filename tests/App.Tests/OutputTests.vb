@@ -309,9 +309,11 @@ Public Class OutputTests
                    SetTags(main, True, "cbxField1", "col name=", "cbxField3", "type=", "cbxField4", "ColumnDataType")
                    main.MenuItem11.PerformClick()
                    xml.Add(Target(main))
-                   SetOption(main, "chbEmptyTags", True)
                    SetOption(main, "chbEncodeLow", True)
                    SetOption(main, "rbUTF2", True)
+                   main.MenuItem11.PerformClick()
+                   xml.Add(Target(main))
+                   SetOption(main, "chbEmptyTags", True)
                    main.MenuItem11.PerformClick()
                    xml.Add(Target(main))
                    CloseMain(main)
@@ -324,9 +326,11 @@ Public Class OutputTests
         Assert.DoesNotContain("xml-stylesheet", xml(1))
         Assert.Contains("  <row>" & vbLf & "    <col name=""Id"" type=""Int32"">2</col>" & vbLf & _
             "    <col name=""Name"" type=""String"">Pad &amp; Co</col>" & vbLf & "    <col name=""Note"" type=""String"">a/b</col>" & vbLf & "  </row>", xml(1))
-        ' EmptyTags writes the null Price, EncodeLow the slash, and UTF8 off the ø as a code.
-        Assert.Contains("    <col name=""Price"" type=""Double""></col>" & vbLf & "    <col name=""Note"" type=""String"">a&#47;b</col>", xml(2))
+        ' EncodeLow writes the slash as a code, and UTF8 off the ø; the null Price stays out
+        ' until EmptyTags writes it.
+        Assert.Contains("    <col name=""Name"" type=""String"">Pad &amp; Co</col>" & vbLf & "    <col name=""Note"" type=""String"">a&#47;b</col>", xml(2))
         Assert.Contains("<col name=""City"" type=""String"">Troms&#248;</col>", xml(2))
+        Assert.Contains("    <col name=""Price"" type=""Double""></col>" & vbLf & "    <col name=""Note"" type=""String"">a&#47;b</col>", xml(3))
         For Each doc As String In xml
             Call New System.Xml.XmlDocument().LoadXml(doc)
         Next
