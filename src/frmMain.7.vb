@@ -81,10 +81,10 @@ Partial Public Class frmMain
             cntRecL = cntRecL / 90
             ' A stylesheet is only allowed while the field tags keep their defaults.
             GlobModl.allowXSL = IIf(GlobModl.tag1Field <> "" Or GlobModl.tag2Field <> "SourceColName", False, GlobModl.allowXSL)
-            ' The stylesheet is written before the tables' passes: createXSL connects to every
-            ' checked table in turn and leaves ds, tableName and tagTableName on the last one.
+            ' The stylesheet is written after the tables' passes (and their scenarios): createXSL
+            ' connects to every checked table in turn and leaves ds, tableName and tagTableName on
+            ' the last one.
             XSLName = DatabaseXMLName & ".xsl"
-            If allowXSL = True Then Call createXSL(AppPath & XSLName)
             For k = 0 To nno - 1
                 If GlobModl.tag1Record = "" And GlobModl.tag2Record = "SourceTableName" And GlobModl.tag1Field = "" And GlobModl.tag2Field = "SourceColName" And GlobModl.Scenario = False Then
                     cntRec = cntRec + 1
@@ -497,6 +497,7 @@ Partial Public Class frmMain
                 End If
                 strXML = strXML & Header & Chr(10)
             Next k
+            If allowXSL = True Then Call createXSL(AppPath & XSLName)
             ' XmlConvert.EncodeName turns a space into _x0020_ and ? into _x003F_. Here they
             ' become _ and nothing.
             strXML = Replace(Replace(strXML, "_x0020_", "_"), "_x003F_", "")
