@@ -81,6 +81,10 @@ Partial Public Class frmMain
             cntRecL = cntRecL / 90
             ' A stylesheet is only allowed while the field tags keep their defaults.
             GlobModl.allowXSL = IIf(GlobModl.tag1Field <> "" Or GlobModl.tag2Field <> "SourceColName", False, GlobModl.allowXSL)
+            ' The stylesheet is written after the tables' passes (and their scenarios): createXSL
+            ' connects to every checked table in turn and leaves ds, tableName and tagTableName on
+            ' the last one.
+            XSLName = DatabaseXMLName & ".xsl"
             For k = 0 To nno - 1
                 If GlobModl.tag1Record = "" And GlobModl.tag2Record = "SourceTableName" And GlobModl.tag1Field = "" And GlobModl.tag2Field = "SourceColName" And GlobModl.Scenario = False Then
                     cntRec = cntRec + 1
@@ -149,6 +153,8 @@ Partial Public Class frmMain
                             ' replacements after the header is built look for them as &#x1C; and
                             ' &#x1D;. A double quote becomes Chr(28) plus an apostrophe so it can
                             ' be told apart from a real apostrophe, which gets Chr(29).
+                            ' Only EmptyTags writes a null: else it stays null and is left out.
+                            If rowSource.IsNull(setColumn) And Not GlobModl.EmptyTags Then Continue For
                             strYes = IIf(rowSource.IsNull(setColumn), "Null" & Chr(28), rowSource(setColumn).ToString)
                             If GlobModl.EncodeLow Then
                                 strYes = Replace(strYes, Chr(10), Chr(29) & Chr(10))
@@ -168,8 +174,8 @@ Partial Public Class frmMain
                 Else
                     dsNew = ds.Copy()
                 End If
-                ' One mapping is applied to every column. A MappMeth outside 1 to 4 keeps the
-                ' mapping as copied.
+                ' One mapping is applied to every column, but for MappMeth 3. A MappMeth outside 1
+                ' to 4 keeps the mapping as copied.
                 For Each setColumn In dsNew.Tables.Item(GlobModl.tableName).Columns
                     Select Case GlobModl.MappMeth
                         Case 1
@@ -177,24 +183,34 @@ Partial Public Class frmMain
                         Case 2
                             setColumn.ColumnMapping = MappingType.Attribute
                         Case 3
-                            setColumn.ColumnMapping = MappingType.SimpleContent
+                            ' A table takes one content column, and only once its other columns
+                            ' are attributes: the last column is the row's content.
+                            setColumn.ColumnMapping = IIf(setColumn.Ordinal < setColumn.Table.Columns.Count - 1, MappingType.Attribute, MappingType.SimpleContent)
                         Case 4
                             setColumn.ColumnMapping = MappingType.Hidden
                     End Select
                 Next setColumn
                 Refresh()
+                ' Written as WriteXml(dataPath) writes it, but with CR LF line ends on every
+                ' platform, as the searches below expect.
+                Dim sw As New StreamWriter(dataPath)
+                sw.NewLine = vbCrLf
+                sw.Write("<?xml version=""1.0"" standalone=""yes""?>" & vbCrLf)
+                Dim xw As New XmlTextWriter(sw)
+                xw.Formatting = Formatting.Indented
                 Select Case WritMeth
                     Case 1
-                        dsNew.WriteXml(dataPath, XmlWriteMode.IgnoreSchema)
+                        dsNew.WriteXml(xw, XmlWriteMode.IgnoreSchema)
                     Case 2
-                        dsNew.WriteXml(dataPath, XmlWriteMode.IgnoreSchema)
+                        dsNew.WriteXml(xw, XmlWriteMode.IgnoreSchema)
                     Case 3
-                        dsNew.WriteXml(dataPath, XmlWriteMode.DiffGram)
+                        dsNew.WriteXml(xw, XmlWriteMode.DiffGram)
                     Case 4
-                        dsNew.WriteXml(dataPath, XmlWriteMode.IgnoreSchema)
+                        dsNew.WriteXml(xw, XmlWriteMode.IgnoreSchema)
                     Case 5
-                        dsNew.WriteXml(dataPath, XmlWriteMode.IgnoreSchema)
+                        dsNew.WriteXml(xw, XmlWriteMode.IgnoreSchema)
                 End Select
+                xw.Close()
                 ' The buffer is sized to the file length so that FileGet in Binary mode reads the
                 ' whole file.
                 Header = New String(" ", FileLen(dataPath))
@@ -220,8 +236,11 @@ Partial Public Class frmMain
                     Else
                         pos = InStr(Header, ">")
                         If pos > 0 Then
-                            tagTableName = Mid(Header, 3, pos - 3)
-                            strRd = "<" & StartTag(2, (k + 1), "") & ">"
+                            ' A DiffGram's root is no table: the table tag takes the table's name
+                            ' and keeps the root's namespaces, which its rows' attributes use.
+                            i = InStr(Mid(Header, 3, pos - 3), " ")
+                            tagTableName = IIf(i > 0, XmlConvert.EncodeName(GlobModl.tableName), Mid(Header, 3, pos - 3))
+                            strRd = "<" & StartTag(2, (k + 1), "") & IIf(i > 0, Mid(Header, 2 + i, pos - 2 - i), "") & ">"
                             ' For WritMeth 5, the text from createTransX is taken from
                             ' XMLVw.rchTextBox, and the rows are wrapped in <dataset>, which is
                             ' closed again before the table end tag.
@@ -251,8 +270,6 @@ Partial Public Class frmMain
                     Header = IIf(bConsoleApp = True And Not WritMeth = 2, "<!-- This XML file is generated by DrareRen XML Converter evaluation version -->" & Chr(10), "") & Header & Chr(10)
                 End If
                 If k = 0 And allowXSL = True Then
-                    XSLName = DatabaseXMLName & ".xsl"
-                    Call createXSL(AppPath & XSLName)
                     Header = "<?xml-stylesheet type=""text/xsl"" href=""" & XSLName & """?>" & Chr(10) & Header & Chr(10)
                 End If
                 If k = 0 Then
@@ -480,6 +497,7 @@ Partial Public Class frmMain
                 End If
                 strXML = strXML & Header & Chr(10)
             Next k
+            If allowXSL = True Then Call createXSL(AppPath & XSLName)
             ' XmlConvert.EncodeName turns a space into _x0020_ and ? into _x003F_. Here they
             ' become _ and nothing.
             strXML = Replace(Replace(strXML, "_x0020_", "_"), "_x003F_", "")
@@ -516,6 +534,12 @@ Partial Public Class frmMain
                     End Try
                     temp1.WriteXml(AppPath & "Temp.xml", XmlWriteMode.WriteSchema)
                     ciFile.Close()
+                    ' The DataSet keeps no processing instruction: the stylesheet's goes back in
+                    ' after the declaration.
+                    If allowXSL = True Then
+                        strRd = File.ReadAllText(AppPath & "Temp.xml")
+                        File.WriteAllText(AppPath & "Temp.xml", Replace(strRd, "?>", "?>" & Chr(10) & "<?xml-stylesheet type=""text/xsl"" href=""" & XSLName & """?>", 1, 1))
+                    End If
                     temp1.Clear()
                 Catch ex4 As Exception
                     prgrBar.Visible = False
