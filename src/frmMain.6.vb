@@ -131,8 +131,8 @@ Partial Public Class frmMain
 
 
                 Try
-                    ' TempSet is emptied once before the table loop, and is created if the Delete
-                    ' fails.
+                    ' TempSet is created here if the Delete fails. It is emptied again for each
+                    ' table.
                     strSql = "Delete from TempSet"
                     DbCmTableSet = New OleDbCommand(strSql, DbTableSet)
                     DbCmTableSet.ExecuteNonQuery()
@@ -193,6 +193,9 @@ Partial Public Class frmMain
 
 
                 If SetTransX Then
+                    ' TempSet holds the settings of one table at a time.
+                    DbCmTableSet = New OleDbCommand("Delete from TempSet", DbTableSet)
+                    DbCmTableSet.ExecuteNonQuery()
                     Try
                         Dim DbDataSet As New DataSet
                         Dim DbDtAdapter As New OleDbDataAdapter
@@ -371,7 +374,7 @@ Partial Public Class frmMain
                                     ' Double quotes in the query text become single quotes. Each
                                     ' line break is followed by three tabs so continuation lines
                                     ' sit under the query element.
-                                    XTable = XTable & vbLf & vbTab & vbTab & "<query " & _
+                                    XTable = XTable & ">" & vbLf & vbTab & vbTab & "<query>" & _
                                              Replace(Replace(DbRow.Item("Query").ToString, Chr(34), "'"), vbLf, vbLf & vbTab & vbTab & vbTab)
                                     XTable = XTable & vbLf & vbTab & vbTab & "</query>" & vbLf & vbTab & "</column>" & vbLf
                                 Else
