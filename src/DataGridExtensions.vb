@@ -618,15 +618,6 @@ Namespace XMLConverter
                 Next
             End With
 
-            Dim z1 As Boolean
-            Dim z2 As Boolean
-            Try
-                z1 = bConsoleAppExprd
-                z2 = bConsoleApp
-            Catch eX As Exception
-                Me.Dispose()
-            End Try
-
         End Sub
 
         Private Sub EndEdit()

@@ -155,13 +155,12 @@ Public Class frmXSLSetup
 
             FileClose(FilNo)
 
-            ' A page that cannot be handed to the desktop ends here too, with the page written.
-            Process.Start("file:///" & FilOut)
-
         Catch ex As Exception
             FileClose(FilNo)
             Exit Sub
         End Try
+
+        Process.Start("file:///" & FilOut)
 
     End Sub
 
