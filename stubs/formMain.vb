@@ -1,8 +1,10 @@
 ' Stand-in for the licence component that Sub Main asks before the main window opens (a licence
 ' server that cannot be had here). It always refuses registration, so the program always runs
 ' unregistered (formSize True). It keeps a 30-day trial counted from the first run it records in
-' its own settings: an evaluation until then (formSizeExprd False), expired after (True). Sub
-' Main's values are kept as they are given; nothing here reads a key or lets a run pass the trial.
+' its own settings: an evaluation until then (formSizeExprd False), expired after (True). Only a
+' missing record (a first run) records today; a record that is not a date, or lies after today,
+' counts as expired and is not recorded again. Sub Main's values are kept as they are given;
+' nothing here reads a key or lets a run pass the trial.
 Namespace XMLConverter
     Public Class formMain
         Private Const TrialDays As Integer = 30
@@ -48,9 +50,11 @@ Namespace XMLConverter
             Dim section As String = If(appName, "Application")
             Dim firstRun As String = GetSetting(SettingsApp, section, "FirstRun", "")
             Dim started As Date
-            If Not Date.TryParseExact(firstRun, "yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, started) Then
+            If firstRun = "" Then
                 started = Date.Today
                 SaveSetting(SettingsApp, section, "FirstRun", started.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture))
+            ElseIf Not Date.TryParseExact(firstRun, "yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, started) OrElse started > Date.Today Then
+                started = Date.MinValue
             End If
             unregistered = True
             expired = Date.Today.Subtract(started).TotalDays > TrialDays

@@ -19,6 +19,28 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub AFirstRunRecordThatIsNoDateOrLiesAheadGivesTheExpiredStart()
+        Dim recorded As String = GetSetting("formMain", "XML Converter", "FirstRun", "")
+        Try
+            For Each firstRun As String In New String() {"not a date", "2099-01-01"}
+                SaveSetting("formMain", "XML Converter", "FirstRun", firstRun)
+                Dim title As String = Nothing
+                Ui.OnDialog("frmFront", Ui.Press("OK"))
+                Ui.OnDialog("frmMain", Sub(f)
+                                           title = f.Text
+                                           f.Close()
+                                       End Sub)
+                Ui.Run(Sub() XMLConverter.frmMain.Main(New String() {}))
+                Assert.Equal("XML Converter - Demo version", title)
+                Assert.Equal(firstRun, GetSetting("formMain", "XML Converter", "FirstRun", ""))
+            Next
+        Finally
+            If recorded = "" Then DeleteSetting("formMain", "XML Converter", "FirstRun") Else SaveSetting("formMain", "XML Converter", "FirstRun", recorded)
+            XMLConverter.GlobModl.bConsoleAppExprd = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PaneButtonsHideAndRestoreAndTheSplitterResizes()
         Ui.Run(Sub()
                    Dim main = Ui.OpenMain()
