@@ -46,6 +46,9 @@ Partial Public Class frmMain
             ds = New DataSet(tableName)
             da.Fill(ds)
         Catch ex As System.Exception
+            ' The callers read and bind ds.Tables(tableName): a failed load leaves it empty.
+            ds = New DataSet(tableName)
+            ds.Tables.Add(tableName)
             If fType = 7 Then
                 ' The provider error codes are matched as substrings of the message text. Other
                 ' errors for this type show no message.

@@ -291,6 +291,7 @@ Partial Public Class frmMain
         Me.DataGrid1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.DataGrid1.HeaderForeColor = System.Drawing.SystemColors.ControlText
         Me.DataGrid1.Name = "DataGrid1"
+        Me.DataGrid1.Visible = False
         Me.TabPage2.Controls.Add(Me.pnlScript)
         Me.TabPage2.Name = "TabPage2"
         Me.TabPage2.Text = "Script"
@@ -323,6 +324,7 @@ Partial Public Class frmMain
         Me.pnlRight.Location = New System.Drawing.Point(313, 48)
         Me.pnlRight.Name = "pnlRight"
         Me.pnlRight.Size = New System.Drawing.Size(303, 268)
+        Me.XMLVw.Visible = False
         Me.btnSourceTarget.Location = New System.Drawing.Point(0, 296)
         Me.btnSourceTarget.Name = "btnSourceTarget"
         Me.btnSourceTarget.Size = New System.Drawing.Size(60, 20)

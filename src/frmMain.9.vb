@@ -88,6 +88,9 @@ Partial Public Class frmMain
                     End If
                     prgrBarValue(70)
 
+                    ' Editing is allowed only for tables when fType is above 4. Views and synonyms
+                    ' stay read-only.
+                    .ReadOnly = Not (fType > 4 And Mid(e.Node.Tag, 1, 5) = "Table")
                     ' ds must already hold a table named tableName, loaded by the connect call
                     ' above.
                     .SetDataBinding(ds, tableName)
@@ -96,9 +99,6 @@ Partial Public Class frmMain
                     .CaptionForeColor = Color.LemonChiffon
                     .ParentRowsBackColor = Color.Lavender
                     .ParentRowsForeColor = Color.SlateBlue
-                    ' Editing is allowed only for tables when fType is above 4. Views and synonyms
-                    ' stay read-only.
-                    .ReadOnly = Not (fType > 4 And Mid(e.Node.Tag, 1, 5) = "Table")
                     prgrBarValue(90)
 
                     .Name = "DataGrid1"

@@ -193,5 +193,21 @@ Public Class DatabaseTests
                End Sub)
         Assert.Empty(Ui.Dialogs)
     End Sub
+
+    <Fact>
+    Public Sub DownOnTheLastRowOfATableShownAfterAViewGoesToTheNewRow()
+        Ui.Run(Sub()
+                   Dim main = Ui.OpenMain()
+                   OpenDb(main, True)
+                   main.tvwData.SelectedNode = main.tvwData.Nodes(0).Nodes(3).Nodes(0)
+                   main.tvwData.SelectedNode = main.tvwData.Nodes(0).Nodes(1).Nodes(0)
+                   main.DataGrid1.CurrentCell = New DataGridCell(0, 1)
+                   Ui.Invoke(main.DataGrid1, "ProcessDialogKey", Keys.Down)
+                   Application.DoEvents()
+                   Assert.Equal(1, main.DataGrid1.CurrentRowIndex)
+                   main.Close()
+               End Sub)
+        Assert.Empty(Ui.Dialogs)
+    End Sub
 End Class
 End Namespace

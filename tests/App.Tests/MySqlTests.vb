@@ -94,6 +94,27 @@ Public Class MySqlTests
     End Sub
 
     <Fact>
+    Public Sub AViewWithAFaultyQueryShowsTheErrorAndTheNextViewItsRows()
+        MakeData()
+        Exec("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Ui.ExeDir & "TableSet.mdb", "INSERT INTO MySqlSet VALUES (?, ?, 'BadItems', 'SELECT name FROM mt_items WHERE')", Db & "." & User, Host)
+        Ui.Dialogs.Clear()
+        Ui.Run(Sub()
+                   Dim main = Ui.OpenMain()
+                   OpenMySql(main)
+                   Dim views As TreeNode = main.tvwData.Nodes(0).Nodes(2)
+                   Dim view As Func(Of String, TreeNode) = Function(name) views.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = name)
+                   main.tvwData.SelectedNode = view("CheapItems")
+                   main.tvwData.SelectedNode = view("BadItems")
+                   Ui.WaitFor(Function() False, 1)
+                   main.tvwData.SelectedNode = view("CheapItems")
+                   Ui.WaitFor(Function() False, 1)
+                   Assert.Equal("clip", main.DataGrid1(0, 0))
+                   main.Close()
+               End Sub)
+        Assert.Equal({"Database Error: You have a syntax error in SELECT statement for your MySQL database query"}, Ui.Dialogs)
+    End Sub
+
+    <Fact>
     Public Sub CreateTableFromTheTreeMenuMakesTheTableOnTheServer()
         MakeData()
         Server("DROP TABLE IF EXISTS mt_new")

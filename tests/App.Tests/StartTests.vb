@@ -41,6 +41,21 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub OnAFreshStartAClickOnTheDataPaneDoesNothingAndViewAsksForOutput()
+        Ui.Dialogs.Clear()
+        Ui.Run(Sub()
+                   Dim main = Ui.OpenMain()
+                   ' A click goes to the visible control under the mouse.
+                   Dim page As Control = main.DataGrid1.Parent
+                   Dim hit As Control = page.GetChildAtPoint(New Point(page.Width \ 2, page.Height \ 2), GetChildAtPointSkip.Invisible)
+                   If hit IsNot Nothing Then Ui.Invoke(hit, "OnClick", EventArgs.Empty)
+                   main.tlBtnIE.PerformClick()
+                   main.Close()
+               End Sub)
+        Assert.Equal({"XML Converter: Please create some output before!"}, Ui.Dialogs)
+    End Sub
+
+    <Fact>
     Public Sub PaneButtonsHideAndRestoreAndTheSplitterResizes()
         Ui.Run(Sub()
                    Dim main = Ui.OpenMain()
