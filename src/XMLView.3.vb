@@ -338,9 +338,9 @@ Partial Public Class XMLView
         Dim output As StringWriter = New StringWriter()
         schema.Write(output)
 
-        ' Show the compiled XSD schema.
+        ' Show the compiled XSD schema, less the utf-16 label a string gives it (see frmMain.8.vb).
         If showTxt = True Then
-            Me.rchTextBox.Text = output.ToString
+            Me.rchTextBox.Text = Replace(output.ToString, "<?xml version=""1.0"" encoding=""utf-16""?>", "<?xml version=""1.0""?>")
             Me.rchTextBox.Modified = False
         End If
     End Sub

@@ -121,9 +121,7 @@ Partial Public Class XMLView
         With Me.lstbxHints
             .Items.Add("<!-- comments -->")
             ' VB string literals have no escape sequences, so "\n" here stays as a literal
-            ' backslash and n, not a line break. Any code that inserts these hints must turn "\n"
-            ' into real newlines itself, or the snippet goes in on one line with the two
-            ' characters showing.
+            ' backslash and n in the list. InsertHint2Text turns it into a line feed in the text.
             .Items.Add("<![CDATA[\nany characters (including markup)\n]]>")
             .Items.Add("<![IGNORE[\nmarkup declarations\n]]>")
             .Items.Add("<![INCLUDE[\nmarkup declarations\n]]>")

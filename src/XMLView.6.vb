@@ -87,7 +87,7 @@ Partial Public Class XMLView
             ' Mid(.Text, 1, ils) is exactly the text before the caret, since SelectionStart is a
             ' 0-based count.
             .Text = Mid(.Text, 1, ils) & _
-                    lstbxHints.SelectedItem.ToString & _
+                    Replace(lstbxHints.SelectedItem.ToString, "\n", vbLf) & _
                     Mid(.Text, ils + 1)
             .Refresh()
             ' The caret is left before the inserted item.

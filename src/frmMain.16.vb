@@ -472,7 +472,7 @@ Partial Public Class frmMain
                         'Split long lines into pieces, breaking at a space where possible
                         colPos = 1
                         WhiteSpc = WordWdth
-                        Do While colPos - WhiteSpc <= WordCount
+                        Do While colPos <= WordCount
                             'Find next nearest space
 
                             WhiteSpc = WordWdth

@@ -250,7 +250,7 @@ Partial Public Class frmMain
                     n = 1
                     n2 = GlobModl.WordWdth
 
-                    Do While (n - n2) <= n3
+                    Do While n <= n3
                         n2 = GlobModl.WordWdth
 
                         If Not (Strings.Right(Mid(m_rowstr, n, n2), 1) = " " Or Mid(m_rowstr, n + n2, 1) = " ") Then

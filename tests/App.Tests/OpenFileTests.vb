@@ -106,6 +106,8 @@ Public Class OpenFileTests
                                           ' Doc2Mdb finds no end marker right after this file's text (see the
                                           ' note of issue 4), so binary rows follow the table's cells.
                                           Assert.StartsWith("Name,City,Age,Null,Anna,Oslo,31,Null,Piotr,Rome,45,Null,", Column(Grid(main, root.Nodes(1)), "people"))
+                                          ' Its lines longer than the width are split with no empty piece after them.
+                                          Assert.DoesNotContain(Grid(main, root.Nodes(1)).Rows.Cast(Of DataRow)(), Function(r) "".Equals(r("people")))
                                       End Sub)
         Assert.Empty(Ui.Dialogs)
     End Sub
@@ -130,6 +132,17 @@ Public Class OpenFileTests
                            Assert.Equal("PROPERTIES,order_fielD_", Names(table.Nodes))
                            Assert.Equal("First line;a,Second line", Column(Grid(main, table), "order_fielD_"))
                            Assert.True(GlobModl.bOleDbException)
+                       End Sub)
+        Assert.Empty(Ui.Dialogs)
+    End Sub
+
+    <Fact>
+    Public Sub NotDelimitedLongLineIsSplitAtASpaceIntoPiecesNoWiderThanTheWidth()
+        ' Width 80: the first piece ends after the space, the rest is the second.
+        Dim file As String = TextFile("long.txt", StrDup(60, "a") & " " & StrDup(69, "b") & vbLf)
+        OpenFile(file, Sub(main)
+                           Dim table As TreeNode = main.tvwData.Nodes(0).Nodes(1)
+                           Assert.Equal(StrDup(60, "a") & " ," & StrDup(69, "b"), Column(Grid(main, table), table.Nodes(1).Text))
                        End Sub)
         Assert.Empty(Ui.Dialogs)
     End Sub

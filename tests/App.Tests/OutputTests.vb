@@ -136,6 +136,8 @@ Public Class OutputTests
                    xsd = Target(main)
                    CloseMain(main)
                End Sub)
+        ' No utf-16 label: Save Target writes the text in UTF-8.
+        Assert.StartsWith("<?xml version=""1.0""?>" & vbLf & "<xs:schema ", xsd)
         Assert.Contains("<xs:element msdata:IsDataSet=""true"" msdata:UseCurrentLocale=""true"" name=""Items"">", xsd)
         Assert.Contains("<xs:sequence>" & vbLf & _
             "              <xs:element minOccurs=""0"" name=""Id"" type=""xs:int"" />" & vbLf & _

@@ -127,6 +127,20 @@ Public Class XMLViewTests
     End Sub
 
     <Fact>
+    Public Sub ListMembersInsertsAHintWithItsLineBreaks()
+        Ui.Run(Sub()
+                   Dim main As frmMain = Nothing
+                   Dim xv As XMLView = OpenPane(main)
+                   xv.rchTextBox.Select(0, 0)
+                   Ui.Invoke(xv.btnListMbrs, "OnClick", EventArgs.Empty)
+                   xv.lstbxHints.SelectedIndex = 1
+                   Ui.Invoke(xv.lstbxHints, "OnDoubleClick", EventArgs.Empty)
+                   Assert.StartsWith("<![CDATA[" & vbLf & "any characters (including markup)" & vbLf & "]]><?xml ", xv.rchTextBox.Text)
+                   main.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AnEditInTheScriptTabReachesTheTreeTab()
         Ui.Run(Sub()
                    Dim main As frmMain = Nothing
