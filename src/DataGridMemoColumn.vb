@@ -82,6 +82,7 @@ Public Class DataGridMemoColumn
             o = System.DBNull.Value
         End If
         Me.SetColumnValueAtRow(Source, Rownum, o)
+        Me.Invalidate()
     End Sub
 
 
