@@ -4,8 +4,8 @@
 '     the program's Jet SQL runs as written, its "..." string literals given to SQLite as '...'.
 '   Microsoft.Jet.OLEDB.4.0 with Extended Properties "Excel ..." (or on a .xls): each worksheet is
 '     a read-only table Name$ read with ExcelDataReader, typed the way Jet guesses (HDR, IMEX).
-'   MSDAORA and SQLOLEDB: SQLite on the file named by Data Source, the SQL passed through
-'     OleDbServerEmulation (OleDbServers.vb).
+'   MSDAORA and SQLOLEDB: SQLite on the file beside the executable (GlobModl.AppPath) that Data
+'     Source names as a service name, the SQL passed through OleDbServerEmulation (OleDbServers.vb).
 '   MySqlProv: a MySQL/MariaDB server through MySqlConnector; Location is the host, Data Source
 '     the database.
 ' A statement's rows are all read when it runs, so no engine keeps a statement open.
@@ -130,9 +130,9 @@ Namespace System.Data.OleDb
                 End If
                 Return New SqliteEngine(file, 0, "")
             ElseIf prov.StartsWith("MSDAORA") Then
-                Return New SqliteEngine(file, 1, p("User ID"))
+                Return New SqliteEngine(Path.Combine(XMLConverter.GlobModl.AppPath, file), 1, p("User ID"))
             ElseIf prov.StartsWith("SQLOLEDB") Then
-                Return New SqliteEngine(file, 2, p("User ID"))
+                Return New SqliteEngine(Path.Combine(XMLConverter.GlobModl.AppPath, file), 2, p("User ID"))
             ElseIf prov.StartsWith("MYSQLPROV") Then
                 Return New MySqlEngine(p)
             End If

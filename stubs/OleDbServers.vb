@@ -1,7 +1,8 @@
 ' Stand-in for the Oracle (Provider=MSDAORA) and SQL Server (Provider=SQLOLEDB) servers that the
 ' program reaches through System.Data.OleDb. No such server can be had here, so the OleDb stand-in
-' (OleDb.vb) runs SQLite (Mono.Data.Sqlite) on the database file that Data Source names, calls
-' Attach once for each connection it opens and Translate before every command it runs.
+' (OleDb.vb) runs SQLite (Mono.Data.Sqlite) on the database file beside the executable that Data
+' Source names as a service name (a plain name, as the program names its stylesheet after it),
+' calls Attach once for each connection it opens and Translate before every command it runs.
 ' Translate answers the data-dictionary views the program reads - Oracle's ALL_TABLES, ALL_VIEWS,
 ' ALL_SYNONYMS, ALL_SOURCE, USER_TRIGGERS, USER_TAB_COLUMNS, USER_CONSTRAINTS, USER_CONS_COLUMNS,
 ' USER_INDEXES, USER_IND_COLUMNS and SQL Server's sysobjects, syscomments, syscolumns, systypes - by

@@ -3,11 +3,12 @@ Imports Mono.Data.Sqlite
 Namespace XMLConverter.Tests
 ''' <summary>
 ''' File > Open Database for Oracle and SQL Server on a SQLite database file made for each test
-''' (two tables, one with a primary key and an index, and a view), then the tree, the grid and
-''' the tree's context menu, as a user does them.
+''' beside the executable and named in Database: (two tables, one with a primary key and an index,
+''' and a view), then the tree, the grid, the tree's context menu and Create XML, as a user does them.
 ''' </summary>
 Public Class DatabaseTests
-    Private ReadOnly file As String = Path.Combine(Path.GetTempPath(), "db" & Guid.NewGuid().ToString("N") & ".db")
+    Implements IDisposable
+    Private ReadOnly name As String = "db" & Guid.NewGuid().ToString("N") & ".db", file As String = Ui.ExeDir & name
 
     Public Sub New()
         Ui.Dialogs.Clear()
@@ -15,6 +16,12 @@ Public Class DatabaseTests
              "CREATE INDEX dept_name ON dept (name); CREATE TABLE emp (ename VARCHAR2(20), deptno INTEGER); " & _
              "INSERT INTO dept VALUES (10, 'SALES', 'first floor'); INSERT INTO emp VALUES ('KING', 10); " & _
              "CREATE VIEW v_emp AS SELECT ename FROM emp")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As String In Directory.GetFiles(Ui.ExeDir, name & "*")
+            IO.File.Delete(f)
+        Next
     End Sub
 
     Private Function Exec(ByVal sql As String) As String
@@ -30,7 +37,7 @@ Public Class DatabaseTests
     Private Sub OpenDb(ByVal main As frmMain, ByVal oracle As Boolean)
         Ui.OnDialog("frmOpenDB", Sub(f)
                                      CType(Ui.Field(f, If(oracle, "rbOracle", "rbSQLServer")), RadioButton).Checked = True
-                                     CType(Ui.Field(f, "txbxConnStr"), TextBox).Text = file
+                                     CType(Ui.Field(f, "txbxConnStr"), TextBox).Text = name
                                      CType(Ui.Field(f, "txbxUserName"), TextBox).Text = "SCOTT"
                                      Ui.Press("OK")(f)
                                  End Sub)
@@ -62,7 +69,7 @@ Public Class DatabaseTests
                    Assert.Equal("Fields,Constraints,Indexes,Properties", Names(root.Nodes(1).Nodes(0)))
                    Assert.Equal("V_EMP", Names(root.Nodes(3)))
                    Assert.Equal("Server Version=" & Exec("select sqlite_version()"), root.Nodes(0).Nodes(2).Text)
-                   Assert.Equal("Source: Oracle - " & file & ".SCOTT", main.lblSource.Text)
+                   Assert.Equal("Source: Oracle - " & name & ".SCOTT", main.lblSource.Text)
                    main.Close()
                End Sub)
         Assert.Empty(Ui.Dialogs)
@@ -78,7 +85,7 @@ Public Class DatabaseTests
                    Assert.Equal("dept,emp", Names(root.Nodes(1)))
                    Assert.Equal("Fields,Properties", Names(root.Nodes(1).Nodes(0)))
                    Assert.Equal("v_emp", Names(root.Nodes(2)))
-                   Assert.Equal(file & ".SCOTT.Master", root.Text)
+                   Assert.Equal(name & ".SCOTT.Master", root.Text)
                    main.Close()
                End Sub)
         Assert.Empty(Ui.Dialogs)
@@ -106,6 +113,28 @@ Public Class DatabaseTests
                End Sub)
         Assert.Empty(Ui.Dialogs)
     End Sub
+
+    ''' <summary>Create XML on both tables with a stylesheet asked for: Temp.xml holds their rows and
+    ''' names the stylesheet, which is written beside the executable.</summary>
+    <Theory, InlineData(True, ".SCOTT.xsl"), InlineData(False, ".SCOTT.Master.xsl")>
+    Public Sub CreateXmlWritesTheRowsAndTheStylesheetBesideTheExecutable(ByVal oracle As Boolean, ByVal xsl As String)
+        Ui.Run(Sub()
+                   Dim main = Ui.OpenMain()
+                   OpenDb(main, oracle)
+                   For Each n As TreeNode In main.tvwData.Nodes(0).Nodes(1).Nodes
+                       n.Checked = True
+                   Next
+                   GlobModl.allowXSL = True
+                   main.MenuItem11.PerformClick()
+                   main.Close()
+               End Sub)
+        Assert.Empty(Ui.Dialogs)
+        Dim xml As String = IO.File.ReadAllText(Ui.ExeDir & "Temp.xml")
+        Assert.Contains("href=""" & name & xsl & """", xml)
+        Assert.Matches("(?i)<NAME>SALES</NAME>[\s\S]*<ENAME>KING</ENAME>", xml)
+        Assert.True(IO.File.Exists(Ui.ExeDir & name & xsl))
+    End Sub
+
     <Fact>
     Public Sub CreateAndDropTableOnSqlServerChangeTheFileAndTheTree()
         Ui.Run(Sub()
@@ -120,7 +149,7 @@ Public Class DatabaseTests
                    tables = main.tvwData.Nodes(0).Nodes(1)
                    Assert.Equal("dept,emp,bonus", Names(tables))
                    Assert.True(tables.Nodes(2).Checked)
-                   Assert.Equal(file & ".SCOTT.Master", main.tvwData.Nodes(0).Text)
+                   Assert.Equal(name & ".SCOTT.Master", main.tvwData.Nodes(0).Text)
                    Assert.Equal("1", Exec("select count(*) from sqlite_master where name = 'bonus'"))
 
                    Ui.OnDialog("Delete MS SQL Server Table", Ui.Press("Yes"))
