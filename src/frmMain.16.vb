@@ -449,7 +449,7 @@ Partial Public Class frmMain
                 Do
                     iFound = InStr(Mid(ret, iPos), vbLf)
                     If iFound = 0 Then Exit Do
-                    If iPos + 1 > fileLength Then Exit Do
+                    If iPos > fileLength Then Exit Do
                     Line = Replace(Mid(ret, iPos, iFound - 1), vbLf, "")
 
                     'B. Read line length

@@ -125,12 +125,13 @@ Public Class OpenFileTests
     <Fact>
     Public Sub NotDelimitedTextWhoseNameTheDatabaseRefusesIsRetriedUnderNewNames()
         ' "order" is a reserved word: the first Create table fails, the retry adds "_" and "_fielD_".
-        Dim file As String = TextFile("order.txt", "First line;a" & vbLf & "Second line" & vbLf)
+        ' The last line is one character with no final line feed.
+        Dim file As String = TextFile("order.txt", "First line;a" & vbLf & "Second line" & vbLf & "Z")
         OpenFile(file, Sub(main)
                            Dim table As TreeNode = main.tvwData.Nodes(0).Nodes(1)
                            Assert.Equal("order_", table.Text)
                            Assert.Equal("PROPERTIES,order_fielD_", Names(table.Nodes))
-                           Assert.Equal("First line;a,Second line", Column(Grid(main, table), "order_fielD_"))
+                           Assert.Equal("First line;a,Second line,Z", Column(Grid(main, table), "order_fielD_"))
                            Assert.True(GlobModl.bOleDbException)
                        End Sub)
         Assert.Empty(Ui.Dialogs)
