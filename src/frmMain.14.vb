@@ -103,7 +103,9 @@ Partial Public Class frmMain
 
         SaveSetting("XMLConverter", "ConnectDB", "dbType", CStr(dbType))
         SaveSetting("XMLConverter", "ConnectDB", "db_UserName", db_UserName)
-        SaveSetting("XMLConverter", "ConnectDB", "db_Password", db_Password)
+        ' The password is never kept in the settings, where it would be plain text: it is typed again
+        ' after a restart.
+        SaveSetting("XMLConverter", "ConnectDB", "db_Password", "")
         SaveSetting("XMLConverter", "ConnectDB", "db_ConnStr", db_ConnStr)
         SaveSetting("XMLConverter", "ConnectDB", "db_InitCtlg", db_InitCtlg)
         SaveSetting("XMLConverter", "ConnectDB", "dbSaveInfo", CStr(IIf(dbSaveInfo = True, "1", "0")))

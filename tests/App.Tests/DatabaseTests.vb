@@ -39,6 +39,7 @@ Public Class DatabaseTests
                                      CType(Ui.Field(f, If(oracle, "rbOracle", "rbSQLServer")), RadioButton).Checked = True
                                      CType(Ui.Field(f, "txbxConnStr"), TextBox).Text = name
                                      CType(Ui.Field(f, "txbxUserName"), TextBox).Text = "SCOTT"
+                                     CType(Ui.Field(f, "txbxPassword"), TextBox).Text = "tiger"
                                      Ui.Press("OK")(f)
                                  End Sub)
         main.MenuItem30.PerformClick()
@@ -71,6 +72,8 @@ Public Class DatabaseTests
                    Assert.Equal("Server Version=" & Exec("select sqlite_version()"), root.Nodes(0).Nodes(2).Text)
                    Assert.Equal("Source: Oracle - " & name & ".SCOTT", main.lblSource.Text)
                    main.Close()
+                   ' The password is not kept in the settings in plain text.
+                   Assert.Equal("", GetSetting("XMLConverter", "ConnectDB", "db_Password"))
                End Sub)
         Assert.Empty(Ui.Dialogs)
     End Sub
