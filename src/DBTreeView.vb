@@ -359,8 +359,10 @@ Public Class DBTreeView
                             TopStringsEdit(Tble, 0) = "<?" & Mid(TopStrings(Tble), TopMarkOne + 3, TopMarkTwo - TopMarkOne - 3) & " " & .Text & "?>"
                         End If
                     Else
-                        DBtrVw.SelectedNode.Text = .Text
+                        ' The field takes the text first, so text its column cannot hold leaves
+                        ' the node as it was.
                         DBDataSet.Tables(TestString).Rows(Tble).Item(Col) = .Text
+                        DBtrVw.SelectedNode.Text = .Text
                         ' AcceptChanges leaves the row Unchanged, so the DataSet does not report
                         ' this edit. Callers must check Modified instead.
                         DBDataSet.AcceptChanges()
@@ -368,6 +370,7 @@ Public Class DBTreeView
                     ' This is set by any committed edit and never cleared by this control.
                     Modified = True
                 Catch ex As Exception
+                    MessageBox.Show(ex.Message, "XML Tree Edit Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
                 ' Cleared so the same text is not written again on the next click.
                 .Modified = False

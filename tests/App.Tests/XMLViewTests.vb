@@ -179,6 +179,34 @@ Public Class XMLViewTests
     End Sub
 
     <Fact>
+    Public Sub TextANumberColumnCannotHoldLeavesItsTreeNodeAsItWas()
+        Ui.Dialogs.Clear()
+        Ui.Run(Sub()
+                   Dim main As frmMain = Nothing
+                   Dim xv As XMLView = OpenPane(main)
+                   ' XML with its schema inline, as a DataSet writes it: ID is a number.
+                   Dim ds As New DataSet("Shop")
+                   ds.Tables.Add("Customers").Columns.Add("ID", GetType(Integer))
+                   ds.Tables(0).Rows.Add(1)
+                   ds.WriteXml(Ui.ExeDir & "Temp.xml", XmlWriteMode.WriteSchema)
+                   xv.PopulateTabs(Ui.ExeDir & "Temp.xml", 0, "")
+                   xv.TabXML.SelectedTab = xv.Tab3
+                   Dim trvw As DBTreeView = CType(Ui.Field(xv, "XMLTrVw"), DBTreeView)
+                   Dim node As TreeNode = trvw.DBtrVw.Nodes(0).Nodes(1).Nodes(0)
+                   trvw.DBtrVw.SelectedNode = node
+                   Ui.Invoke(trvw, "DBtrVw_KeyDown", trvw.DBtrVw, New KeyEventArgs(Keys.Enter))
+                   trvw.TreeTextBox.Text = "one"
+                   trvw.TreeTextBox.Modified = True
+                   Ui.Invoke(trvw, "DBtrVw_Click", trvw.DBtrVw, EventArgs.Empty)
+                   Assert.Equal("1", node.Text)
+                   Assert.False(trvw.Modified)
+                   main.Close()
+               End Sub)
+        Assert.Single(Ui.Dialogs)
+        Assert.StartsWith("XML Tree Edit Error:", Ui.Dialogs(0))
+    End Sub
+
+    <Fact>
     Public Sub XmlAfterADtdHasItsTabsInPlaceAndItsSchemaTreeWidth()
         Ui.Run(Sub()
                    Dim main As frmMain = Nothing
