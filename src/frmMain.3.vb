@@ -22,6 +22,7 @@ Partial Public Class frmMain
             TabControl1.Controls.Remove(TabPage2)
         End If
 
+        Dim connection As OleDbConnection = Nothing
         Try
             dlgOpen.Title = "Select Data Source"
             dlgOpen.FilterIndex = OpenFiltIn
@@ -145,7 +146,7 @@ Partial Public Class frmMain
                 Refresh()
                 prgrBarValue(70)
 
-                Dim connection As New OleDbConnection(strConn)
+                connection = New OleDbConnection(strConn)
                 Dim adr As OleDbDataReader
                 Dim column As DataColumn
                 Dim row As DataRow
@@ -295,6 +296,7 @@ Partial Public Class frmMain
             End If
         Catch ex As Exception
             tvwData.EndUpdate()    'a failed open must not leave the tree unpainted
+            If Not connection Is Nothing Then connection.Close()    'nor the file open
             prgrBar.Visible = False
             lblPrg.Visible = False
             lblSource.Text = "Source"

@@ -711,6 +711,9 @@ Partial Public Class frmMain
 			prgrBar.Visible = False
 			lblPrg.Visible = False
 		Catch ex As Exception
+			' A failed open must not leave the tree unpainted nor the connection open.
+			tvwData.EndUpdate()
+			If Not dbConnection Is Nothing Then dbConnection.Close()
 			prgrBar.Visible = False
 			lblPrg.Visible = False
 			Me.lblSource.ForeColor = System.Drawing.SystemColors.ActiveCaption

@@ -32,6 +32,7 @@ Partial Public Class frmMain
 		Dim strTypCol As String
 		Dim DTDScript As String = ""
 		Dim ColSize As Integer
+		Dim myConTbleDTD As OleDbConnection = Nothing
 		Try
 			prgrBar.Visible = True ''''''''''' Show Progress Bar
 			lblPrg.Visible = True
@@ -42,7 +43,7 @@ Partial Public Class frmMain
 				tableName = tblNames(xKounter)
 				' Brackets wrap the table name unless fType is 5 or 7.
 				myStrTbleDTD = "SELECT * FROM " & IIf(fType <> 5 And fType <> 7, "[", "") & tableName & IIf(fType <> 5 And fType <> 7, "]", "")
-				Dim myConTbleDTD As New OleDbConnection(strConn)
+				myConTbleDTD = New OleDbConnection(strConn)
 				If dbType = 2 And fType = 7 Then
 					Dim oNode As TreeNode
 					For Each oNode In tvwData.Nodes(0).Nodes(2).Nodes
@@ -129,6 +130,8 @@ Partial Public Class frmMain
 			XMLVw.XMLfileName = DatabaseXMLName
 			XMLVw.PopulateTabs(DTDScript, 0, "dtd")
 		Catch myerror As Exception
+			' A failed table must not leave its connection open.
+			If Not myConTbleDTD Is Nothing Then myConTbleDTD.Close()
 			prgrBar.Visible = False ''''''''''' Hide Progress Bar
 			lblPrg.Visible = False
 			MessageBox.Show(myerror.Message, "Error")
