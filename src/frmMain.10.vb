@@ -51,11 +51,13 @@ Partial Public Class frmMain
             ds.Tables.Add(tableName)
             If fType = 7 Then
                 ' The provider error codes are matched as substrings of the message text. Other
-                ' errors for this type show no message.
+                ' errors for this type show the provider's message.
                 If InStr(ex.Message, "40E37") > 0 Then
                     MessageBox.Show("Datatypes such as TEXT and BLOB are not supported using this version" & vbLf & "or earlier versions of the OLEDB connection provider for MySQL", "Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 ElseIf InStr(ex.Message, "40E14") > 0 Then
                     MessageBox.Show("You have a syntax error in SELECT statement for your MySQL database query", "Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Else
+                    MessageBox.Show(ex.Message, "Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
             ElseIf fType = 2 Then
                 If InStr(UCase(ex.Message), "TOO MANY FIELDS") > 0 Then
