@@ -218,6 +218,8 @@ Partial Public Class frmMain
 
             Catch ex As Exception
 
+                ' A failed column-type query must not leave its connection open.
+                If Not tmpConn Is Nothing Then tmpConn.Close()
                 ' The node is unchecked so it no longer shows as loaded.
                 e.Node.Checked = False
                 prgrBar.Visible = False
@@ -512,7 +514,11 @@ Partial Public Class frmMain
                         End If
                     End If
                 Catch ex As Exception
-
+                    ' The connection is closed and a partial subtree dropped, so the next
+                    ' selection loads the node again.
+                    If Not tmpConn Is Nothing Then tmpConn.Close()
+                    e.Node.Nodes.Clear()
+                    MsgBox(ex.Message)
                 End Try
 
             End If
@@ -627,7 +633,11 @@ Partial Public Class frmMain
                         End If
                     End If
                 Catch ex As Exception
-
+                    ' The connection is closed and a partial subtree dropped, so the next
+                    ' selection loads the node again.
+                    If Not tmpConn Is Nothing Then tmpConn.Close()
+                    e.Node.Nodes.Clear()
+                    MsgBox(ex.Message)
                 End Try
 
             End If
@@ -671,7 +681,7 @@ Partial Public Class frmMain
                         End If
                     End If
                 Catch ex As Exception
-
+                    MsgBox(ex.Message)
                 End Try
             End If
         End If
