@@ -28,7 +28,7 @@ Public Class frmTagSetup
         IdentifyTagBoxes()
         Try
             ' GetAllSettings returns Nothing when no schema was ever saved. LBound then throws,
-            ' the Catch swallows it, and arSchTags stays Nothing, which btnOk_Click checks.
+            ' the Catch ends the update, and arSchTags stays Nothing, which btnOk_Click checks.
             arSchTags = GetAllSettings("XMLConverter", "XMLtagsSchemas")
             cbxSchema.BeginUpdate()
             For i = LBound(arSchTags, 1) To UBound(arSchTags, 1)
@@ -47,6 +47,7 @@ Public Class frmTagSetup
             cbxSchema.EndUpdate()
             cbxSchema.SelectedIndex = nCbxSchema
         Catch ex As Exception
+            cbxSchema.EndUpdate()
         End Try
 
         ' Enabled only after the list is filled and the current schema is selected.
@@ -69,7 +70,7 @@ Public Class frmTagSetup
         cbxDatabase1.Items.Add("")
         cbxDatabase1.EndUpdate()
         'add a custom value into Database1 combobox if needed
-        If cbxDatabase1.FindStringExact(Trim(tag1Database)) < 0 And tag1Database <> "" Then
+        If cbxDatabase1.Items.IndexOf(tag1Database) < 0 And tag1Database <> "" Then
             cbxDatabase1.BeginUpdate()
             cbxDatabase1.Items.Insert(0, tag1Database)
             cbxDatabase1.EndUpdate()
@@ -93,7 +94,7 @@ Public Class frmTagSetup
         cbxTable1.Items.Add("")
         cbxTable1.EndUpdate()
         'add a custom value into Table1 combobox if needed
-        If cbxTable1.FindStringExact(Trim(tag1Table)) < 0 And tag1Table <> "" Then
+        If cbxTable1.Items.IndexOf(tag1Table) < 0 And tag1Table <> "" Then
             cbxTable1.BeginUpdate()
             cbxTable1.Items.Insert(0, tag1Table)
             cbxTable1.EndUpdate()
@@ -118,7 +119,7 @@ Public Class frmTagSetup
         cbxRecord1.Items.Add("")
         cbxRecord1.EndUpdate()
         'add a custom value into Record1 combobox if needed
-        If cbxRecord1.FindStringExact(Trim(tag1Record)) < 0 And tag1Record <> "" Then
+        If cbxRecord1.Items.IndexOf(tag1Record) < 0 And tag1Record <> "" Then
             cbxRecord1.BeginUpdate()
             cbxRecord1.Items.Insert(0, tag1Record)
             cbxRecord1.EndUpdate()
@@ -145,7 +146,7 @@ Public Class frmTagSetup
         cbxField1.Items.Add("")
         cbxField1.EndUpdate()
         'add a custom value into Field1 combobox if needed
-        If cbxField1.FindStringExact(Trim(tag1Field)) < 0 And tag1Field <> "" Then
+        If cbxField1.Items.IndexOf(tag1Field) < 0 And tag1Field <> "" Then
             cbxField1.BeginUpdate()
             cbxField1.Items.Insert(0, tag1Field)
             cbxField1.EndUpdate()
@@ -169,7 +170,7 @@ Public Class frmTagSetup
         cbxField3.Items.Add("")
         cbxField3.EndUpdate()
         'add a custom value into Field3 combobox if needed
-        If cbxField3.FindStringExact(Trim(tag3Field)) < 0 And tag3Field <> "" Then
+        If cbxField3.Items.IndexOf(tag3Field) < 0 And tag3Field <> "" Then
             cbxField3.BeginUpdate()
             cbxField3.Items.Insert(0, tag3Field)
             cbxField3.EndUpdate()
@@ -184,18 +185,18 @@ Public Class frmTagSetup
         cbxField4.EndUpdate()
 
         'adjust the ComboBoxes values
-        cbxDatabase1.SelectedIndex = cbxDatabase1.FindStringExact(tag1Database)
+        cbxDatabase1.SelectedIndex = cbxDatabase1.Items.IndexOf(tag1Database)
         cbxDatabase2.SelectedIndex = cbxDatabase2.FindStringExact(tag2Database)
 
-        cbxTable1.SelectedIndex = cbxTable1.FindStringExact(tag1Table)
+        cbxTable1.SelectedIndex = cbxTable1.Items.IndexOf(tag1Table)
         cbxTable2.SelectedIndex = cbxTable2.FindStringExact(tag2Table)
 
-        cbxRecord1.SelectedIndex = cbxRecord1.FindStringExact(tag1Record)
+        cbxRecord1.SelectedIndex = cbxRecord1.Items.IndexOf(tag1Record)
         cbxRecord2.SelectedIndex = cbxRecord2.FindStringExact(tag2Record)
 
-        cbxField1.SelectedIndex = cbxField1.FindStringExact(tag1Field)
+        cbxField1.SelectedIndex = cbxField1.Items.IndexOf(tag1Field)
         cbxField2.SelectedIndex = cbxField2.FindStringExact(tag2Field)
-        cbxField3.SelectedIndex = cbxField3.FindStringExact(tag3Field)
+        cbxField3.SelectedIndex = cbxField3.Items.IndexOf(tag3Field)
         cbxField4.SelectedIndex = cbxField4.FindStringExact(tag4Field)
 
     End Sub

@@ -165,9 +165,9 @@ Public Class frmXSLSetup
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' The size box must hold a number, because CInt throws on empty or non-numeric text.
+        ' CInt throws on an empty or non-numeric size, and the dialog then opens on its last font.
         ' FontValue turns the style text back into Bold and/or Italic and drops any other style.
-        dlgFont.Font = New System.Drawing.Font(txtbxTitleFont.Text, CInt(txtbxTitleSize.Text), FontValue(txtbxTitleStyle.Text))
+        Try : dlgFont.Font = New System.Drawing.Font(txtbxTitleFont.Text, CInt(txtbxTitleSize.Text), FontValue(txtbxTitleStyle.Text)) : Catch ex As Exception : End Try
         dlgFont.ShowDialog()
         txtbxTitleFont.Text = dlgFont.Font.Name
         ' Font.Style.ToString writes flag names such as "Bold, Italic", which FontValue and the
@@ -197,7 +197,7 @@ Public Class frmXSLSetup
 
 
     Private Sub ButtonO1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonO1.Click
-        dlgFont.Font = New System.Drawing.Font(txtbxOddFont.Text, CInt(txtbxOddSize.Text), FontValue(txtbxOddStyle.Text))
+        Try : dlgFont.Font = New System.Drawing.Font(txtbxOddFont.Text, CInt(txtbxOddSize.Text), FontValue(txtbxOddStyle.Text)) : Catch ex As Exception : End Try
         dlgFont.ShowDialog()
         txtbxOddFont.Text = dlgFont.Font.Name
         txtbxOddStyle.Text = dlgFont.Font.Style.ToString
@@ -220,7 +220,7 @@ Public Class frmXSLSetup
 
 
     Private Sub ButtonE1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonE1.Click
-        dlgFont.Font = New System.Drawing.Font(txtbxEvenFont.Text, CInt(txtbxEvenSize.Text), FontValue(txtbxEvenStyle.Text))
+        Try : dlgFont.Font = New System.Drawing.Font(txtbxEvenFont.Text, CInt(txtbxEvenSize.Text), FontValue(txtbxEvenStyle.Text)) : Catch ex As Exception : End Try
         dlgFont.ShowDialog()
         txtbxEvenFont.Text = dlgFont.Font.Name
         txtbxEvenStyle.Text = dlgFont.Font.Style.ToString

@@ -212,6 +212,11 @@ Public Class OutputTests
                    opt.btnXSL.PerformClick()
                    Dim xsl As frmXSLSetup = Opened(Of frmXSLSetup)()
                    xsl.txtbxOddBClr.Text = "yellow"
+                   ' An emptied size box still opens the font dialog.
+                   xsl.txtbxEvenSize.Text = ""
+                   Ui.OnDialog("Font", Ui.Press("Cancel"))
+                   Ui.Invoke(xsl, "ButtonActivation", "txtbxEvenFont")
+                   xsl.ButtonE1.PerformClick()
                    xsl.chbx.Checked = True
                    xsl.btnView.PerformClick()
                    sample = IO.File.ReadAllText(AppPath & "XSLView.htm")
@@ -340,6 +345,13 @@ Public Class OutputTests
                    SetOption(main, "chbEmptyTags", True)
                    main.MenuItem11.PerformClick()
                    xml.Add(Target(main))
+                   ' A saved record tag that differs from a choice only in case stays as it is
+                   ' when the dialog is opened and accepted again.
+                   tag1Record = "Row" : tagEndRecord = "Row"
+                   Ui.OnDialog("XML Converter", Ui.Press("No"))
+                   SetTags(main, True)
+                   main.MenuItem11.PerformClick()
+                   xml.Add(Target(main))
                    CloseMain(main)
                End Sub)
         ' Record tags keep the stylesheet, and each table keeps its own rows.
@@ -355,6 +367,7 @@ Public Class OutputTests
         Assert.Contains("    <col name=""Name"" type=""String"">Pad &amp; Co</col>" & vbLf & "    <col name=""Note"" type=""String"">a&#47;b</col>", xml(2))
         Assert.Contains("<col name=""City"" type=""String"">Troms&#248;</col>", xml(2))
         Assert.Contains("    <col name=""Price"" type=""Double""></col>" & vbLf & "    <col name=""Note"" type=""String"">a&#47;b</col>", xml(3))
+        Assert.Contains("<table name=""Shops"">" & vbLf & "  <Row>", xml(4))
         For Each doc As String In xml
             Call New System.Xml.XmlDocument().LoadXml(doc)
         Next
