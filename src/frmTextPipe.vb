@@ -23,6 +23,7 @@ Partial Public Class frmTextPipe
 			Dim crys As Microsoft.Win32.RegistryKey = sft.OpenSubKey("Crystal Software")
 			Dim tp As Microsoft.Win32.RegistryKey = crys.OpenSubKey("TextPipe")
 			TextPipeDir = CType(tp.GetValue("rootDir"), String)
+			tp.Close() : crys.Close() : sft.Close()
 		Catch ex As Exception
 			If MessageBox.Show(ErrorText, "TextPipe interface error", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = DialogResult.OK Then
 				Try
