@@ -30,7 +30,7 @@ Partial Class frmTransXSetTbl
 
         Try
 
-            ' The connection stays open from here until OK or Cancel closes it.
+            ' The connection stays open from here until the form closes.
             cnTransX.Open()
 
             'Load each table thru adapters
@@ -213,6 +213,8 @@ Partial Class frmTransXSetTbl
             cmd.ExecuteNonQuery()
             cmd.Cancel()
         Catch ex As Exception
+            MessageBox.Show("Cannot save Table Settings for TransX Schema." & vbLf & ex.Message, "XML Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End Try
 
         ' Accepting changes drops rows deleted in the grid, so the loop below never reads a
@@ -284,6 +286,10 @@ Partial Class frmTransXSetTbl
         cnTransX.Close()
         Me.Close()
 
+    End Sub
+
+    Private Sub frmTransXSetTbl_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        cnTransX.Close()
     End Sub
 
     Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
