@@ -149,32 +149,30 @@ Public Class frmOptions
 
     ''' <summary>
     ''' This runs both when the button is checked and when it is unchecked. The Else branch
-    ''' re-enables the stylesheet controls only if no other blocking writing or mapping option is
-    ''' still selected.
+    ''' re-enables the stylesheet check box, with its last accepted value, and the button when it
+    ''' is ticked, only if no other blocking writing or mapping option is still selected.
     ''' </summary>
     Private Sub rbWrit3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbWrit3.CheckedChanged
         If rbWrit3.Checked Then
-            allowXSL = False
-            chbAllowXSL.Checked = allowXSL
+            chbAllowXSL.Checked = False
             chbAllowXSL.Enabled = False
             btnXSL.Enabled = False
         ElseIf Not (rbWrit3.Checked Or rbMapp3.Checked Or rbMapp4.Checked) Then
             chbAllowXSL.Checked = allowXSL
             chbAllowXSL.Enabled = True
-            btnXSL.Enabled = True
+            btnXSL.Enabled = chbAllowXSL.Checked
         End If
     End Sub
 
     Private Sub rbWrit4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbWrit4.CheckedChanged
         If rbWrit4.Checked Then
-            allowXSL = False
-            chbAllowXSL.Checked = allowXSL
+            chbAllowXSL.Checked = False
             chbAllowXSL.Enabled = False
             btnXSL.Enabled = False
         ElseIf Not (rbWrit4.Checked Or rbMapp3.Checked Or rbMapp4.Checked) Then
             chbAllowXSL.Checked = allowXSL
             chbAllowXSL.Enabled = True
-            btnXSL.Enabled = True
+            btnXSL.Enabled = chbAllowXSL.Checked
         End If
     End Sub
 
@@ -182,43 +180,39 @@ Public Class frmOptions
     ''' Like the other blocking handlers, but it also turns the TransX option on and off.
     ''' </summary>
     Private Sub rbWrit5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbWrit5.CheckedChanged
+        chbTransX.Enabled = rbWrit5.Checked
         If rbWrit5.Checked Then
-            allowXSL = False
-            chbAllowXSL.Checked = allowXSL
+            chbAllowXSL.Checked = False
             chbAllowXSL.Enabled = False
-            chbTransX.Enabled = True
             btnXSL.Enabled = False
         ElseIf Not (rbWrit5.Checked Or rbMapp3.Checked Or rbMapp4.Checked) Then
             chbAllowXSL.Checked = allowXSL
             chbAllowXSL.Enabled = True
-            btnXSL.Enabled = True
-            chbTransX.Enabled = False
+            btnXSL.Enabled = chbAllowXSL.Checked
         End If
     End Sub
 
     Private Sub rbmapp3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbMapp3.CheckedChanged
         If rbMapp3.Checked Then
-            allowXSL = False
-            chbAllowXSL.Checked = allowXSL
+            chbAllowXSL.Checked = False
             chbAllowXSL.Enabled = False
             btnXSL.Enabled = False
         ElseIf Not (rbWrit3.Checked Or rbWrit4.Checked Or rbWrit5.Checked Or rbMapp3.Checked Or rbMapp4.Checked) Then
             chbAllowXSL.Checked = allowXSL
             chbAllowXSL.Enabled = True
-            btnXSL.Enabled = True
+            btnXSL.Enabled = chbAllowXSL.Checked
         End If
     End Sub
 
     Private Sub rbmapp4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbMapp4.CheckedChanged
         If rbMapp4.Checked Then
-            allowXSL = False
-            chbAllowXSL.Checked = allowXSL
+            chbAllowXSL.Checked = False
             chbAllowXSL.Enabled = False
             btnXSL.Enabled = False
         ElseIf Not (rbWrit3.Checked Or rbWrit4.Checked Or rbWrit5.Checked Or rbMapp3.Checked Or rbMapp4.Checked) Then
             chbAllowXSL.Checked = allowXSL
             chbAllowXSL.Enabled = True
-            btnXSL.Enabled = True
+            btnXSL.Enabled = chbAllowXSL.Checked
         End If
     End Sub
 
