@@ -19,9 +19,11 @@ Public Class frmOpenDB
     ''' This is set to True only after a test connection succeeds in btnOk_Click.
     ''' </summary>
     Public ReturnCode As Boolean = False
+    Private shownDbType As Integer      'the database type when the dialog opened, kept again unless a connection opens
     Private Sub frmOpenDB_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The MySQL choice is shown only when bConsoleApp is set.
         rbMySQL.Visible = bConsoleApp
+        shownDbType = dbType
         rbOracle.Checked = (dbType = 0)
         rbSQLServer.Checked = (dbType = 1)
         rbMySQL.Checked = (dbType = 2)
@@ -50,23 +52,25 @@ Public Class frmOpenDB
         ' below spell out GlobModl. Here it only carries extra text for the error message.
         Dim db_ConnStr As String
         Dim strMess As String
+        ' The user name and password go in double quotes, with any quote in them doubled, so a ;
+        ' or = in them stays part of the value.
         If dbType = 0 Then
             strConnection = "Provider=MSDAORA; Data Source=" _
-                            & txbxConnStr.Text & "; User ID=" & txbxUserName.Text _
-                            & "; Password=" & txbxPassword.Text & ";"
+                            & txbxConnStr.Text & "; User ID=""" & Replace(txbxUserName.Text, """", """""") _
+                            & """; Password=""" & Replace(txbxPassword.Text, """", """""") & """;"
         ElseIf dbType = 1 Then
-            strConnection = "Provider=SQLOLEDB.1;Password=" & _
-                                                txbxPassword.Text & ";" & _
-                                                "Persist Security Info=True;User ID=" & _
-                                                txbxUserName.Text & ";Initial Catalog=" & _
+            strConnection = "Provider=SQLOLEDB.1;Password=""" & _
+                                                Replace(txbxPassword.Text, """", """""") & """;" & _
+                                                "Persist Security Info=True;User ID=""" & _
+                                                Replace(txbxUserName.Text, """", """""") & """;Initial Catalog=" & _
                                                 txbxInitCtlg.Text & ";" & _
                                                  "Data Source=" & txbxConnStr.Text & _
                                                 ";Extended Properties='Trusted_Connection=yes';"
         Else
             strConnection = "Provider=MySqlProv;Data Source=" & txbxConnStr.Text _
-                            & ";Integrated Security=;Password=" & txbxPassword.Text _
-                            & ";User ID=" & txbxUserName.Text _
-                            & ";Location=" & txbxInitCtlg.Text _
+                            & ";Integrated Security=;Password=""" & Replace(txbxPassword.Text, """", """""") _
+                            & """;User ID=""" & Replace(txbxUserName.Text, """", """""") _
+                            & """;Location=" & txbxInitCtlg.Text _
                             & ";Extended Properties="
 
         End If
@@ -119,6 +123,12 @@ Public Class frmOpenDB
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Close()
+    End Sub
+
+    Private Sub frmOpenDB_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' The radio buttons change dbType as they are clicked, so a close with no connection
+        ' made puts the opening type back.
+        If Not ReturnCode Then dbType = shownDbType
     End Sub
 
     Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
