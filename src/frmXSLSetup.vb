@@ -180,7 +180,7 @@ Public Class frmXSLSetup
 
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         ' For a colour with no known name, Color.Name gives eight lowercase hex digits, alpha
         ' first. A fully opaque colour loses its "ff" alpha, e.g. "ff336699" becomes "336699".
         ' Named colours such as "Red" and non-opaque colours pass through unchanged.
@@ -190,7 +190,7 @@ Public Class frmXSLSetup
 
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxTitleBClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlTitleBClr.BackColor = dlgColor.Color
     End Sub
@@ -206,14 +206,14 @@ Public Class frmXSLSetup
 
 
     Private Sub ButtonO2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonO2.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxOddFClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlOddFClr.BackColor = dlgColor.Color
     End Sub
 
 
     Private Sub ButtonO3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonO3.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxOddBClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlOddBClr.BackColor = dlgColor.Color
     End Sub
@@ -229,41 +229,41 @@ Public Class frmXSLSetup
 
 
     Private Sub ButtonE2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonE2.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxEvenFClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlEvenFClr.BackColor = dlgColor.Color
     End Sub
 
 
     Private Sub ButtonE3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonE3.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxEvenBClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlEvenBClr.BackColor = dlgColor.Color
     End Sub
 
 
     Private Sub ButtonT1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonT1.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxBgClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlBgClr.BackColor = dlgColor.Color
     End Sub
 
     Private Sub ButtonT2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonT2.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxBorderClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlBorderClr.BackColor = dlgColor.Color
     End Sub
 
 
     Private Sub ButtonT3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonT3.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxBorderClrLgt.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlBorderClrLgt.BackColor = dlgColor.Color
     End Sub
 
 
     Private Sub ButtonT4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonT4.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxBorderClrDrk.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlBorderClrDrk.BackColor = dlgColor.Color
     End Sub

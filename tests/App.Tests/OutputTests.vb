@@ -217,6 +217,10 @@ Public Class OutputTests
                    Ui.OnDialog("Font", Ui.Press("Cancel"))
                    Ui.Invoke(xsl, "ButtonActivation", "txtbxEvenFont")
                    xsl.ButtonE1.PerformClick()
+                   ' Cancel in the colour dialog keeps the colour typed.
+                   Ui.OnDialog("Color", Ui.Press("Cancel"))
+                   Ui.Invoke(xsl, "ButtonActivation", "txtbxOddBClr")
+                   xsl.ButtonO3.PerformClick()
                    xsl.chbx.Checked = True
                    xsl.btnView.PerformClick()
                    sample = IO.File.ReadAllText(AppPath & "XSLView.htm")
