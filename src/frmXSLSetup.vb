@@ -165,9 +165,9 @@ Public Class frmXSLSetup
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' The size box must hold a number, because CInt throws on empty or non-numeric text.
+        ' CInt throws on an empty or non-numeric size, and the dialog then opens on its last font.
         ' FontValue turns the style text back into Bold and/or Italic and drops any other style.
-        dlgFont.Font = New System.Drawing.Font(txtbxTitleFont.Text, CInt(txtbxTitleSize.Text), FontValue(txtbxTitleStyle.Text))
+        Try : dlgFont.Font = New System.Drawing.Font(txtbxTitleFont.Text, CInt(txtbxTitleSize.Text), FontValue(txtbxTitleStyle.Text)) : Catch ex As Exception : End Try
         dlgFont.ShowDialog()
         txtbxTitleFont.Text = dlgFont.Font.Name
         ' Font.Style.ToString writes flag names such as "Bold, Italic", which FontValue and the
@@ -180,7 +180,7 @@ Public Class frmXSLSetup
 
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         ' For a colour with no known name, Color.Name gives eight lowercase hex digits, alpha
         ' first. A fully opaque colour loses its "ff" alpha, e.g. "ff336699" becomes "336699".
         ' Named colours such as "Red" and non-opaque colours pass through unchanged.
@@ -190,14 +190,14 @@ Public Class frmXSLSetup
 
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxTitleBClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlTitleBClr.BackColor = dlgColor.Color
     End Sub
 
 
     Private Sub ButtonO1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonO1.Click
-        dlgFont.Font = New System.Drawing.Font(txtbxOddFont.Text, CInt(txtbxOddSize.Text), FontValue(txtbxOddStyle.Text))
+        Try : dlgFont.Font = New System.Drawing.Font(txtbxOddFont.Text, CInt(txtbxOddSize.Text), FontValue(txtbxOddStyle.Text)) : Catch ex As Exception : End Try
         dlgFont.ShowDialog()
         txtbxOddFont.Text = dlgFont.Font.Name
         txtbxOddStyle.Text = dlgFont.Font.Style.ToString
@@ -206,21 +206,21 @@ Public Class frmXSLSetup
 
 
     Private Sub ButtonO2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonO2.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxOddFClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlOddFClr.BackColor = dlgColor.Color
     End Sub
 
 
     Private Sub ButtonO3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonO3.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxOddBClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlOddBClr.BackColor = dlgColor.Color
     End Sub
 
 
     Private Sub ButtonE1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonE1.Click
-        dlgFont.Font = New System.Drawing.Font(txtbxEvenFont.Text, CInt(txtbxEvenSize.Text), FontValue(txtbxEvenStyle.Text))
+        Try : dlgFont.Font = New System.Drawing.Font(txtbxEvenFont.Text, CInt(txtbxEvenSize.Text), FontValue(txtbxEvenStyle.Text)) : Catch ex As Exception : End Try
         dlgFont.ShowDialog()
         txtbxEvenFont.Text = dlgFont.Font.Name
         txtbxEvenStyle.Text = dlgFont.Font.Style.ToString
@@ -229,41 +229,41 @@ Public Class frmXSLSetup
 
 
     Private Sub ButtonE2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonE2.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxEvenFClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlEvenFClr.BackColor = dlgColor.Color
     End Sub
 
 
     Private Sub ButtonE3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonE3.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxEvenBClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlEvenBClr.BackColor = dlgColor.Color
     End Sub
 
 
     Private Sub ButtonT1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonT1.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxBgClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlBgClr.BackColor = dlgColor.Color
     End Sub
 
     Private Sub ButtonT2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonT2.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxBorderClr.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlBorderClr.BackColor = dlgColor.Color
     End Sub
 
 
     Private Sub ButtonT3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonT3.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxBorderClrLgt.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlBorderClrLgt.BackColor = dlgColor.Color
     End Sub
 
 
     Private Sub ButtonT4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonT4.Click
-        dlgColor.ShowDialog()
+        If dlgColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtbxBorderClrDrk.Text = IIf(Mid(dlgColor.Color.Name, 1, 2) = "ff", Mid(dlgColor.Color.Name, 3), dlgColor.Color.Name)
         pnlBorderClrDrk.BackColor = dlgColor.Color
     End Sub
