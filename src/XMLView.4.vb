@@ -94,7 +94,7 @@ Partial Public Class XMLView
             node.Nodes.Add(result)
         ElseIf Not appinfo Is Nothing Then
             result = New TreeNode("___app info___")
-            result.Tag = annotation
+            result.Tag = appinfo
             result.ImageIndex = 6
             result.SelectedImageIndex = 6
             node.Nodes.Add(result)
@@ -176,9 +176,9 @@ Partial Public Class XMLView
             Next
         End If
         ' Every XmlSchemaObjectCollection property of obj is walked as well, adding its items
-        ' under result.
+        ' under result; an annotation's or a choice's items were walked above.
         For Each PropInfo In obj.GetType.GetProperties
-            If PropInfo.PropertyType.FullName = "System.Xml.Schema.XmlSchemaObjectCollection" Then
+            If PropInfo.PropertyType.FullName = "System.Xml.Schema.XmlSchemaObjectCollection" And annotation Is Nothing And Choice Is Nothing Then
                 collection = CType(PropInfo.GetValue(obj, Nothing), Schema.XmlSchemaObjectCollection)
                 Dim o As Schema.XmlSchemaObject
                 For Each o In collection

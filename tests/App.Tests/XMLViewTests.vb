@@ -199,5 +199,52 @@ Public Class XMLViewTests
                    main.Close()
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub CtrlZUndoesTheLastEditOnceOnly()
+        Ui.Run(Sub()
+                   Dim main As frmMain = Nothing
+                   Dim xv As XMLView = OpenPane(main)
+                   Dim ctrlZ As Action = Sub() Ui.Invoke(xv.rchTextBox, "ProcessCmdKey", New Message(), Keys.Control Or Keys.Z)
+                   xv.rchTextBox.Select(xv.rchTextBox.Text.IndexOf("Jones") + 5, 0)
+                   xv.rchTextBox.SelectedText = "s"
+                   ctrlZ()
+                   Assert.Contains("<Name>Jones</Name>", xv.rchTextBox.Text)
+                   ' The single undo is used: a second Ctrl+Z leaves the text as it is.
+                   ctrlZ()
+                   Assert.Contains("<Name>Jones</Name>", xv.rchTextBox.Text)
+                   main.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EnterInTheHintListWithNoItemChosenInsertsNothing()
+        Ui.Run(Sub()
+                   Dim main As frmMain = Nothing
+                   Dim xv As XMLView = OpenPane(main)
+                   xv.rchTextBox.Select(0, 0)
+                   Ui.Invoke(xv.btnListMbrs, "OnClick", EventArgs.Empty)
+                   xv.lstbxHints.SelectedIndex = -1
+                   Ui.Invoke(xv.lstbxHints, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                   Assert.StartsWith("<?xml ", xv.rchTextBox.Text)
+                   main.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ASchemaTreeShowsAnnotationAndChoiceOnce()
+        Ui.Run(Sub()
+                   Dim main As frmMain = Nothing
+                   Dim xv As XMLView = OpenPane(main)
+                   xv.PopulateTabs("<xs:schema xmlns:xs=""http://www.w3.org/2001/XMLSchema""><xs:annotation><xs:documentation>Shop</xs:documentation></xs:annotation>" & _
+                       "<xs:element name=""Shop""><xs:complexType><xs:sequence><xs:choice><xs:element name=""A"" type=""xs:string""/><xs:element name=""B"" type=""xs:string""/>" & _
+                       "</xs:choice></xs:sequence></xs:complexType></xs:element></xs:schema>", 0, "xsd")
+                   Dim root As TreeNode = xv.tvSchema.Nodes(0)
+                   Assert.Equal({"___annotation___", "Shop"}, root.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                   Assert.Equal(1, root.Nodes(0).Nodes.Count)
+                   Assert.Equal({"A", "B"}, root.Nodes(1).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                   main.Close()
+               End Sub)
+    End Sub
 End Class
 End Namespace
