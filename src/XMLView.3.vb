@@ -16,8 +16,9 @@ Partial Public Class XMLView
         'If passed, Except = 1 means tab content is populated elsewhere
         '               Except = 2 means database is populated elsewhere, huge tables take a long time
         '               Except = 3 means that datagrid is populated elsewhere, also huge databases
+        Dim sr As StreamReader = Nothing
         Try
-            Dim sr As StreamReader, str As String, j As Integer
+            Dim str As String, j As Integer
             Me.Refresh()
 
             ' When FileExtn is given, filename holds the text itself rather than a path. It is
@@ -299,6 +300,7 @@ Partial Public Class XMLView
             Me.btnFont.Image = StringImage(gifFont)
             Me.btnFont.Tag = "1"
         Catch ex As Exception
+            If sr IsNot Nothing Then sr.Close()
             MessageBox.Show(ex.Message, "XML opening Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         End Try
