@@ -82,6 +82,7 @@ Partial Public Class XMLView
     'used in lstbxHints_KeyDown and lstbxHints_DoubleClick
     Private Sub InsertHint2Text()
         Dim ils As Integer
+        If lstbxHints.SelectedItem Is Nothing Then Exit Sub
         With rchTextBox
             ils = .SelectionStart
             ' Mid(.Text, 1, ils) is exactly the text before the caret, since SelectionStart is a
@@ -90,9 +91,9 @@ Partial Public Class XMLView
                     Replace(lstbxHints.SelectedItem.ToString, "\n", vbLf) & _
                     Mid(.Text, ils + 1)
             .Refresh()
-            ' The caret is left before the inserted item.
+            ' The caret is left after the inserted item.
             .Select(ils, 0)
-            .SelectionStart = ils + 0
+            .SelectionStart = ils + Len(Replace(lstbxHints.SelectedItem.ToString, "\n", vbLf))
         End With
         lstbxHints.Visible = False
     End Sub
@@ -413,8 +414,9 @@ Partial Public Class XMLView
 #Region "Edit"
 
     Private Sub MenuEditUndo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEditUndo.Click
-        ' This restores directly, without the Tag check the toolbar button makes.
-        btnUndoClick()
+        ' The same Tag check as the toolbar button: the shortcut reaches this item even while it
+        ' shows disabled.
+        If btnUndo.Tag = "1" Then btnUndoClick()
     End Sub
 
     Private Sub MenuEditCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEditCut.Click
