@@ -48,12 +48,12 @@ Public Class DataGridMemoColumn
     End Function
 
     ''' <summary>
-    ''' Nothing happens for a cell that is not visible. Mono's DataGrid calls Edit several times for
-    ''' one click, the first before CurrentCellChanged records the cell's old value, so the editor
-    ''' opens once, after the click has been handled.
+    ''' Nothing happens for a cell that is not visible, nor in a read-only grid or column. Mono's
+    ''' DataGrid calls Edit several times for one click, the first before CurrentCellChanged
+    ''' records the cell's old value, so the editor opens once, after the click has been handled.
     ''' </summary>
     Protected Overrides Sub Edit(ByVal Source As CurrencyManager, ByVal Rownum As Integer, ByVal Bounds As Rectangle, ByVal [ReadOnly] As Boolean, ByVal InstantText As String, ByVal CellIsVisible As Boolean)
-        If CellIsVisible And EditRow < 0 Then
+        If CellIsVisible And EditRow < 0 And Not ([ReadOnly] Or Me.ReadOnly) Then
             EditSource = Source
             EditRow = Rownum
             Me.DataGridTableStyle.DataGrid.BeginInvoke(New MethodInvoker(AddressOf EditMemo))
@@ -129,6 +129,8 @@ Public Class DataGridMemoColumn
 
         ' Brushes come from the table style colours when the caller supplies none.
         Me.PaintText(g, Bounds, Text, backBrushLocal, foreBrushLocal, AlignToRight)
+        backBrushLocal.Dispose()
+        foreBrushLocal.Dispose()
 
     End Sub
 

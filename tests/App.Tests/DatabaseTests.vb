@@ -224,6 +224,32 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub ASortedOracleGridOpensNoMemoEditor()
+        Ui.Run(Sub()
+                   Dim main = Ui.OpenMain()
+                   OpenDb(main, True)
+                   main.tvwData.SelectedNode = main.tvwData.Nodes(0).Nodes(1).Nodes(0)
+                   Dim grid As DataGrid = main.DataGrid1
+                   ' A click on the NAME header sorts the grid, which leaves it read-only.
+                   Dim cell As Rectangle = grid.GetCellBounds(0, 1)
+                   Ui.Invoke(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, cell.X + 5, cell.Y - 5, 0))
+                   Dim opened As Boolean = False
+                   Dim shut As New System.Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
+                   AddHandler shut.Tick, Sub()
+                                             For Each f As Form In Application.OpenForms.OfType(Of frmMemoTxtBox)().ToList()
+                                                 opened = True
+                                                 f.Close()
+                                             Next
+                                         End Sub
+                   grid.CurrentCell = New DataGridCell(0, 2)
+                   Assert.False(Ui.WaitFor(Function() opened, 1))
+                   shut.Dispose()
+                   main.Close()
+               End Sub)
+        Assert.Empty(Ui.Dialogs)
+    End Sub
+
+    <Fact>
     Public Sub DownOnTheLastRowOfATableShownAfterAViewGoesToTheNewRow()
         Ui.Run(Sub()
                    Dim main = Ui.OpenMain()
