@@ -183,7 +183,7 @@ Namespace XMLConverter
             End If
 
             Dim originalRect As Rectangle = Bounds
-            Me.OldVal = Btn.Text
+            Me.OldVal = Me.GetText(GetColumnValueAtRow(Source, Rownum))
 
             If CellIsVisible Then
                 ' The button is inset by the margins. With margins of 1, a 100x20 cell gives a
@@ -220,16 +220,16 @@ Namespace XMLConverter
 
         Protected Overrides Function GetPreferredHeight(ByVal g As System.Drawing.Graphics, ByVal Value As Object) As Integer
             Debug.WriteLine("GetPreferredHeight()")
-            Dim Index As Integer = 0
+            Dim Index As Integer = -1
             Dim Lines As Integer = 0
             Dim bigstr As String = Me.GetText(Value)
 
-            ' The loop runs once more than the number of matches, so text without a match counts
+            ' The loop runs once more than the number of line feeds, so text without one counts
             ' as one line. Example: font height 13 with a margin of 1 gives 14.
-            Do While Not (Index = -1)
-                Index = bigstr.IndexOf("r\n", Index + 1)
+            Do
+                Index = bigstr.IndexOf(vbLf, Index + 1)
                 Lines += 1
-            Loop
+            Loop Until Index = -1
             Return Lines * DataGridTableStyle.DataGrid.Font.Height + Me.yMargin
         End Function
 
@@ -364,6 +364,8 @@ Namespace XMLConverter
             Dim backBrush As Brush = New SolidBrush(Me.DataGridTableStyle.BackColor)
             Dim foreBrush As Brush = New SolidBrush(Me.DataGridTableStyle.ForeColor)
             Me.PaintText(g, Bounds, Text, backBrush, foreBrush, AlignToRight)
+            backBrush.Dispose()
+            foreBrush.Dispose()
         End Sub
 
         Private Overloads Sub PaintText(ByVal g As Graphics, ByVal TextBounds As Rectangle, ByVal Text As String, ByVal BackBrush As Brush, ByVal ForeBrush As Brush, ByVal AlignToRight As Boolean)
@@ -393,6 +395,7 @@ Namespace XMLConverter
             g.FillRectangle(BackBrush, rect)
             rect.Offset(0, Me.yMargin)
             rect.Height -= Me.yMargin
+            textRect = rect
 
             g.DrawString(Text, DataGridTableStyle.DataGrid.Font, ForeBrush, textRect, format)
 
