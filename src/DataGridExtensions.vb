@@ -563,6 +563,8 @@ Namespace XMLConverter
             Dim backBrush As Brush = New SolidBrush(Me.DataGridTableStyle.BackColor)
             Dim foreBrush As Brush = New SolidBrush(Me.DataGridTableStyle.ForeColor)
             Me.Paint(g, Bounds, Source, RowNum, backBrush, foreBrush, AlignToRight)
+            backBrush.Dispose()
+            foreBrush.Dispose()
         End Sub
 
         Protected Overrides Sub Paint(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Source As CurrencyManager, ByVal RowNum As Integer, ByVal BackBrush As Brush, ByVal ForeBrush As Brush, ByVal AlignToRight As Boolean)
