@@ -71,11 +71,12 @@ Partial Public Class frmMain
     Public Function DecodeUTF8(ByVal SourceStr As String) As String
         Dim j As Long
         Dim i As Long
+        Dim k As Integer
         Dim iDest As Long
         Dim Tmp As String
         Dim DestStr As String
         Dim WasUTFEncoded As Boolean = False
-        ' Any character from 192 to 253 counts as a multi-byte lead. If none is found, the string
+        ' Any character from 192 to 253 may be a multi-byte lead. If none is found, the string
         ' is returned unchanged and the progress bar is not touched.
         For j = 192 To 253
             If InStr(SourceStr, Chr(j)) > 0 Then
@@ -98,6 +99,13 @@ Partial Public Class frmMain
                     prgrBarValue(SLnInt)
                 End If
                 Tmp = Mid(SourceStr, (i), 1)
+                ' A lead counts only when the continuation characters (128 to 191) it calls for
+                ' follow it; other text, such as a plain "é" of a file name, is kept as it is.
+                If Asc(Tmp) >= 192 And Asc(Tmp) < 254 Then
+                    For k = 1 To IIf(Asc(Tmp) < 224, 1, IIf(Asc(Tmp) < 240, 2, IIf(Asc(Tmp) < 248, 3, IIf(Asc(Tmp) < 252, 4, 5))))
+                        If Asc(Mid(SourceStr, i + k, 1) & " ") < 128 Or Asc(Mid(SourceStr, i + k, 1) & " ") > 191 Then Tmp = " "
+                    Next
+                End If
                 If Asc(Tmp) >= 192 And Asc(Tmp) < 254 Then
                     j = i  ' j is the index after the last valid character in the UTF string
                     If Asc(Tmp) >= 128 And Asc(Tmp) < 224 Then ' 2 Bytes unicode
@@ -254,8 +262,8 @@ Partial Public Class frmMain
 
                     If DGcolTypeName < 2 Then  ' alphanumeric/string
                         DBRowVals(i) = "?"
-                        ' Single quotes are replaced by a double-quote character before binding.
-                        DBRowParams(i) = Replace(DataGrid1.Item(DGrowNum, i), "'", Chr(34))
+                        ' The text is bound as it is, apostrophes included.
+                        DBRowParams(i) = CStr(DataGrid1.Item(DGrowNum, i))
                     ElseIf DGcolTypeName = 2 Then  ' date or datetime
                         Dim DateVal As String = CStr(DataGrid1.Item(DGrowNum, i))
                         DBRowParams(i) = DateVal
@@ -494,8 +502,9 @@ Partial Public Class frmMain
                 Exit Sub
             End If
         End If
-        ' Delete works only when the grid is not sorted and has rows.
-        If e.KeyValue = Keys.Delete And DataGrid1.Tag = "" And ds.Tables(0).Rows.Count > 0 Then
+        ' Delete works only when the grid is not sorted and the cursor is on one of its rows, not
+        ' on the blank new-row line.
+        If e.KeyValue = Keys.Delete And DataGrid1.Tag = "" And ds.Tables(0).Rows.Count > 0 And DataGrid1.CurrentRowIndex < ds.Tables(0).Rows.Count Then
             Dim rMsg As Integer = MessageBox.Show("Would you like to delete this record?", "XML Converter", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
             Dim dRow As DataRow
             If rMsg = DialogResult.OK Then

@@ -213,9 +213,17 @@ Public Class DatabaseTests
                    typeIn(1, 1, "OPERATIONS")
                    grid.CurrentCell = New DataGridCell(0, 1)
                    Assert.Equal("OPERATIONS", Exec("select name from dept where id = 20"))
+                   ' An apostrophe is stored as typed.
+                   typeIn(0, 1, "SALES 'A'")
+                   grid.CurrentCell = New DataGridCell(0, 0)
+                   Assert.Equal("SALES 'A'", Exec("select name from dept where id = 10"))
 
                    grid.CurrentCell = New DataGridCell(0, 0)
                    Ui.OnDialog("XML Converter", Ui.Press("OK"))
+                   Ui.Invoke(grid, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+                   Assert.Equal("20", Exec("select group_concat(id) from dept"))
+                   ' Delete on the blank new-row line asks nothing and deletes nothing.
+                   grid.CurrentCell = New DataGridCell(1, 0)
                    Ui.Invoke(grid, "OnKeyDown", New KeyEventArgs(Keys.Delete))
                    Assert.Equal("20", Exec("select group_concat(id) from dept"))
                    main.Close()
