@@ -213,6 +213,7 @@ Partial Public Class frmMain
                     ' A failed Open is not reported here. The command then fails on the closed
                     ' connection, and the outer Catch reports that error.
                     Try
+                        If dsConn IsNot Nothing Then dsConn.Close()
                         dsConn = New OleDbConnection(strConn)
                         dsConn.Open()
                     Catch exp As Exception
@@ -228,6 +229,7 @@ Partial Public Class frmMain
                         Try
                             .Cancel()
                         Catch expt As Exception
+                        Finally
                             .Dispose()
                         End Try
 
@@ -360,6 +362,7 @@ Partial Public Class frmMain
                             strStatement = "Drop " & sType & " " & strObjectName
 
                             Try
+                                If dsConn IsNot Nothing Then dsConn.Close()
                                 dsConn = New OleDbConnection(strConn)
                                 dsConn.Open()
                             Catch exp As Exception
@@ -375,12 +378,27 @@ Partial Public Class frmMain
                                 Try
                                     .Cancel()
                                 Catch expt As Exception
+                                Finally
                                     .Dispose()
                                 End Try
 
                             End With
 
                         ElseIf (dbType = 2 And objectType = 1) Then
+
+                            ' A MySQL view is a row of MySqlSet in TableSet.mdb (the tree's SQLViews
+                            ' are read from it), so dropping it deletes that row.
+                            Dim msCon As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & AppPath & "TableSet.mdb")
+                            msCon.Open()
+                            Dim msCmd As New OleDbCommand("Delete from MySqlSet where DBName=? and host=? and ViewName=?", msCon)
+                            msCmd.Parameters.AddWithValue("DBName", If(DatabaseXMLName, ""))
+                            msCmd.Parameters.AddWithValue("host", If(db_InitCtlg, ""))
+                            msCmd.Parameters.AddWithValue("ViewName", strObjectName)
+                            Try
+                                msCmd.ExecuteNonQuery()
+                            Finally
+                                msCon.Close()
+                            End Try
 
                         End If
 
@@ -521,6 +539,7 @@ Partial Public Class frmMain
 
 
                     Try
+                        If dsConn IsNot Nothing Then dsConn.Close()
                         dsConn = New OleDbConnection(strConn)
                         dsConn.Open()
                     Catch exp As Exception
@@ -537,6 +556,7 @@ Partial Public Class frmMain
                         Try
                             .Cancel()
                         Catch ex As Exception
+                        Finally
                             .Dispose()
                         End Try
 

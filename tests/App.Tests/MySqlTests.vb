@@ -115,6 +115,29 @@ Public Class MySqlTests
     End Sub
 
     <Fact>
+    Public Sub DropViewFromTheTreeMenuDeletesItsStoredRow()
+        MakeData()
+        Ui.Dialogs.Clear()
+        Ui.Run(Sub()
+                   Dim main = Ui.OpenMain()
+                   OpenMySql(main)
+                   main.tvwData.SelectedNode = main.tvwData.Nodes(0).Nodes(2).Nodes(0)
+                   Ui.OnDialog("Delete MySQL View", Ui.Press("Yes"))
+                   Ui.OnDialog("Delete MySQL View", Ui.Press("Yes"))
+                   Ui.OnDialog("Delete MySQL View", Ui.Press("OK"))
+                   Dim menu As ContextMenu = Ui.Field(main, "mnutvwData")
+                   Ui.Invoke(main, "mnutvwData_Popup", menu, EventArgs.Empty)
+                   menu.MenuItems(4).PerformClick()
+                   main.Close()
+                   main = Ui.OpenMain()
+                   OpenMySql(main)
+                   Assert.Equal(0, main.tvwData.Nodes(0).Nodes(2).Nodes.Count)
+                   main.Close()
+               End Sub)
+        Assert.Empty(Ui.Dialogs)
+    End Sub
+
+    <Fact>
     Public Sub CreateTableFromTheTreeMenuMakesTheTableOnTheServer()
         MakeData()
         Server("DROP TABLE IF EXISTS mt_new")
