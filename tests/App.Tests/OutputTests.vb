@@ -362,6 +362,26 @@ Public Class OutputTests
     End Sub
 
     <Fact>
+    Public Sub HtmlCodesKeepWhatFollowsAPlainAccentInTheSourceName()
+        Dim file As String = MakeSource(), xml As String = Nothing
+        Dim moved As String = Path.Combine(Path.GetDirectoryName(file), "Tromsø.mdb")
+        IO.File.Move(file, moved)
+        Ui.Dialogs.Clear()
+        Ui.Run(Sub()
+                   Dim main As frmMain = OpenSource(moved, "Items", "Shops")
+                   UTF8 = False
+                   main.MenuItem11.PerformClick()
+                   xml = Target(main)
+                   CloseMain(main)
+               End Sub)
+        Assert.Contains(".mdb"">" & vbLf & "<table name=""Items"">", xml)
+        Assert.Contains("<City>Troms&#248;</City>", xml)
+        ' The name's own ø is written to Temp.xml as a lone byte, which the editor's schema check
+        ' names; what follows it must stay.
+        Assert.Empty(Ui.Dialogs.Where(Function(d) Not d.StartsWith("XSD Schema Validation Error")))
+    End Sub
+
+    <Fact>
     Public Sub SettingsFromTheDialogsAreSavedOnCloseAndReadOnTheNextStart()
         Ui.Dialogs.Clear()
         Dim after As String = Nothing
