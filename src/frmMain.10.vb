@@ -19,6 +19,7 @@ Partial Public Class frmMain
         Dim selStr As String
         Dim aNode As TreeNode
         Try
+            If dsConn IsNot Nothing Then dsConn.Close()
             dsConn = New OleDbConnection(strConn)
             da = New OleDbDataAdapter
             ' Renaming the adapter's default "Table" mapping makes the filled table reachable as
@@ -76,6 +77,7 @@ Partial Public Class frmMain
         Dim da As OleDbDataAdapter
         ' Obtain a data adapter object. ADO.NET
         ' uses the data adapter to transfer data to and from the data set.
+        If dsConn IsNot Nothing Then dsConn.Close()
         dsConn = New OleDbConnection(strConn)
         da = New OleDbDataAdapter
         da.TableMappings.Add("Table", tableName)

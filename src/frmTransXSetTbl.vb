@@ -203,16 +203,20 @@ Partial Class frmTransXSetTbl
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
 
         Dim s As String
+        ' The delete and the inserts are one transaction, so a failed one keeps the old settings.
+        Dim trans As OleDbTransaction = cnTransX.BeginTransaction()
         Try
             ' The stored rows for this file and table are removed first, so the inserts below
             ' replace the settings instead of adding to them.
             s = "Delete from Sets where fileName=? and tableName=?"
             Dim cmd As New OleDbCommand(s, cnTransX)
+            cmd.Transaction = trans
             cmd.Parameters.AddWithValue("@fileName", If(strPath, String.Empty))
             cmd.Parameters.AddWithValue("@tableName", If(Replace(tableName, "'", Chr(34)), String.Empty))
             cmd.ExecuteNonQuery()
             cmd.Cancel()
         Catch ex As Exception
+            trans.Rollback()
             MessageBox.Show("Cannot save Table Settings for TransX Schema." & vbLf & ex.Message, "XML Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End Try
@@ -263,9 +267,17 @@ Partial Class frmTransXSetTbl
 
             cmd.CommandText = s
             cmd.Connection = cnTransX
-            cmd.ExecuteNonQuery()
+            cmd.Transaction = trans
+            Try
+                cmd.ExecuteNonQuery()
+            Catch ex As Exception
+                trans.Rollback()
+                MessageBox.Show("Cannot save Table Settings for TransX Schema." & vbLf & ex.Message, "XML Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End Try
 
         Next
+        trans.Commit()
 
         Me.dsTransX.Dispose()
         Me.dbAdaptr.Dispose()

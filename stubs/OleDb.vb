@@ -90,7 +90,7 @@ Namespace System.Data.OleDb
         End Sub
 
         Protected Overrides Function BeginDbTransaction(ByVal isolationLevel As IsolationLevel) As DbTransaction
-            Throw New NotSupportedException()
+            Return New OleDbTransaction(Me)
         End Function
 
         Protected Overrides Function CreateDbCommand() As DbCommand
@@ -122,6 +122,39 @@ Namespace System.Data.OleDb
             Next
             Return t
         End Function
+    End Class
+
+    ''' <summary>BEGIN on the connection's engine, then COMMIT or ROLLBACK: every command of the
+    ''' connection runs inside it until then.</summary>
+    Public NotInheritable Class OleDbTransaction
+        Inherits DbTransaction
+
+        Private ReadOnly conn As OleDbConnection
+
+        Friend Sub New(ByVal connection As OleDbConnection)
+            conn = connection
+            conn.Engine.Execute("BEGIN", New List(Of OleDbParameter))
+        End Sub
+
+        Protected Overrides ReadOnly Property DbConnection() As DbConnection
+            Get
+                Return conn
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property IsolationLevel() As IsolationLevel
+            Get
+                Return IsolationLevel.Serializable
+            End Get
+        End Property
+
+        Public Overrides Sub Commit()
+            conn.Engine.Execute("COMMIT", New List(Of OleDbParameter))
+        End Sub
+
+        Public Overrides Sub Rollback()
+            conn.Engine.Execute("ROLLBACK", New List(Of OleDbParameter))
+        End Sub
     End Class
 
     Public NotInheritable Class OleDbCommand
