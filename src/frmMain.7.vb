@@ -92,7 +92,8 @@ Partial Public Class frmMain
                 End If
                 dataPath = AppPath & "TempXML.xml"
                 GlobModl.tableName = tblNames(k)
-                newTagName = newTagName + GlobModl.tableName + ", "
+                ' Named as the table's tags are below: no $ or apostrophe, encoded, a space as _.
+                newTagName = newTagName + Replace(XmlConvert.EncodeName(Replace(Replace(GlobModl.tableName, "$", ""), "'", "")), "_x0020_", "_") + ", "
                 Call ConnectToData()
                 ' In scenario mode, the layout rows for this file and table are read from ScnrSets
                 ' in ColIdx order. A failed createScenario hides the progress bar and the viewer
@@ -563,8 +564,9 @@ Partial Public Class frmMain
                 If i > 0 Then
                     ' The DTD goes right after the first line, the XML declaration. The root
                     ' element is declared to hold any number of the table sequence, with the
-                    ' trailing ", " cut from newTagName, so "A, B, " gives ((A, B)*).
-                    Header = Mid(Header, 1, i) & "<!DOCTYPE DTDSchema [" & Chr(10) & IIf(RidDBtags And nno = 1, "", "<!ELEMENT " & EndTag(1, 0) & " ((" & Mid(newTagName, 1, Len(newTagName) - 2) & ")*)>" & Chr(10)) & XMLVw.rchTextBox.Text & "]>" & Chr(10) & Mid(Header, i + 1)
+                    ' trailing ", " cut from newTagName, so "A, B, " gives ((A, B)*). Its encoded
+                    ' spaces become _ as they did in the tags.
+                    Header = Mid(Header, 1, i) & "<!DOCTYPE DTDSchema [" & Chr(10) & IIf(RidDBtags And nno = 1, "", "<!ELEMENT " & EndTag(1, 0) & " ((" & Mid(newTagName, 1, Len(newTagName) - 2) & ")*)>" & Chr(10)) & Replace(XMLVw.rchTextBox.Text, "_x0020_", "_") & "]>" & Chr(10) & Mid(Header, i + 1)
                     h = FreeFile()
                     FileOpen(h, AppPath & "Temp.xml", OpenMode.Binary)
                     FilePut(h, Header)

@@ -321,6 +321,29 @@ Public Class OutputTests
     End Sub
 
     <Fact>
+    Public Sub CreateXmlWithTheDtdNamesTablesAsTheirTags()
+        ' A table named with a space: its root declaration and its own declarations name its tags.
+        Dim file As String = MakeSource(), xml As String = Nothing
+        Using c As New SqliteConnection("Data Source=" & file)
+            c.Open()
+            Call New SqliteCommand("CREATE TABLE [Old Shops] (Code Text(10)); INSERT INTO [Old Shops] VALUES ('S0');", c).ExecuteNonQuery()
+        End Using
+        Ui.Dialogs.Clear()
+        Ui.Run(Sub()
+                   Dim main As frmMain = OpenSource(file, "Items", "Old Shops")
+                   SetOption(main, "rbWrit4", True)
+                   main.MenuItem11.PerformClick()
+                   xml = Target(main)
+                   CloseMain(main)
+               End Sub)
+        Assert.Contains("<!ELEMENT database ((Items, Old_Shops)*)>" & vbLf & "<!ELEMENT  Items.table (Items)+ > ", xml)
+        Assert.Contains("<!ELEMENT  Old_Shops.table (Old_Shops)+ > ", xml)
+        Assert.Contains("  <Old_Shops>" & vbLf & "    <Code>S0</Code>", xml)
+        Call New System.Xml.XmlDocument().LoadXml(xml)
+        Assert.Empty(Ui.Dialogs)
+    End Sub
+
+    <Fact>
     Public Sub TagsAndValueOptionsShapeTheXml()
         Dim file As String = MakeSource(), xml As New List(Of String)
         Ui.Dialogs.Clear()
