@@ -543,6 +543,8 @@ Partial Public Class frmMain
                     End If
                     temp1.Clear()
                 Catch ex4 As Exception
+                    ' The reader was made on this stream: closing it frees Temp.xml.
+                    If Not ciFile Is Nothing Then ciFile.Close()
                     prgrBar.Visible = False
                     lblPrg.Visible = False
                     MessageBox.Show(ex4.Message & Chr(10) & "Please adjust your XML tags schema.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
