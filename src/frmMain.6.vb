@@ -237,8 +237,12 @@ Partial Public Class frmMain
                             DbCmTableSet.ExecuteNonQuery()
                             DbCmTableSet.Cancel()
                         Catch Exc As Exception
-                            ' A failure while filling TempSet ends the method without a message.
-                            Exit Sub
+                            ' A failure while filling TempSet closes the connections and goes to
+                            ' the outer handler, which reports it.
+                            DbRdr.Close()
+                            DbConnection.Close()
+                            DbTableSet.Close()
+                            Throw
                         End Try
                     Else
                         Try
@@ -285,7 +289,10 @@ Partial Public Class frmMain
                                 DbCmTableSet.Cancel()
                             Next
                         Catch Exc As Exception
-                            Exit Sub
+                            DbRdr.Close()
+                            DbConnection.Close()
+                            DbTableSet.Close()
+                            Throw
                         End Try
                     End If
 
@@ -390,7 +397,10 @@ Partial Public Class frmMain
                         DbCmTableSet.Cancel()
                         DbDataSet.Dispose()
                     Catch Exc As Exception
-                        Exit Sub
+                        DbRdr.Close()
+                        DbConnection.Close()
+                        DbTableSet.Close()
+                        Throw
                     End Try
 
                 Else
