@@ -28,8 +28,8 @@ Partial Public Class frmMain
         ActiveTbl = IIf(DataGrid1.Visible And fType = 5, DataGrid1.DataMember.ToString, "")
         TagNo = ""
 
-        ' False is returned only when no table is checked. A caught exception still reaches the
-        ' final Return True after its message box.
+        ' False is returned when no table is checked, and after the message box of a caught
+        ' exception.
         nTables = DefineCheckedTbls()
         If nTables = 0 Then Return False
 
@@ -95,7 +95,12 @@ Partial Public Class frmMain
                         .SelectCommand = cmd
 
                         '---Set columns collection
-                        .Fill(d)
+                        Try
+                            .Fill(d)
+                        Catch ex As Exception
+                            cn.Close()
+                            Throw
+                        End Try
                         .Dispose()
                     End With
                     cmd.Cancel()
@@ -492,6 +497,7 @@ Partial Public Class frmMain
             MessageBox.Show(ex.Message & ControlChars.Lf & _
                 "Exception when creating XSL file", _
                 "Error")
+            Return False
         End Try
         Return True
     End Function

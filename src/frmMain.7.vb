@@ -119,7 +119,12 @@ Partial Public Class frmMain
                     objCommand.Parameters.AddWithValue("@fileName", strPath)
                     objCommand.Parameters.AddWithValue("@tableName", Replace(GlobModl.tableName, "'", """"))
                     OleDbDataAdapter.SelectCommand = objCommand
-                    OleDbDataAdapter.Fill(dsV)
+                    Try
+                        OleDbDataAdapter.Fill(dsV)
+                    Catch ex8 As Exception
+                        OleDbConnection.Close()
+                        Throw
+                    End Try
                     OleDbDataAdapter.Dispose()
                     OleDbDataAdapter = Nothing
                     objCommand.Cancel()
