@@ -482,7 +482,9 @@ Partial Public Class frmMain
                                 RelRownum = rowLev + 2
                                 strRd = IIf(rowLev = 0, Mid(tmpstr, 1), Mid(tmpstr, 1, RelRownum))
                                 ' The StartTag text is reduced to one name-shaped token: quotes
-                                ' and ? are removed, and spaces and = become underscores.
+                                ' and ? are removed, and spaces and = become underscores. A row
+                                ' with content (MappMeth 3) has an end tag, renamed to the same.
+                                If InStr(strRd, "  <" & tagTableName & " ") > 0 Then strRd = Replace(strRd, "</" & tagTableName & ">", "</" & Replace(Replace(Replace(StartTag(3, ncnt, ""), """", ""), " ", "_"), "=", "_") & ">")
                                 strRd = Replace(strRd, "  <" & tagTableName & " ", "  <" & Replace(Replace(Replace(StartTag(3, ncnt, ""), """", ""), " ", "_"), "=", "_") & " ")
                                 Secun = 1
                                 For Each setColumn In ds.Tables.Item(GlobModl.tableName).Columns

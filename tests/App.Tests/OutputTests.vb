@@ -345,7 +345,7 @@ Public Class OutputTests
 
     <Fact>
     Public Sub TagsAndValueOptionsShapeTheXml()
-        Dim file As String = MakeSource(), xml As New List(Of String)
+        Dim file As String = MakeSource(), xml As New List(Of String), content As String = Nothing
         Ui.Dialogs.Clear()
         Ui.Run(Sub()
                    Dim main As frmMain = OpenSource(file, "Items", "Shops")
@@ -353,6 +353,10 @@ Public Class OutputTests
                    SetTags(main, True, "cbxRecord1", "row", "cbxRecord2", "")
                    main.MenuItem11.PerformClick()
                    xml.Add(Target(main))
+                   SetOption(main, "rbMapp3", True)
+                   main.MenuItem11.PerformClick()
+                   content = Target(main)
+                   SetOption(main, "rbMapp1", True)
                    SetTags(main, True, "cbxField1", "col name=", "cbxField3", "type=", "cbxField4", "ColumnDataType")
                    main.MenuItem11.PerformClick()
                    xml.Add(Target(main))
@@ -369,6 +373,9 @@ Public Class OutputTests
         Assert.Contains("<?xml-stylesheet type=""text/xsl"" href=""shop.mdb.xsl""?>", xml(0))
         Assert.Contains("<table name=""Items"">" & vbLf & "  <row>" & vbLf & "    <Id>1</Id>" & vbLf & "    <Name>Pen</Name>", xml(0))
         Assert.Contains("<table name=""Shops"">" & vbLf & "  <row>" & vbLf & "    <Code>S1</Code>", xml(0))
+        ' A row with content ends under its record tag too.
+        Assert.Contains(vbLf & "  <row Code=""S1"">Tromsø</row>" & vbLf & "</table>", content)
+        Call New System.Xml.XmlDocument().LoadXml(content)
         ' Field tags drop it.
         Assert.DoesNotContain("xml-stylesheet", xml(1))
         Assert.Contains("  <row>" & vbLf & "    <col name=""Id"" type=""Int32"">2</col>" & vbLf & _
