@@ -500,7 +500,11 @@ Partial Public Class frmMain
                         tmpstr = Mid(tmpstr, RelRownum)
                         ncnt = ncnt + 1
                     Loop
-                    ws = Replace(ws, Chr(13) & Chr(10) & IIf(MappMeth = 1, Chr(13), ""), "")
+                    ' The cuts above leave CR LF (and, for MappMeth 1, CR) where one row joins the
+                    ' next or the rows end: only there is it removed, so a value keeps its own line
+                    ' breaks. The next row's start is added for the search and cut off again.
+                    ws = Replace(ws & Chr(10) & "  <", Chr(13) & Chr(10) & IIf(MappMeth = 1, Chr(13), "") & Chr(10) & "  <", Chr(10) & "  <")
+                    ws = Mid(ws, 1, Len(ws) - 4)
                     Header = Mid(Header, 1, j - 1) & ws & IIf(WritMeth = 5, Chr(10) & "</dataset>" & Chr(10), "") & Mid(Header, i1)
                 End If
                 strXML = strXML & Header & Chr(10)
