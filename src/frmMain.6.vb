@@ -368,21 +368,21 @@ Partial Public Class frmMain
                                          DbRow.Item("ColumnName").ToString & Chr(34) & " type=" & Chr(34) & _
                                          DbRow.Item("Type").ToString & Chr(34)
                                 If Not (DbRow.Item("Constant").ToString = String.Empty) Then
-                                    XTable = XTable & " constant=" & Chr(34) & DbRow.Item("Constant").ToString & Chr(34)
+                                    XTable = XTable & " constant=" & Chr(34) & Replace(Replace(Replace(DbRow.Item("Constant").ToString, "&", "&amp;"), "<", "&lt;"), Chr(34), "&quot;") & Chr(34)
                                 End If
                                 If Not (DbRow.Item("Virtual").ToString = String.Empty) Then
                                     XTable = XTable & " virtual=" & Chr(34) & DbRow.Item("Virtual").ToString & Chr(34)
                                 End If
                                 If Not (DbRow.Item("Translate_").ToString = String.Empty) Then
-                                    XTable = XTable & " translate=" & Chr(34) & DbRow.Item("Translate_").ToString & Chr(34)
+                                    XTable = XTable & " translate=" & Chr(34) & Replace(Replace(Replace(DbRow.Item("Translate_").ToString, "&", "&amp;"), "<", "&lt;"), Chr(34), "&quot;") & Chr(34)
                                 End If
 
                                 If Not (DbRow.Item("Query").ToString = String.Empty) Then
-                                    ' Double quotes in the query text become single quotes. Each
-                                    ' line break is followed by three tabs so continuation lines
-                                    ' sit under the query element.
+                                    ' Double quotes in the query text become single quotes, and & and
+                                    ' < are escaped. Each line break is followed by three tabs so
+                                    ' continuation lines sit under the query element.
                                     XTable = XTable & ">" & vbLf & vbTab & vbTab & "<query>" & _
-                                             Replace(Replace(DbRow.Item("Query").ToString, Chr(34), "'"), vbLf, vbLf & vbTab & vbTab & vbTab)
+                                             Replace(Replace(Replace(Replace(DbRow.Item("Query").ToString, "&", "&amp;"), "<", "&lt;"), Chr(34), "'"), vbLf, vbLf & vbTab & vbTab & vbTab)
                                     XTable = XTable & vbLf & vbTab & vbTab & "</query>" & vbLf & vbTab & "</column>" & vbLf
                                 Else
                                     XTable = XTable & " />" & vbLf

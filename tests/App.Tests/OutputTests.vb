@@ -170,7 +170,7 @@ Public Class OutputTests
                            grid.CurrentCell = New DataGridCell(0, 5)
                            CType(grid.TableStyles(0).GridColumnStyles(5), DataGridTextBoxColumn).TextBox.Text = "1"
                            grid.CurrentCell = New DataGridCell(1, 0)
-                           CType(Ui.Field(f, "dsTransX"), DataSet).Tables("TempSet").Rows(0)("Query") = "select Id from Items"
+                           CType(Ui.Field(f, "dsTransX"), DataSet).Tables("TempSet").Rows(0)("Query") = "select Id from Items where Id < 2"
                            Ui.Press("OK")(f)
                        End Sub)
                    Ui.OnDialog("Table Settings for TransX Schema",
@@ -185,7 +185,7 @@ Public Class OutputTests
         Assert.Equal("Code,City", second)
         Assert.Equal(vbLf & "<lookup-key>" & vbLf & vbTab & "<column name=""Id"" />" & vbLf & "</lookup-key>" & vbLf & _
             "<columns>" & vbLf & vbTab & "<column name=""Id"" type=""date"">" & vbLf & vbTab & vbTab & _
-            "<query>select Id from Items" & vbLf & vbTab & vbTab & "</query>" & vbLf & vbTab & "</column>" & vbLf & _
+            "<query>select Id from Items where Id &lt; 2" & vbLf & vbTab & vbTab & "</query>" & vbLf & vbTab & "</column>" & vbLf & _
             vbTab & "<column name=""Name"" type=""string"" />" & vbLf & vbTab & "<column name=""Price"" type=""number"" />" & vbLf & _
             vbTab & "<column name=""Note"" type=""string"" />" & vbLf & "</columns>" & vbLf & vbLf & "<lookup-key/>" & vbLf & _
             "<columns>" & vbLf & vbTab & "<column name=""Code"" type=""string"" />" & vbLf & _
