@@ -92,7 +92,8 @@ Partial Public Class frmMain
                 End If
                 dataPath = AppPath & "TempXML.xml"
                 GlobModl.tableName = tblNames(k)
-                newTagName = newTagName + GlobModl.tableName + ", "
+                ' Named as the table's tags are below: no $ or apostrophe, encoded, a space as _.
+                newTagName = newTagName + Replace(XmlConvert.EncodeName(Replace(Replace(GlobModl.tableName, "$", ""), "'", "")), "_x0020_", "_") + ", "
                 Call ConnectToData()
                 ' In scenario mode, the layout rows for this file and table are read from ScnrSets
                 ' in ColIdx order. A failed createScenario hides the progress bar and the viewer
@@ -118,7 +119,12 @@ Partial Public Class frmMain
                     objCommand.Parameters.AddWithValue("@fileName", strPath)
                     objCommand.Parameters.AddWithValue("@tableName", Replace(GlobModl.tableName, "'", """"))
                     OleDbDataAdapter.SelectCommand = objCommand
-                    OleDbDataAdapter.Fill(dsV)
+                    Try
+                        OleDbDataAdapter.Fill(dsV)
+                    Catch ex8 As Exception
+                        OleDbConnection.Close()
+                        Throw
+                    End Try
                     OleDbDataAdapter.Dispose()
                     OleDbDataAdapter = Nothing
                     objCommand.Cancel()
@@ -476,7 +482,9 @@ Partial Public Class frmMain
                                 RelRownum = rowLev + 2
                                 strRd = IIf(rowLev = 0, Mid(tmpstr, 1), Mid(tmpstr, 1, RelRownum))
                                 ' The StartTag text is reduced to one name-shaped token: quotes
-                                ' and ? are removed, and spaces and = become underscores.
+                                ' and ? are removed, and spaces and = become underscores. A row
+                                ' with content (MappMeth 3) has an end tag, renamed to the same.
+                                If InStr(strRd, "  <" & tagTableName & " ") > 0 Then strRd = Replace(strRd, "</" & tagTableName & ">", "</" & Replace(Replace(Replace(StartTag(3, ncnt, ""), """", ""), " ", "_"), "=", "_") & ">")
                                 strRd = Replace(strRd, "  <" & tagTableName & " ", "  <" & Replace(Replace(Replace(StartTag(3, ncnt, ""), """", ""), " ", "_"), "=", "_") & " ")
                                 Secun = 1
                                 For Each setColumn In ds.Tables.Item(GlobModl.tableName).Columns
@@ -492,7 +500,11 @@ Partial Public Class frmMain
                         tmpstr = Mid(tmpstr, RelRownum)
                         ncnt = ncnt + 1
                     Loop
-                    ws = Replace(ws, Chr(13) & Chr(10) & IIf(MappMeth = 1, Chr(13), ""), "")
+                    ' The cuts above leave CR LF (and, for MappMeth 1, CR) where one row joins the
+                    ' next or the rows end: only there is it removed, so a value keeps its own line
+                    ' breaks. The next row's start is added for the search and cut off again.
+                    ws = Replace(ws & Chr(10) & "  <", Chr(13) & Chr(10) & IIf(MappMeth = 1, Chr(13), "") & Chr(10) & "  <", Chr(10) & "  <")
+                    ws = Mid(ws, 1, Len(ws) - 4)
                     Header = Mid(Header, 1, j - 1) & ws & IIf(WritMeth = 5, Chr(10) & "</dataset>" & Chr(10), "") & Mid(Header, i1)
                 End If
                 strXML = strXML & Header & Chr(10)
@@ -542,6 +554,8 @@ Partial Public Class frmMain
                     End If
                     temp1.Clear()
                 Catch ex4 As Exception
+                    ' The reader was made on this stream: closing it frees Temp.xml.
+                    If Not ciFile Is Nothing Then ciFile.Close()
                     prgrBar.Visible = False
                     lblPrg.Visible = False
                     MessageBox.Show(ex4.Message & Chr(10) & "Please adjust your XML tags schema.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -563,8 +577,9 @@ Partial Public Class frmMain
                 If i > 0 Then
                     ' The DTD goes right after the first line, the XML declaration. The root
                     ' element is declared to hold any number of the table sequence, with the
-                    ' trailing ", " cut from newTagName, so "A, B, " gives ((A, B)*).
-                    Header = Mid(Header, 1, i) & "<!DOCTYPE DTDSchema [" & Chr(10) & IIf(RidDBtags And nno = 1, "", "<!ELEMENT " & EndTag(1, 0) & " ((" & Mid(newTagName, 1, Len(newTagName) - 2) & ")*)>" & Chr(10)) & XMLVw.rchTextBox.Text & "]>" & Chr(10) & Mid(Header, i + 1)
+                    ' trailing ", " cut from newTagName, so "A, B, " gives ((A, B)*). Its encoded
+                    ' spaces become _ as they did in the tags.
+                    Header = Mid(Header, 1, i) & "<!DOCTYPE DTDSchema [" & Chr(10) & IIf(RidDBtags And nno = 1, "", "<!ELEMENT " & EndTag(1, 0) & " ((" & Mid(newTagName, 1, Len(newTagName) - 2) & ")*)>" & Chr(10)) & Replace(XMLVw.rchTextBox.Text, "_x0020_", "_") & "]>" & Chr(10) & Mid(Header, i + 1)
                     h = FreeFile()
                     FileOpen(h, AppPath & "Temp.xml", OpenMode.Binary)
                     FilePut(h, Header)

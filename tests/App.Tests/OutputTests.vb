@@ -170,7 +170,7 @@ Public Class OutputTests
                            grid.CurrentCell = New DataGridCell(0, 5)
                            CType(grid.TableStyles(0).GridColumnStyles(5), DataGridTextBoxColumn).TextBox.Text = "1"
                            grid.CurrentCell = New DataGridCell(1, 0)
-                           CType(Ui.Field(f, "dsTransX"), DataSet).Tables("TempSet").Rows(0)("Query") = "select Id from Items"
+                           CType(Ui.Field(f, "dsTransX"), DataSet).Tables("TempSet").Rows(0)("Query") = "select Id from Items where Id < 2"
                            Ui.Press("OK")(f)
                        End Sub)
                    Ui.OnDialog("Table Settings for TransX Schema",
@@ -185,7 +185,7 @@ Public Class OutputTests
         Assert.Equal("Code,City", second)
         Assert.Equal(vbLf & "<lookup-key>" & vbLf & vbTab & "<column name=""Id"" />" & vbLf & "</lookup-key>" & vbLf & _
             "<columns>" & vbLf & vbTab & "<column name=""Id"" type=""date"">" & vbLf & vbTab & vbTab & _
-            "<query>select Id from Items" & vbLf & vbTab & vbTab & "</query>" & vbLf & vbTab & "</column>" & vbLf & _
+            "<query>select Id from Items where Id &lt; 2" & vbLf & vbTab & vbTab & "</query>" & vbLf & vbTab & "</column>" & vbLf & _
             vbTab & "<column name=""Name"" type=""string"" />" & vbLf & vbTab & "<column name=""Price"" type=""number"" />" & vbLf & _
             vbTab & "<column name=""Note"" type=""string"" />" & vbLf & "</columns>" & vbLf & vbLf & "<lookup-key/>" & vbLf & _
             "<columns>" & vbLf & vbTab & "<column name=""Code"" type=""string"" />" & vbLf & _
@@ -330,8 +330,31 @@ Public Class OutputTests
     End Sub
 
     <Fact>
+    Public Sub CreateXmlWithTheDtdNamesTablesAsTheirTags()
+        ' A table named with a space: its root declaration and its own declarations name its tags.
+        Dim file As String = MakeSource(), xml As String = Nothing
+        Using c As New SqliteConnection("Data Source=" & file)
+            c.Open()
+            Call New SqliteCommand("CREATE TABLE [Old Shops] (Code Text(10)); INSERT INTO [Old Shops] VALUES ('S0');", c).ExecuteNonQuery()
+        End Using
+        Ui.Dialogs.Clear()
+        Ui.Run(Sub()
+                   Dim main As frmMain = OpenSource(file, "Items", "Old Shops")
+                   SetOption(main, "rbWrit4", True)
+                   main.MenuItem11.PerformClick()
+                   xml = Target(main)
+                   CloseMain(main)
+               End Sub)
+        Assert.Contains("<!ELEMENT database ((Items, Old_Shops)*)>" & vbLf & "<!ELEMENT  Items.table (Items)+ > ", xml)
+        Assert.Contains("<!ELEMENT  Old_Shops.table (Old_Shops)+ > ", xml)
+        Assert.Contains("  <Old_Shops>" & vbLf & "    <Code>S0</Code>", xml)
+        Call New System.Xml.XmlDocument().LoadXml(xml)
+        Assert.Empty(Ui.Dialogs)
+    End Sub
+
+    <Fact>
     Public Sub TagsAndValueOptionsShapeTheXml()
-        Dim file As String = MakeSource(), xml As New List(Of String)
+        Dim file As String = MakeSource(), xml As New List(Of String), content As String = Nothing
         Ui.Dialogs.Clear()
         Ui.Run(Sub()
                    Dim main As frmMain = OpenSource(file, "Items", "Shops")
@@ -339,6 +362,10 @@ Public Class OutputTests
                    SetTags(main, True, "cbxRecord1", "row", "cbxRecord2", "")
                    main.MenuItem11.PerformClick()
                    xml.Add(Target(main))
+                   SetOption(main, "rbMapp3", True)
+                   main.MenuItem11.PerformClick()
+                   content = Target(main)
+                   SetOption(main, "rbMapp1", True)
                    SetTags(main, True, "cbxField1", "col name=", "cbxField3", "type=", "cbxField4", "ColumnDataType")
                    main.MenuItem11.PerformClick()
                    xml.Add(Target(main))
@@ -362,6 +389,9 @@ Public Class OutputTests
         Assert.Contains("<?xml-stylesheet type=""text/xsl"" href=""shop.mdb.xsl""?>", xml(0))
         Assert.Contains("<table name=""Items"">" & vbLf & "  <row>" & vbLf & "    <Id>1</Id>" & vbLf & "    <Name>Pen</Name>", xml(0))
         Assert.Contains("<table name=""Shops"">" & vbLf & "  <row>" & vbLf & "    <Code>S1</Code>", xml(0))
+        ' A row with content ends under its record tag too.
+        Assert.Contains(vbLf & "  <row Code=""S1"">Tromsø</row>" & vbLf & "</table>", content)
+        Call New System.Xml.XmlDocument().LoadXml(content)
         ' Field tags drop it.
         Assert.DoesNotContain("xml-stylesheet", xml(1))
         Assert.Contains("  <row>" & vbLf & "    <col name=""Id"" type=""Int32"">2</col>" & vbLf & _
