@@ -133,6 +133,10 @@ Public Class XMLViewTests
                    Dim xv As XMLView = OpenPane(main)
                    xv.rchTextBox.Select(0, 0)
                    Ui.Invoke(xv.btnListMbrs, "OnClick", EventArgs.Empty)
+                   ' Enter with no hint chosen inserts nothing.
+                   xv.lstbxHints.SelectedIndex = -1
+                   Ui.Invoke(xv.lstbxHints, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                   Assert.StartsWith("<?xml ", xv.rchTextBox.Text)
                    xv.lstbxHints.SelectedIndex = 1
                    Ui.Invoke(xv.lstbxHints, "OnDoubleClick", EventArgs.Empty)
                    Assert.StartsWith("<![CDATA[" & vbLf & "any characters (including markup)" & vbLf & "]]><?xml ", xv.rchTextBox.Text)
@@ -241,20 +245,6 @@ Public Class XMLViewTests
                    ' The single undo is used: a second Ctrl+Z leaves the text as it is.
                    ctrlZ()
                    Assert.Contains("<Name>Jones</Name>", xv.rchTextBox.Text)
-                   main.Close()
-               End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub EnterInTheHintListWithNoItemChosenInsertsNothing()
-        Ui.Run(Sub()
-                   Dim main As frmMain = Nothing
-                   Dim xv As XMLView = OpenPane(main)
-                   xv.rchTextBox.Select(0, 0)
-                   Ui.Invoke(xv.btnListMbrs, "OnClick", EventArgs.Empty)
-                   xv.lstbxHints.SelectedIndex = -1
-                   Ui.Invoke(xv.lstbxHints, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-                   Assert.StartsWith("<?xml ", xv.rchTextBox.Text)
                    main.Close()
                End Sub)
     End Sub
