@@ -17,7 +17,7 @@ namespace XmlConverter
             ProcessNode(doc, XmlTemplateFilePath);
             return doc.InnerXml;
         }
-        private bool NeedToProccess(string s)
+        private bool NeedToProcess(string s)
         {
             // Five characters is the minimum for "[[", at least one inner character and "]]". Only
             // the whole value is checked, so a placeholder inside longer text is left untouched.
@@ -35,7 +35,7 @@ namespace XmlConverter
         {
             // For text, CDATA and comment nodes the Value is the content. For elements and
             // documents it is null and fails the check.
-            if (NeedToProccess(n.Value))
+            if (NeedToProcess(n.Value))
             {
                 // The value starts empty, so a failed lookup, or one that returns null, clears the
                 // placeholder rather than leaving it in place.
@@ -52,7 +52,7 @@ namespace XmlConverter
             {
                 foreach (XmlAttribute attr in n.Attributes)
                 {
-                    if (NeedToProccess(attr.Value))
+                    if (NeedToProcess(attr.Value))
                     {
                         string val = "";
                         try
