@@ -7,14 +7,14 @@ namespace XmlConverter
 {
     class XmlConverter
     {
-        public string ConvertXml(string XmlInput, string XmlTemplateFilePath)
+        public string ConvertXml(string XmlInput, string XmlSourceFilePath)
         {
             XmlDocument doc = new XmlDocument();
             // A null resolver stops external DTDs and entities from being fetched while the
             // template is parsed.
             doc.XmlResolver = null;
             doc.LoadXml(XmlInput);
-            ProcessNode(doc, XmlTemplateFilePath);
+            ProcessNode(doc, XmlSourceFilePath);
             return doc.InnerXml;
         }
         private bool NeedToProcess(string s)
@@ -31,7 +31,7 @@ namespace XmlConverter
             }
             return false;
         }
-        private void ProcessNode(XmlNode n, string XmlTemplateFilePath)
+        private void ProcessNode(XmlNode n, string XmlSourceFilePath)
         {
             // For text, CDATA and comment nodes the Value is the content. For elements and
             // documents it is null and fails the check.
@@ -42,7 +42,7 @@ namespace XmlConverter
                 string val = "";
                 try
                 {
-                    val = QueryXmlValue(RemoveBrackets(n.Value), XmlTemplateFilePath);
+                    val = QueryXmlValue(RemoveBrackets(n.Value), XmlSourceFilePath);
                 }
                 catch (Exception) { }
                 n.Value = val;
@@ -57,7 +57,7 @@ namespace XmlConverter
                         string val = "";
                         try
                         {
-                            val = QueryXmlValue(RemoveBrackets(attr.Value), XmlTemplateFilePath);
+                            val = QueryXmlValue(RemoveBrackets(attr.Value), XmlSourceFilePath);
                         }
                         catch (Exception)
                         { }
@@ -68,7 +68,7 @@ namespace XmlConverter
             // The walk recurses into children after attributes. Replaced text is not parsed again,
             // so inserted InnerXml stays literal text.
             foreach (XmlNode node in n.ChildNodes)
-                this.ProcessNode(node, XmlTemplateFilePath);
+                this.ProcessNode(node, XmlSourceFilePath);
 
         }
 
