@@ -1,5 +1,4 @@
 using System;
-using System.Linq;
 using System.Xml;
 
 
@@ -158,9 +157,8 @@ namespace XmlConverter
                 }
 
             }
-            catch (Exception e)
+            catch (Exception)
             {
-                string errMsg = e.Message;
                 // ignore this and return null
             }
 
