@@ -1,5 +1,4 @@
 using System;
-using System.Linq;
 using System.Xml;
 
 
@@ -7,17 +6,17 @@ namespace XmlConverter
 {
     class XmlConverter
     {
-        public string ConvertXml(string XmlInput, string XmlTemplateFilePath)
+        public string ConvertXml(string XmlInput, string XmlSourceFilePath)
         {
             XmlDocument doc = new XmlDocument();
             // A null resolver stops external DTDs and entities from being fetched while the
             // template is parsed.
             doc.XmlResolver = null;
             doc.LoadXml(XmlInput);
-            ProcessNode(doc, XmlTemplateFilePath);
+            ProcessNode(doc, XmlSourceFilePath);
             return doc.InnerXml;
         }
-        private bool NeedToProccess(string s)
+        private bool NeedToProcess(string s)
         {
             // Five characters is the minimum for "[[", at least one inner character and "]]". Only
             // the whole value is checked, so a placeholder inside longer text is left untouched.
@@ -31,18 +30,18 @@ namespace XmlConverter
             }
             return false;
         }
-        private void ProcessNode(XmlNode n, string XmlTemplateFilePath)
+        private void ProcessNode(XmlNode n, string XmlSourceFilePath)
         {
             // For text, CDATA and comment nodes the Value is the content. For elements and
             // documents it is null and fails the check.
-            if (NeedToProccess(n.Value))
+            if (NeedToProcess(n.Value))
             {
                 // The value starts empty, so a failed lookup, or one that returns null, clears the
                 // placeholder rather than leaving it in place.
                 string val = "";
                 try
                 {
-                    val = QueryXmlValue(RemoveBrackets(n.Value), XmlTemplateFilePath);
+                    val = QueryXmlValue(RemoveBrackets(n.Value), XmlSourceFilePath);
                 }
                 catch (Exception) { }
                 n.Value = val;
@@ -52,12 +51,12 @@ namespace XmlConverter
             {
                 foreach (XmlAttribute attr in n.Attributes)
                 {
-                    if (NeedToProccess(attr.Value))
+                    if (NeedToProcess(attr.Value))
                     {
                         string val = "";
                         try
                         {
-                            val = QueryXmlValue(RemoveBrackets(attr.Value), XmlTemplateFilePath);
+                            val = QueryXmlValue(RemoveBrackets(attr.Value), XmlSourceFilePath);
                         }
                         catch (Exception)
                         { }
@@ -68,7 +67,7 @@ namespace XmlConverter
             // The walk recurses into children after attributes. Replaced text is not parsed again,
             // so inserted InnerXml stays literal text.
             foreach (XmlNode node in n.ChildNodes)
-                this.ProcessNode(node, XmlTemplateFilePath);
+                this.ProcessNode(node, XmlSourceFilePath);
 
         }
 
@@ -158,9 +157,8 @@ namespace XmlConverter
                 }
 
             }
-            catch (Exception e)
+            catch (Exception)
             {
-                string errMsg = e.Message;
                 // ignore this and return null
             }
 
