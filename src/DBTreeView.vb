@@ -326,13 +326,13 @@ Public Class DBTreeView
                     Dim MarkTwo As Integer = InStr(tmpVw.SelectedNode.Tag, "^B!")
                     Dim MarkThree As Integer = InStr(tmpVw.SelectedNode.Tag, "^C!")
                     Dim MarkFour As Integer = InStr(tmpVw.SelectedNode.Tag, "^D!")
-                    Dim TestString As String = Mid(tmpVw.SelectedNode.Tag, MarkOne + 3, MarkTwo - MarkOne - 3)
-                    Dim Tble As Integer = CInt(Mid(tmpVw.SelectedNode.Tag, MarkTwo + 3, MarkThree - MarkTwo - 3))
+                    Dim TblName As String = Mid(tmpVw.SelectedNode.Tag, MarkOne + 3, MarkTwo - MarkOne - 3)
+                    Dim RowNdx As Integer = CInt(Mid(tmpVw.SelectedNode.Tag, MarkTwo + 3, MarkThree - MarkTwo - 3))
                     Dim Col As Integer = CInt(Mid(tmpVw.SelectedNode.Tag, MarkThree + 3, MarkFour - MarkThree - 3))
-                    If TestString = "!TopStrings!" Then
-                        Dim TopMarkOne As Integer = InStr(TopStrings(Tble), "^1^")
-                        Dim TopMarkTwo As Integer = InStr(TopStrings(Tble), "^2^")
-                        Dim TopMarkThree As Integer = InStr(TopStrings(Tble), "^3^")
+                    If TblName = "!TopStrings!" Then
+                        Dim TopMarkOne As Integer = InStr(TopStrings(RowNdx), "^1^")
+                        Dim TopMarkTwo As Integer = InStr(TopStrings(RowNdx), "^2^")
+                        Dim TopMarkThree As Integer = InStr(TopStrings(RowNdx), "^3^")
                         ' Leading CR and LF are stripped the same way as on load, so the node text
                         ' and the rebuilt markup agree.
                         While InStr(.Text, ChrW(10)) = 1 Or InStr(.Text, ChrW(13)) = 1
@@ -346,22 +346,22 @@ Public Class DBTreeView
                             ' The DOCTYPE is rebuilt from the stored reference and subset, so
                             ' editing one part keeps the other. Brackets are added only for a
                             ' non-empty subset.
-                            TopStringsEdit(Tble, 0) = "<!DOCTYPE " & Mid(TopStrings(Tble), TopMarkOne + 3, TopMarkTwo - TopMarkOne - 3) & " " & .Text & IIf(TopStringsEdit(Tble, 2) <> "", " [" & TopStringsEdit(Tble, 2) & "]", "") & ">"
-                            TopStringsEdit(Tble, 1) = .Text
+                            TopStringsEdit(RowNdx, 0) = "<!DOCTYPE " & Mid(TopStrings(RowNdx), TopMarkOne + 3, TopMarkTwo - TopMarkOne - 3) & " " & .Text & IIf(TopStringsEdit(RowNdx, 2) <> "", " [" & TopStringsEdit(RowNdx, 2) & "]", "") & ">"
+                            TopStringsEdit(RowNdx, 1) = .Text
                         ElseIf Mid(tmpVw.SelectedNode.Tag, 1, MarkOne - 1) = "DTD Declaration" Then
-                            TopStringsEdit(Tble, 0) = "<!DOCTYPE " & Mid(TopStrings(Tble), TopMarkOne + 3, TopMarkTwo - TopMarkOne - 3) & " " & TopStringsEdit(Tble, 1) & IIf(.Text <> "", " [" & .Text & "]", "") & ">"
-                            TopStringsEdit(Tble, 2) = .Text
+                            TopStringsEdit(RowNdx, 0) = "<!DOCTYPE " & Mid(TopStrings(RowNdx), TopMarkOne + 3, TopMarkTwo - TopMarkOne - 3) & " " & TopStringsEdit(RowNdx, 1) & IIf(.Text <> "", " [" & .Text & "]", "") & ">"
+                            TopStringsEdit(RowNdx, 2) = .Text
                         ElseIf Mid(tmpVw.SelectedNode.Tag, 1, MarkOne - 1) = "Comment" Then
-                            TopStringsEdit(Tble, 0) = "<!--" & Mid(TopStrings(Tble), TopMarkOne + 3, TopMarkTwo - TopMarkOne - 3) & " " & .Text & "-->"
+                            TopStringsEdit(RowNdx, 0) = "<!--" & Mid(TopStrings(RowNdx), TopMarkOne + 3, TopMarkTwo - TopMarkOne - 3) & " " & .Text & "-->"
                         ElseIf Mid(tmpVw.SelectedNode.Tag, 1, MarkOne - 1) = "CDATA" Then
-                            TopStringsEdit(Tble, 0) = "<![" & Mid(TopStrings(Tble), TopMarkOne + 3, TopMarkTwo - TopMarkOne - 3) & " [" & .Text & "]]>"
+                            TopStringsEdit(RowNdx, 0) = "<![" & Mid(TopStrings(RowNdx), TopMarkOne + 3, TopMarkTwo - TopMarkOne - 3) & " [" & .Text & "]]>"
                         Else
-                            TopStringsEdit(Tble, 0) = "<?" & Mid(TopStrings(Tble), TopMarkOne + 3, TopMarkTwo - TopMarkOne - 3) & " " & .Text & "?>"
+                            TopStringsEdit(RowNdx, 0) = "<?" & Mid(TopStrings(RowNdx), TopMarkOne + 3, TopMarkTwo - TopMarkOne - 3) & " " & .Text & "?>"
                         End If
                     Else
                         ' The field takes the text first, so text its column cannot hold leaves
                         ' the node as it was.
-                        DBDataSet.Tables(TestString).Rows(Tble).Item(Col) = .Text
+                        DBDataSet.Tables(TblName).Rows(RowNdx).Item(Col) = .Text
                         DBtrVw.SelectedNode.Text = .Text
                         ' AcceptChanges leaves the row Unchanged, so the DataSet does not report
                         ' this edit. Callers must check Modified instead.
