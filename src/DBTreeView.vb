@@ -180,7 +180,6 @@ Public Class DBTreeView
                         ChildNdx += 1
                     Next
                     Dim ValueNode As System.Windows.Forms.TreeNode
-                    Dim SubTbl As String = Relationship.ChildTable.TableName
                     Dim tmpNode As New System.Windows.Forms.TreeNode(Relationship.ChildTable.TableName)
                     node.Nodes.Add(tmpNode)
                     Dim col As Integer
