@@ -304,11 +304,9 @@ Public Class DBTreeView
     Private Sub DBtrVw_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
     Handles DBtrVw.Click
         Try
-            ' &H100000 is MouseButtons.Left. A left click on the node last opened, with the box
-            ' hidden, reopens the editor. Any other click, or an exception, falls through to
-            ' commit.
-            If CType((MsBtnClckd = &H100000) And (currNodeTag = DBtrVw.SelectedNode.Tag) And Not TreeTextBox.Visible, Boolean) _
-            And (System.Windows.Forms.MouseButtons.Left = &H100000) Then
+            ' A left click on the node last opened, with the box hidden, reopens the editor. Any
+            ' other click, or an exception, falls through to commit.
+            If CType((MsBtnClckd = System.Windows.Forms.MouseButtons.Left) And (currNodeTag = DBtrVw.SelectedNode.Tag) And Not TreeTextBox.Visible, Boolean) Then
                 If StartNodeEdit(DBtrVw.SelectedNode) Then Exit Sub
             End If
         Catch ex As Exception
