@@ -23,24 +23,24 @@ Partial Public Class XMLView
     ''' </summary>
     Private Sub btnListMbrs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnListMbrs.Click
         Dim olbx As ListBox
-        Dim o1 As Point
-        Dim ice, lstMinHeight As Integer
+        Dim caretPos As Point
+        Dim lstWidth, lstMinHeight As Integer
         If rchTextBox.Text.Length > 0 And btnListMbrs.Tag = "1" Then
             olbx = lstbxHints
-            o1 = rchTextBox.GetPositionFromCharIndex(rchTextBox.SelectionStart)
-            olbx.Left = o1.X
-            olbx.Top = o1.Y + rchTextBox.Font.Height + 25
+            caretPos = rchTextBox.GetPositionFromCharIndex(rchTextBox.SelectionStart)
+            olbx.Left = caretPos.X
+            olbx.Top = caretPos.Y + rchTextBox.Font.Height + 25
             ' Width left between the caret and the vertical scroll bar; with a 500-pixel box, the
             ' caret at x 300 and a 17-pixel scroll bar it is 182.
-            ice = rchTextBox.Width - olbx.Left - _
+            lstWidth = rchTextBox.Width - olbx.Left - _
                   SystemInformation.VerticalScrollBarWidth - 1
             lstMinHeight = 60
-            If ice < 40 Then
+            If lstWidth < 40 Then
                 'list would be too narrow - do not show it
                 olbx.Visible = False
             Else
                 ' The list is at most 600 pixels wide.
-                If ice > 600 Then ice = 600
+                If lstWidth > 600 Then lstWidth = 600
                 ' With less than 60 pixels below its usual top, the list is moved 62 pixels up,
                 ' above that place.
                 If rchTextBox.Height - olbx.Top - _
@@ -48,7 +48,7 @@ Partial Public Class XMLView
                                lstMinHeight Then
                     olbx.Top -= (lstMinHeight + 2)
                 End If
-                olbx.Width = ice
+                olbx.Width = lstWidth
                 olbx.Height = lstMinHeight
                 TagHints()
             End If
