@@ -153,8 +153,8 @@ Partial Public Class XMLView
 
     Private Sub btnDecrIntd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDecrIntd.Click
         Dim ils, ral, ril As Integer
-        Dim intdstr As Boolean
-        Dim iil As Integer
+        Dim indentRemoved As Boolean
+        Dim lenBefore As Integer
         Dim stromv As String
         Try
             If rchTextBox.Text.Length > 0 And btnDecrIntd.Tag = "1" Then
@@ -178,17 +178,17 @@ Partial Public Class XMLView
                         ' starting mid-line still loses the indent of its first line.
                         stromv = Mid(.Text, ils + 1, _
                                      .SelectionLength + .SelectionStart - ils)
-                        intdstr = False
+                        indentRemoved = False
                         If Mid(stromv, 1, 4) = "    " Then
                             stromv = Mid(stromv, 5)
-                            intdstr = True
+                            indentRemoved = True
                         End If
-                        iil = stromv.Length
+                        lenBefore = stromv.Length
                         stromv = Replace(stromv, vbLf & "    ", vbLf)
-                        ' intdstr records whether any four-space indent was removed, at the start
+                        ' indentRemoved records whether any four-space indent was removed, at the start
                         ' or after a line feed; with none, nothing is rewritten.
-                        If Not intdstr Then intdstr = stromv.Length < iil
-                        If intdstr Then
+                        If Not indentRemoved Then indentRemoved = stromv.Length < lenBefore
+                        If indentRemoved Then
                             .Text = Mid(.Text, 1, ils) & _
                                     stromv & _
                                     Mid(.Text, ril + 1)
