@@ -133,7 +133,7 @@ Partial Public Class XMLView
                             ' The caret is left before the inserted closing tag, so typing
                             ' continues inside the element.
                             .Select(ils, 0)
-                            .SelectionStart = ils + 0
+                            .SelectionStart = ils
                             .Focus()
                         End If
                     End If
