@@ -100,7 +100,7 @@ Partial Public Class XMLView
 
     Private Sub btnComplTag_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnComplTag.Click
         Dim ics, ils, ile As Integer
-        Dim tgn As String
+        Dim closeTag As String
 
         ' Any non-empty Tag enables this button, unlike the others, which need "1".
         If sender.Tag = "" Then Exit Sub
@@ -123,11 +123,11 @@ Partial Public Class XMLView
                             ' The length taken includes the delimiter found above, so a trailing
                             ' ">" is stripped; typing "<ab>" inserts "</ab>" and a line feed at
                             ' the caret.
-                            tgn = "</" & _
+                            closeTag = "</" & _
                                   Replace(Mid(.Text, ics + 1, ile - 1), ">", "") & _
                                   ">" & vbLf
                             .Text = Mid(.Text, 1, ils) & _
-                                    tgn & _
+                                    closeTag & _
                                     Mid(.Text, ils + 1)
                             .Refresh()
                             ' The caret is left before the inserted closing tag, so typing
