@@ -52,8 +52,7 @@ Partial Public Class XMLView
                 Me.XMLTrVw.DBtrVw.Nodes.Clear()
                 Me.XMLTrVw.TopStrings = New String(0) {}
                 Me.XMLTrVw.TopStringsEdit = New String(0, 3) {}
-                Dim fff As Font = New Font(EditFont, CInt(EditSize), Me.FontValue(EditStyle))
-                Me.rchTextBox.Font = fff
+                Me.rchTextBox.Font = New Font(EditFont, CInt(EditSize), Me.FontValue(EditStyle))
             End If
             If Except <> 1 Then Me.rchTextBox.Text = "" 'Erase text to avoid duplication
 
