@@ -222,9 +222,8 @@ Partial Public Class XMLView
                 FileClose(jj)
                 sr = New StreamReader(tempfile)
                 schema = XmlSchema.Read(sr, AddressOf ValidationCallbackOne)
-                ' 0 converts to False, so the inferred schema is compiled without replacing the
-                ' XML text in the editor.
-                CompileSchema(0)
+                ' The inferred schema is compiled without replacing the XML text in the editor.
+                CompileSchema(False)
 
             ElseIf UCase(Microsoft.VisualBasic.Right(Trim(filename), 4)) = ".XSD" Then
                 If Not Me.TabXML.Controls.Contains(Tab1) Then Me.TabXML.TabPages.Insert(0, Tab1)
@@ -242,9 +241,8 @@ Partial Public Class XMLView
                 Me.tvSchema.Visible = True
                 sr = New StreamReader(filename)
                 schema = XmlSchema.Read(sr, AddressOf ValidationCallbackOne)
-                ' 1 converts to True, so the editor text is replaced by the compiled schema
-                ' output.
-                CompileSchema(1)
+                ' The editor text is replaced by the compiled schema output.
+                CompileSchema(True)
             Else
                 ' Other files get only the text tab, with no validation and no schema tree.
                 If Me.TabXML.Controls.Contains(Tab1) Then Me.TabXML.Controls.Remove(Tab1)
