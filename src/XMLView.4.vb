@@ -127,7 +127,7 @@ Partial Public Class XMLView
                 node.Nodes.Add(result)
             End If
         ElseIf Not Simpletype Is Nothing Then
-            result = New TreeNode(CType(Simpletype, Schema.XmlSchemaType).QualifiedName.Name)
+            result = New TreeNode(Simpletype.QualifiedName.Name)
             result.Tag = Simpletype
             result.ImageIndex = 2
             result.SelectedImageIndex = 2
@@ -144,7 +144,7 @@ Partial Public Class XMLView
                 Next
             End If
         ElseIf Not Complextype Is Nothing Then
-            result = New TreeNode(CType(Complextype, Schema.XmlSchemaType).Name)
+            result = New TreeNode(Complextype.Name)
             result.Tag = Complextype
             result.ImageIndex = 3
             result.SelectedImageIndex = 3
