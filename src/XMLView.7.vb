@@ -80,9 +80,7 @@ Partial Public Class XMLView
     Private Shared Function StringImage(ByVal ImgStr As String) As Image
         ' Encoding.Default is the machine's ANSI code page, so the bytes match only if the string
         ' was built with the same code page.
-        Dim enc As Encoding = Encoding.Default
-        Dim bytes(ImgStr.Length - 1) As Byte
-        bytes = enc.GetBytes(ImgStr.ToCharArray())
+        Dim bytes() As Byte = Encoding.Default.GetBytes(ImgStr.ToCharArray())
         Return Image.FromStream(New MemoryStream(bytes))
     End Function
 End Class
