@@ -152,15 +152,15 @@ Partial Public Class XMLView
     End Sub
 
     Private Sub btnDecrIntd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDecrIntd.Click
-        Dim ils, ral, ril As Integer
+        Dim ils, SelStart, SelEnd As Integer
         Dim indentRemoved As Boolean
         Dim lenBefore As Integer
         Dim stromv As String
         Try
             If rchTextBox.Text.Length > 0 And btnDecrIntd.Tag = "1" Then
                 With rchTextBox
-                    ral = .SelectionStart
-                    ril = .SelectionStart + .SelectionLength
+                    SelStart = .SelectionStart
+                    SelEnd = .SelectionStart + .SelectionLength
                     ' InStrRev gives the 1-based position of the last line feed before the caret,
                     ' which equals the 0-based index of the line's first character.
                     ils = InStrRev(Mid(.Text, 1, .SelectionStart), vbLf)
@@ -191,19 +191,19 @@ Partial Public Class XMLView
                         If indentRemoved Then
                             .Text = Mid(.Text, 1, ils) & _
                                     stromv & _
-                                    Mid(.Text, ril + 1)
+                                    Mid(.Text, SelEnd + 1)
                             .Refresh()
                             ' The start moves back with the four removed spaces but never before
                             ' the line start; with the line at 10 and the selection at 12, it
                             ' becomes 10.
-                            .SelectionStart = IIf(ral - 4 < ils, ils, ral - 4)
+                            .SelectionStart = IIf(SelStart - 4 < ils, ils, SelStart - 4)
                             ' The length is chosen so the selection still ends where the rewritten
                             ' run ends.
                             .SelectionLength = stromv.Length - _
-                                    ral + ils + _
-                                    IIf(ral - 4 < ils, _
-                                        IIf(0 - (ils - ral) < 5, _
-                                            0 - (ils - ral), _
+                                    SelStart + ils + _
+                                    IIf(SelStart - 4 < ils, _
+                                        IIf(0 - (ils - SelStart) < 5, _
+                                            0 - (ils - SelStart), _
                                             0), _
                                         4)
                             .Focus()
@@ -216,9 +216,9 @@ Partial Public Class XMLView
                                 .Text = Mid(.Text, 1, ils) & _
                                         Mid(.Text, ils + 5)
                                 .Refresh()
-                                .SelectionStart = IIf(ral - 4 < ils, _
+                                .SelectionStart = IIf(SelStart - 4 < ils, _
                                                       ils, _
-                                                      ral - 4)
+                                                      SelStart - 4)
                                 .Focus()
                             End If
                         End If
@@ -238,14 +238,14 @@ Partial Public Class XMLView
     End Sub
 
     Private Sub btnIncrIntd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnIncrIntd.Click
-        Dim ils, sls, iss, ril, i As Integer
+        Dim ils, sls, iss, SelEnd, i As Integer
         Dim intdstr, intdstro As String
         Try
             If rchTextBox.Text.Length > 0 And btnIncrIntd.Tag = "1" Then
                 With rchTextBox
                     iss = .SelectionStart
                     sls = .SelectionLength
-                    ril = .SelectionStart + .SelectionLength
+                    SelEnd = .SelectionStart + .SelectionLength
                     ils = InStrRev(Mid(.Text, 1, .SelectionStart), vbLf)
                     If ils = 0 Then
                         If .GetLineFromCharIndex(.SelectionStart) = 0 Then
@@ -258,7 +258,7 @@ Partial Public Class XMLView
                     End If
                     If .SelectionLength > 0 Then
                         ' The run taken ends one character before the selection end, and
-                        ' Mid(.Text, ril) below keeps that character, so a selection ending in a
+                        ' Mid(.Text, SelEnd) below keeps that character, so a selection ending in a
                         ' line feed does not indent the next line.
                         intdstro = "    " & Mid(.Text, ils + 1, _
                                                 .SelectionLength + .SelectionStart - ils - 1)
@@ -277,7 +277,7 @@ Partial Public Class XMLView
 
                         .Text = Mid(.Text, 1, ils) & _
                                 intdstro & _
-                                Mid(.Text, ril)
+                                Mid(.Text, SelEnd)
 
                         .Refresh()
                         ' When the selection starts at the line start it stays put and also grows
