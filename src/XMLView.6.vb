@@ -155,7 +155,7 @@ Partial Public Class XMLView
         Dim ils, SelStart, SelEnd As Integer
         Dim indentRemoved As Boolean
         Dim lenBefore As Integer
-        Dim stromv As String
+        Dim runText As String
         Try
             If rchTextBox.Text.Length > 0 And btnDecrIntd.Tag = "1" Then
                 With rchTextBox
@@ -176,21 +176,21 @@ Partial Public Class XMLView
                     If .SelectionLength > 0 Then
                         ' The run spans from the line start to the selection end, so a selection
                         ' starting mid-line still loses the indent of its first line.
-                        stromv = Mid(.Text, ils + 1, _
+                        runText = Mid(.Text, ils + 1, _
                                      .SelectionLength + .SelectionStart - ils)
                         indentRemoved = False
-                        If Mid(stromv, 1, 4) = "    " Then
-                            stromv = Mid(stromv, 5)
+                        If Mid(runText, 1, 4) = "    " Then
+                            runText = Mid(runText, 5)
                             indentRemoved = True
                         End If
-                        lenBefore = stromv.Length
-                        stromv = Replace(stromv, vbLf & "    ", vbLf)
+                        lenBefore = runText.Length
+                        runText = Replace(runText, vbLf & "    ", vbLf)
                         ' indentRemoved records whether any four-space indent was removed, at the start
                         ' or after a line feed; with none, nothing is rewritten.
-                        If Not indentRemoved Then indentRemoved = stromv.Length < lenBefore
+                        If Not indentRemoved Then indentRemoved = runText.Length < lenBefore
                         If indentRemoved Then
                             .Text = Mid(.Text, 1, ils) & _
-                                    stromv & _
+                                    runText & _
                                     Mid(.Text, SelEnd + 1)
                             .Refresh()
                             ' The start moves back with the four removed spaces but never before
@@ -199,7 +199,7 @@ Partial Public Class XMLView
                             .SelectionStart = IIf(SelStart - 4 < ils, ils, SelStart - 4)
                             ' The length is chosen so the selection still ends where the rewritten
                             ' run ends.
-                            .SelectionLength = stromv.Length - _
+                            .SelectionLength = runText.Length - _
                                     SelStart + ils + _
                                     IIf(SelStart - 4 < ils, _
                                         IIf(0 - (ils - SelStart) < 5, _
