@@ -23,24 +23,24 @@ Partial Public Class XMLView
     ''' </summary>
     Private Sub btnListMbrs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnListMbrs.Click
         Dim olbx As ListBox
-        Dim o1 As Point
-        Dim ice, lstMinHeight As Integer
+        Dim caretPos As Point
+        Dim lstWidth, lstMinHeight As Integer
         If rchTextBox.Text.Length > 0 And btnListMbrs.Tag = "1" Then
             olbx = lstbxHints
-            o1 = rchTextBox.GetPositionFromCharIndex(rchTextBox.SelectionStart)
-            olbx.Left = o1.X
-            olbx.Top = o1.Y + rchTextBox.Font.Height + 25
+            caretPos = rchTextBox.GetPositionFromCharIndex(rchTextBox.SelectionStart)
+            olbx.Left = caretPos.X
+            olbx.Top = caretPos.Y + rchTextBox.Font.Height + 25
             ' Width left between the caret and the vertical scroll bar; with a 500-pixel box, the
             ' caret at x 300 and a 17-pixel scroll bar it is 182.
-            ice = rchTextBox.Width - olbx.Left - _
+            lstWidth = rchTextBox.Width - olbx.Left - _
                   SystemInformation.VerticalScrollBarWidth - 1
             lstMinHeight = 60
-            If ice < 40 Then
+            If lstWidth < 40 Then
                 'list would be too narrow - do not show it
                 olbx.Visible = False
             Else
                 ' The list is at most 600 pixels wide.
-                If ice > 600 Then ice = 600
+                If lstWidth > 600 Then lstWidth = 600
                 ' With less than 60 pixels below its usual top, the list is moved 62 pixels up,
                 ' above that place.
                 If rchTextBox.Height - olbx.Top - _
@@ -48,7 +48,7 @@ Partial Public Class XMLView
                                lstMinHeight Then
                     olbx.Top -= (lstMinHeight + 2)
                 End If
-                olbx.Width = ice
+                olbx.Width = lstWidth
                 olbx.Height = lstMinHeight
                 TagHints()
             End If
@@ -100,7 +100,7 @@ Partial Public Class XMLView
 
     Private Sub btnComplTag_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnComplTag.Click
         Dim ics, ils, ile As Integer
-        Dim tgn As String
+        Dim closeTag As String
 
         ' Any non-empty Tag enables this button, unlike the others, which need "1".
         If sender.Tag = "" Then Exit Sub
@@ -123,17 +123,17 @@ Partial Public Class XMLView
                             ' The length taken includes the delimiter found above, so a trailing
                             ' ">" is stripped; typing "<ab>" inserts "</ab>" and a line feed at
                             ' the caret.
-                            tgn = "</" & _
+                            closeTag = "</" & _
                                   Replace(Mid(.Text, ics + 1, ile - 1), ">", "") & _
                                   ">" & vbLf
                             .Text = Mid(.Text, 1, ils) & _
-                                    tgn & _
+                                    closeTag & _
                                     Mid(.Text, ils + 1)
                             .Refresh()
                             ' The caret is left before the inserted closing tag, so typing
                             ' continues inside the element.
                             .Select(ils, 0)
-                            .SelectionStart = ils + 0
+                            .SelectionStart = ils
                             .Focus()
                         End If
                     End If
@@ -152,15 +152,15 @@ Partial Public Class XMLView
     End Sub
 
     Private Sub btnDecrIntd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDecrIntd.Click
-        Dim ils, ral, ril As Integer
-        Dim intdstr As Boolean
-        Dim iil As Integer
-        Dim stromv As String
+        Dim ils, SelStart, SelEnd As Integer
+        Dim indentRemoved As Boolean
+        Dim lenBefore As Integer
+        Dim runText As String
         Try
             If rchTextBox.Text.Length > 0 And btnDecrIntd.Tag = "1" Then
                 With rchTextBox
-                    ral = .SelectionStart
-                    ril = .SelectionStart + .SelectionLength
+                    SelStart = .SelectionStart
+                    SelEnd = .SelectionStart + .SelectionLength
                     ' InStrRev gives the 1-based position of the last line feed before the caret,
                     ' which equals the 0-based index of the line's first character.
                     ils = InStrRev(Mid(.Text, 1, .SelectionStart), vbLf)
@@ -176,34 +176,34 @@ Partial Public Class XMLView
                     If .SelectionLength > 0 Then
                         ' The run spans from the line start to the selection end, so a selection
                         ' starting mid-line still loses the indent of its first line.
-                        stromv = Mid(.Text, ils + 1, _
+                        runText = Mid(.Text, ils + 1, _
                                      .SelectionLength + .SelectionStart - ils)
-                        intdstr = False
-                        If Mid(stromv, 1, 4) = "    " Then
-                            stromv = Mid(stromv, 5)
-                            intdstr = True
+                        indentRemoved = False
+                        If Mid(runText, 1, 4) = "    " Then
+                            runText = Mid(runText, 5)
+                            indentRemoved = True
                         End If
-                        iil = stromv.Length
-                        stromv = Replace(stromv, vbLf & "    ", vbLf)
-                        ' intdstr records whether any four-space indent was removed, at the start
+                        lenBefore = runText.Length
+                        runText = Replace(runText, vbLf & "    ", vbLf)
+                        ' indentRemoved records whether any four-space indent was removed, at the start
                         ' or after a line feed; with none, nothing is rewritten.
-                        If Not intdstr Then intdstr = stromv.Length < iil
-                        If intdstr Then
+                        If Not indentRemoved Then indentRemoved = runText.Length < lenBefore
+                        If indentRemoved Then
                             .Text = Mid(.Text, 1, ils) & _
-                                    stromv & _
-                                    Mid(.Text, ril + 1)
+                                    runText & _
+                                    Mid(.Text, SelEnd + 1)
                             .Refresh()
                             ' The start moves back with the four removed spaces but never before
                             ' the line start; with the line at 10 and the selection at 12, it
                             ' becomes 10.
-                            .SelectionStart = IIf(ral - 4 < ils, ils, ral - 4)
+                            .SelectionStart = IIf(SelStart - 4 < ils, ils, SelStart - 4)
                             ' The length is chosen so the selection still ends where the rewritten
                             ' run ends.
-                            .SelectionLength = stromv.Length - _
-                                    ral + ils + _
-                                    IIf(ral - 4 < ils, _
-                                        IIf(0 - (ils - ral) < 5, _
-                                            0 - (ils - ral), _
+                            .SelectionLength = runText.Length - _
+                                    SelStart + ils + _
+                                    IIf(SelStart - 4 < ils, _
+                                        IIf(0 - (ils - SelStart) < 5, _
+                                            0 - (ils - SelStart), _
                                             0), _
                                         4)
                             .Focus()
@@ -216,9 +216,9 @@ Partial Public Class XMLView
                                 .Text = Mid(.Text, 1, ils) & _
                                         Mid(.Text, ils + 5)
                                 .Refresh()
-                                .SelectionStart = IIf(ral - 4 < ils, _
+                                .SelectionStart = IIf(SelStart - 4 < ils, _
                                                       ils, _
-                                                      ral - 4)
+                                                      SelStart - 4)
                                 .Focus()
                             End If
                         End If
@@ -238,14 +238,14 @@ Partial Public Class XMLView
     End Sub
 
     Private Sub btnIncrIntd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnIncrIntd.Click
-        Dim ils, sls, iss, ril, i As Integer
+        Dim ils, sls, iss, SelEnd, i As Integer
         Dim intdstr, intdstro As String
         Try
             If rchTextBox.Text.Length > 0 And btnIncrIntd.Tag = "1" Then
                 With rchTextBox
                     iss = .SelectionStart
                     sls = .SelectionLength
-                    ril = .SelectionStart + .SelectionLength
+                    SelEnd = .SelectionStart + .SelectionLength
                     ils = InStrRev(Mid(.Text, 1, .SelectionStart), vbLf)
                     If ils = 0 Then
                         If .GetLineFromCharIndex(.SelectionStart) = 0 Then
@@ -258,7 +258,7 @@ Partial Public Class XMLView
                     End If
                     If .SelectionLength > 0 Then
                         ' The run taken ends one character before the selection end, and
-                        ' Mid(.Text, ril) below keeps that character, so a selection ending in a
+                        ' Mid(.Text, SelEnd) below keeps that character, so a selection ending in a
                         ' line feed does not indent the next line.
                         intdstro = "    " & Mid(.Text, ils + 1, _
                                                 .SelectionLength + .SelectionStart - ils - 1)
@@ -277,7 +277,7 @@ Partial Public Class XMLView
 
                         .Text = Mid(.Text, 1, ils) & _
                                 intdstro & _
-                                Mid(.Text, ril)
+                                Mid(.Text, SelEnd)
 
                         .Refresh()
                         ' When the selection starts at the line start it stays put and also grows
