@@ -26,7 +26,7 @@ Partial Public Class frmMain
             ' ds.Tables(tableName).
             da.TableMappings.Add("Table", tableName)
             dsConn.Open()
-            If dbType = 2 And fType = 7 Then
+            If dbType = DatabaseType.MySQL And fType = Frm_Type.frmMySQL_Type Then
                 selStr = "SELECT * FROM " & tableName
                 ' look if it is MS Access query
                 For Each aNode In tvwData.Nodes(0).Nodes(2).Nodes
@@ -40,7 +40,7 @@ Partial Public Class frmMain
                 comm = New OleDbCommand(selStr, dsConn)
             Else
                 ' The table name is wrapped in square brackets except when fType is 5 or 7.
-                comm = New OleDbCommand("SELECT * FROM " & IIf(fType <> 5 And fType <> 7, "[", "") & tableName & IIf(fType <> 5 And fType <> 7, "]", ""), dsConn)
+                comm = New OleDbCommand("SELECT * FROM " & IIf(fType <> Frm_Type.frmOracle_Type And fType <> Frm_Type.frmMySQL_Type, "[", "") & tableName & IIf(fType <> Frm_Type.frmOracle_Type And fType <> Frm_Type.frmMySQL_Type, "]", ""), dsConn)
             End If
             comm.CommandType = CommandType.Text
             da.SelectCommand = comm
@@ -50,7 +50,7 @@ Partial Public Class frmMain
             ' The callers read and bind ds.Tables(tableName): a failed load leaves it empty.
             ds = New DataSet(tableName)
             ds.Tables.Add(tableName)
-            If fType = 7 Then
+            If fType = Frm_Type.frmMySQL_Type Then
                 ' The provider error codes are matched as substrings of the message text. Other
                 ' errors for this type show the provider's message.
                 If InStr(ex.Message, "40E37") > 0 Then
@@ -60,7 +60,7 @@ Partial Public Class frmMain
                 Else
                     MessageBox.Show(ex.Message, "Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
-            ElseIf fType = 2 Then
+            ElseIf fType = TFILETYPE.xlsFile Then
                 If InStr(UCase(ex.Message), "TOO MANY FIELDS") > 0 Then
                     MessageBox.Show(UCase(ex.Message) & vbLf & "You have defined too many columns in your Excel Source " & Replace(tableName, "$", "") & " file." & vbLf & "Please open that file in MS Excel and eliminate unnecessary OR EMPTY fields. " & "XML Converter can open data source with maximum 256 columns only. " & "Probably your Excel file contents empty tail columns. Just select them and delete.", "Excel Source file Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Else

@@ -64,7 +64,7 @@ Partial Public Class frmMain
                         fType = 1
                         strConn = "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & strPath
                     Case "XLS"
-                        fType = 2
+                        fType = TFILETYPE.xlsFile
                         ' The bar drops to 0 while the mode dialog is open and returns to 5
                         ' afterwards.
                         If XlsConvertMode Then
@@ -140,7 +140,7 @@ Partial Public Class frmMain
 
                 ' Only fast Excel mode reads sheet names, since converted sources arrive as a
                 ' database with no "$" names.
-                If fType = 2 And FastXls Then
+                If fType = TFILETYPE.xlsFile And FastXls Then
                     SheetsCount = SheetsList()
                 End If
                 Refresh()
@@ -176,7 +176,7 @@ Partial Public Class frmMain
                 tvwData.Nodes(0).Nodes.Add(node)
                 ' This method sets fType only to values 1 to 4, so "Oracle" is never shown from
                 ' here.
-                node = New TreeNode("DataBase Type=" & IIf(fType = 1, "MS Access", IIf(fType = 2, "MS Excel", IIf(fType = 3, "MS Word", IIf(fType = 4, "Text file", "Oracle")))))
+                node = New TreeNode("DataBase Type=" & IIf(fType = 1, "MS Access", IIf(fType = TFILETYPE.xlsFile, "MS Excel", IIf(fType = 3, "MS Word", IIf(fType = 4, "Text file", "Oracle")))))
                 node.Tag = "DBType"
                 tvwData.Nodes(0).Nodes(0).Nodes.Add(node)
                 node = New TreeNode("DataBase Name=" & dlgOpen.FileName)
@@ -196,7 +196,7 @@ Partial Public Class frmMain
                     temp = tblName
                     ' z = 0 means the table is shown, and any other value hides it.
                     z = 0
-                    If fType = 2 And FastXls Then
+                    If fType = TFILETYPE.xlsFile And FastXls Then
                         ' With a sheet list, a name is shown only when it matches a listed sheet
                         ' after its quotes and trailing "$" are removed. "'My Sheet$'" becomes "My
                         ' Sheet".
@@ -253,7 +253,7 @@ Partial Public Class frmMain
                         tvwData.Nodes(0).Nodes(x).Nodes(0).Nodes.Add(node)
                         ' Square brackets let names with spaces or "$" be queried. They are left
                         ' off only for fType 5.
-                        Dim comm As New OleDbCommand("SELECT * FROM " & IIf(fType <> 5, "[", "") & tblName & IIf(fType <> 5, "]", ""), connection)
+                        Dim comm As New OleDbCommand("SELECT * FROM " & IIf(fType <> Frm_Type.frmOracle_Type, "[", "") & tblName & IIf(fType <> Frm_Type.frmOracle_Type, "]", ""), connection)
                         adr = comm.ExecuteReader()
                         Dim dt As DataTable = adr.GetSchemaTable()
                         ' Nodes(0) of each table node is PROPERTIES, so column nodes start at

@@ -707,7 +707,7 @@ Partial Public Class frmMain
 			' Expand the root node by default
 			tvwData.Nodes(0).Expand()
 			
-			Me.lblSource.Text = "Source: " & IIf(fType = 5, "Oracle", IIf(fType = 7, "MySQL", "SQL Server")) & " - " & DatabaseXMLName
+			Me.lblSource.Text = "Source: " & IIf(fType = Frm_Type.frmOracle_Type, "Oracle", IIf(fType = Frm_Type.frmMySQL_Type, "MySQL", "SQL Server")) & " - " & DatabaseXMLName
 			prgrBar.Visible = False
 			lblPrg.Visible = False
 		Catch ex As Exception

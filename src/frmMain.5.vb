@@ -42,9 +42,9 @@ Partial Public Class frmMain
 			For xKounter = 0 To intCheck - 1
 				tableName = tblNames(xKounter)
 				' Brackets wrap the table name unless fType is 5 or 7.
-				myStrTbleDTD = "SELECT * FROM " & IIf(fType <> 5 And fType <> 7, "[", "") & tableName & IIf(fType <> 5 And fType <> 7, "]", "")
+				myStrTbleDTD = "SELECT * FROM " & IIf(fType <> Frm_Type.frmOracle_Type And fType <> Frm_Type.frmMySQL_Type, "[", "") & tableName & IIf(fType <> Frm_Type.frmOracle_Type And fType <> Frm_Type.frmMySQL_Type, "]", "")
 				myConTbleDTD = New OleDbConnection(strConn)
-				If dbType = 2 And fType = 7 Then
+				If dbType = DatabaseType.MySQL And fType = Frm_Type.frmMySQL_Type Then
 					Dim oNode As TreeNode
 					For Each oNode In tvwData.Nodes(0).Nodes(2).Nodes
 						If oNode.Text = tableName Then
@@ -116,7 +116,7 @@ Partial Public Class frmMain
 				Call prgrBarValue(90)
 				' For fType 2, '$' and quotes are removed from the encoded table name, so
 				' "'Sheet1$'" becomes "Sheet1".
-				If fType = 2 Then myStrTbleDTDConst = Replace(myStrTbleDTDConst, XmlConvert.EncodeName(tableName), XmlConvert.EncodeName(Replace(Replace(tableName, "$", ""), "'", "")))
+				If fType = TFILETYPE.xlsFile Then myStrTbleDTDConst = Replace(myStrTbleDTDConst, XmlConvert.EncodeName(tableName), XmlConvert.EncodeName(Replace(Replace(tableName, "$", ""), "'", "")))
 				DTDScript = DTDScript & myStrTbleDTDConst
 				myRdrTbleDTD.Close()
 				myConTbleDTD.Close()
@@ -142,7 +142,7 @@ Partial Public Class frmMain
 		Try
 			Dim myScn As New frmScenario
 			' Same view lookup as in createDTD, using the current tableName.
-			If dbType = 2 And fType = 7 Then
+			If dbType = DatabaseType.MySQL And fType = Frm_Type.frmMySQL_Type Then
 				Dim oNode As TreeNode
 				For Each oNode In tvwData.Nodes(0).Nodes(2).Nodes
 					If oNode.Text = tableName Then

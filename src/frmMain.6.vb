@@ -155,9 +155,9 @@ Partial Public Class frmMain
                 tableName = tblNames(cntr)
 
                 ' Table names are wrapped in brackets except when fType is 5 or 7.
-                strSql = "SELECT * FROM " & IIf((fType <> 5) And (fType <> 7), "[", "") & tableName & IIf((fType <> 5) And (fType <> 7), "]", "")
+                strSql = "SELECT * FROM " & IIf((fType <> Frm_Type.frmOracle_Type) And (fType <> Frm_Type.frmMySQL_Type), "[", "") & tableName & IIf((fType <> Frm_Type.frmOracle_Type) And (fType <> Frm_Type.frmMySQL_Type), "]", "")
 
-                If (dbType = 2) And (fType = 7) Then
+                If (dbType = DatabaseType.MySQL) And (fType = Frm_Type.frmMySQL_Type) Then
                     Dim o As TreeNode
 
                     For Each o In Me.tvwData.Nodes(0).Nodes(2).Nodes
@@ -458,7 +458,7 @@ Partial Public Class frmMain
                     prgrBarValue(90)
                 End If
 
-                If fType = 2 Then
+                If fType = TFILETYPE.xlsFile Then
                     ' Only for fType 2. Both names are compared in XML-encoded form: "A$" encodes
                     ' as "A_x0024_", which is replaced by "A".
                     XTable = Replace(XTable, System.Xml.XmlConvert.EncodeName(tableName), _

@@ -57,7 +57,7 @@ Partial Public Class frmMain
             Dim i1 As Integer
             ' Remembers the table shown in the grid for source type 5, because the loop overwrites
             ' GlobModl.tableName. That table is reopened after the preview is shown.
-            tmpws = IIf(DataGrid1.Visible And GlobModl.fType = 5, DataGrid1.DataMember.ToString, "")
+            tmpws = IIf(DataGrid1.Visible And GlobModl.fType = Frm_Type.frmOracle_Type, DataGrid1.DataMember.ToString, "")
             ReDim aLL(1, 2)
             prgrBar.Visible = True
             lblPrg.Visible = True

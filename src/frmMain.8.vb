@@ -25,7 +25,7 @@ Partial Public Class frmMain
         ' For file sources (fType below 5), child 0 of the root is skipped and every other checked
         ' child counts as a table. For databases, only children of the Tables, Views, Synonyms and
         ' SQLViews group nodes are collected.
-        If fType < 5 Then
+        If fType < Frm_Type.frmOracle_Type Then
             For Each nodeSub In tvwData.Nodes(0).Nodes
                 If nodeSub.Index > 0 And nodeSub.Checked Then
                     tblNames(i) = nodeSub.Text
@@ -81,7 +81,7 @@ Partial Public Class frmMain
                 ' For fType 2, table names in the schema lose "$" and "'". For example,
                 ' "'Sheet1$'" becomes "Sheet1", passed through XmlConvert.EncodeName on both sides
                 ' so the names match.
-                If fType = 2 Then
+                If fType = TFILETYPE.xlsFile Then
                     tmpStr = Replace(tmpStr, XmlConvert.EncodeName(tableName), XmlConvert.EncodeName(Replace(Replace(tableName, "$", ""), "'", "")))
                 End If
                 XMLVw.rchTextBox.Font = New Font(EditFont, CInt(EditSize), XMLVw.FontValue(EditStyle))

@@ -50,7 +50,7 @@ Partial Public Class frmMain
                     lblPrg.Visible = True
                     prgrBarValue(10)
                     '****** Connect to Data
-                    If fType = 5 And Mid(e.Node.Tag, 1, 5) = "Table" Then
+                    If fType = Frm_Type.frmOracle_Type And Mid(e.Node.Tag, 1, 5) = "Table" Then
                         ConnectToOracle()
                     Else
                         ConnectToData()
@@ -132,7 +132,7 @@ Partial Public Class frmMain
                         For Each myDataColumn In tmpDT.Columns
                             ' Column styles stop at ROWID, so ROWID and any column after it get no
                             ' style. Properties subtracts this same extra column for fType 5.
-                            If fType = 5 And UCase(myDataColumn.ColumnName) = "ROWID" Then
+                            If fType = Frm_Type.frmOracle_Type And UCase(myDataColumn.ColumnName) = "ROWID" Then
                                 Exit For
                             End If
                             ' Strips the 7-character "System." prefix, so "System.Int32" becomes
@@ -140,7 +140,7 @@ Partial Public Class frmMain
                             clmType = XlsColDataType(Mid(myDataColumn.DataType.ToString, 8))
                             If clmType = 0 Then
                                 .Add(New DataGridMemoColumn(myDataColumn.ColumnName))
-                            ElseIf clmType = (1 And (fType = 5) And (Mid(e.Node.Tag, 1, 5) = "Table")) Then
+                            ElseIf clmType = (1 And (fType = Frm_Type.frmOracle_Type) And (Mid(e.Node.Tag, 1, 5) = "Table")) Then
                                 ' Reached only for clmType 1 on an Oracle table. In the condition
                                 ' above, And works bitwise and True is -1, so (1 And True And
                                 ' True) gives 1 and any False gives 0. Because clmType 0 is taken
@@ -279,7 +279,7 @@ Partial Public Class frmMain
                         ' is the table name.
                         tableName = Mid(e.Node.Tag, 8)
 
-                        If dbType = 2 Then
+                        If dbType = DatabaseType.MySQL Then
                         Else
 
                             tmpConn = New OleDbConnection(strConn)
@@ -290,7 +290,7 @@ Partial Public Class frmMain
                                 .TableMappings.Add("Table", tableName & "Schema")
                                 ' dbType 0 reads Oracle's user_tab_columns. Other types read SQL
                                 ' Server's syscolumns joined to systypes.
-                                If dbType = 0 Then
+                                If dbType = DatabaseType.Oracle Then
                                     dbQuery = "select * from user_tab_columns where table_name=? order by column_id"
                                 Else
                                     ' b.xtype = b.xusertype keeps one systypes row per base type,
@@ -299,7 +299,7 @@ Partial Public Class frmMain
                                 End If
                                 myCommand = New OleDbCommand(dbQuery, tmpConn)
                                 myCommand.CommandType = CommandType.Text
-                                If dbType = 0 Then
+                                If dbType = DatabaseType.Oracle Then
                                     myCommand.Parameters.AddWithValue("TABLE_NAME", tableName)
                                 Else
                                     ' For SQL Server the column query keys on the object id. It is
@@ -320,7 +320,7 @@ Partial Public Class frmMain
                         For Each myRowSchema In tableSchema.Rows
                             ' Oracle returns the name in COLUMN_NAME and SQL Server in "name". The
                             ' IIf builds the matching key.
-                            tn = New TreeNode(myRowSchema.Item(IIf(dbType = 0, "COLUMN_", "") + "NAME"))
+                            tn = New TreeNode(myRowSchema.Item(IIf(dbType = DatabaseType.Oracle, "COLUMN_", "") + "NAME"))
                             tn.ImageIndex = 7
                             tn.SelectedImageIndex = 7
                             e.Node.Nodes.Add(tn)
@@ -349,7 +349,7 @@ Partial Public Class frmMain
                             Next
                             ndLevel1 = ndLevel1 + 1
                         Next
-                        If dbType <> 2 Then
+                        If dbType <> DatabaseType.MySQL Then
                             tmpConn.Close()
                         End If
                     End If
@@ -382,7 +382,7 @@ Partial Public Class frmMain
                         ' Skips "Constraints" (11 letters) and one separator character.
                         tableName = Mid(e.Node.Tag, 13)
 
-                        If dbType = 0 Then
+                        If dbType = DatabaseType.Oracle Then
 
                             tmpConn = New OleDbConnection(strConn)
 
@@ -510,7 +510,7 @@ Partial Public Class frmMain
 
                             tmpConn.Close()
 
-                        ElseIf dbType = 2 Then
+                        ElseIf dbType = DatabaseType.MySQL Then
                         End If
                     End If
                 Catch ex As Exception
@@ -546,7 +546,7 @@ Partial Public Class frmMain
                         ' Skips "Indexes" (7 letters) and one separator character.
                         tableName = Mid(e.Node.Tag, 9)
 
-                        If dbType = 0 Then
+                        If dbType = DatabaseType.Oracle Then
 
                             tmpConn = New OleDbConnection(strConn)
                             Dim tblRows As Integer, tblRow As Integer
@@ -629,7 +629,7 @@ Partial Public Class frmMain
                             End If
                             tmpConn.Close()
 
-                        ElseIf dbType = 2 Then
+                        ElseIf dbType = DatabaseType.MySQL Then
                         End If
                     End If
                 Catch ex As Exception
@@ -662,14 +662,14 @@ Partial Public Class frmMain
                     If e.Node.Nodes.Count = 0 Then
                         ' Skips "Properties" (10 letters) and one separator character.
                         tableName = Mid(e.Node.Tag, 12)
-                        If fType = 5 Then
+                        If fType = Frm_Type.frmOracle_Type Then
                             ConnectToOracle()
                         Else
                             ConnectToData()
                         End If
                         ' fType 5 tables carry the extra ROWID column, which is not counted. For
                         ' example, 4 data columns plus ROWID shows "Columns = 4".
-                        tn = New TreeNode("Columns = " & CStr(ds.Tables(tableName).Columns.Count - IIf(fType = 5, 1, 0)))
+                        tn = New TreeNode("Columns = " & CStr(ds.Tables(tableName).Columns.Count - IIf(fType = Frm_Type.frmOracle_Type, 1, 0)))
                         tn.ImageIndex = 1
                         tn.SelectedImageIndex = 1
                         e.Node.Nodes.Add(tn)
@@ -677,7 +677,7 @@ Partial Public Class frmMain
                         tn.ImageIndex = 1
                         tn.SelectedImageIndex = 1
                         e.Node.Nodes.Add(tn)
-                        If dbType = 2 Then
+                        If dbType = DatabaseType.MySQL Then
                         End If
                     End If
                 Catch ex As Exception
