@@ -29,7 +29,7 @@ Partial Public Class frmMain
 		
 		Dim nNode As TreeNode
 		Dim myds As DataSet
-		Dim managerment As frmOpenDB
+		Dim fmOpenDB As frmOpenDB
 		
 		Dim myCommand As OleDbCommand
 		Dim iCount As Integer
@@ -52,11 +52,11 @@ Partial Public Class frmMain
 		Try
 			
 			If Not mode Then
-				managerment = New frmOpenDB
-				managerment.ShowDialog()
-				managerment.Dispose()
+				fmOpenDB = New frmOpenDB
+				fmOpenDB.ShowDialog()
+				fmOpenDB.Dispose()
 				Me.Refresh()
-				If Not managerment.ReturnCode Then Exit Sub
+				If Not fmOpenDB.ReturnCode Then Exit Sub
 				
 				DatabaseXMLName = db_ConnStr & "." & db_UserName
 			End If
