@@ -9,17 +9,17 @@ Partial Public Class frmMain
 	Inherits System.Windows.Forms.Form
 	
 	Private Sub createDTD()
-		Dim strcomp As String
+		Dim topText As String
 		Try
 			' Reading TopNode throws when the tree is empty, so this doubles as the check that a
 			' data source is open.
-			strcomp = tvwData.TopNode.Text
+			topText = tvwData.TopNode.Text
 		Catch excep As Exception
 			MessageBox.Show("Please open some Data Source before!", "XML Converter", MessageBoxButtons.OK, MessageBoxIcon.Information)
 			Exit Sub
 		End Try
 		Dim intCheck As Integer = DefineCheckedTbls
-		Dim xKounter As Integer
+		Dim cntr As Integer
 		If intCheck = 0 Then
 			MessageBox.Show("Please check some table(s) in left pane!", "XML Converter", MessageBoxButtons.OK, MessageBoxIcon.Information)
 			Exit Sub
@@ -39,8 +39,8 @@ Partial Public Class frmMain
 			Me.Refresh()
 			Call prgrBarValue(10)
 			
-			For xKounter = 0 To intCheck - 1
-				tableName = tblNames(xKounter)
+			For cntr = 0 To intCheck - 1
+				tableName = tblNames(cntr)
 				' Brackets wrap the table name unless fType is 5 or 7.
 				myStrTbleDTD = "SELECT * FROM " & IIf(fType <> Frm_Type.frmOracle_Type And fType <> Frm_Type.frmMySQL_Type, "[", "") & tableName & IIf(fType <> Frm_Type.frmOracle_Type And fType <> Frm_Type.frmMySQL_Type, "]", "")
 				myConTbleDTD = New OleDbConnection(strConn)
