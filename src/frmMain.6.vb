@@ -12,13 +12,13 @@ Partial Public Class frmMain
     Private Sub createTransX(ByVal XmlTblName As String)
         Dim TrNode As String
         Dim i As Integer
-        Dim oneTbl As Boolean
+        Dim fromChecks As Boolean
         Dim DbCmTableSet As OleDbCommand
         Dim strSql, DataType, XTable, ConStr As String
         Dim DColumn As DataColumn
         Dim DRow As DataRow
         Dim ColumnName As String
-        Dim strTempTable As DataTable
+        Dim schemaTable As DataTable
         Dim XmlDoc As String
         Dim fi1, fi2 As System.IO.FileInfo
 
@@ -31,7 +31,7 @@ Partial Public Class frmMain
             Return
         End Try
 
-        oneTbl = False
+        fromChecks = False
         i = 0
 
         ' Determine how many tables have been checked off
@@ -39,7 +39,7 @@ Partial Public Class frmMain
             ' The returned count is the number of leading tblNames entries processed below. Zero
             ' stops with a message.
             i = DefineCheckedTbls()
-            oneTbl = True
+            fromChecks = True
         Else
             ' tblNames must already hold at least one element here.
             tblNames(0) = XmlTblName
@@ -56,7 +56,7 @@ Partial Public Class frmMain
 
             ' Progress is shown only when tables come from the tree checks. With several tables it
             ' steps 10, 50, 90 again for each one.
-            If oneTbl Then
+            If fromChecks Then
                 prgrBar.Visible = True
                 lblPrg.Visible = True
                 Refresh()
@@ -189,7 +189,7 @@ Partial Public Class frmMain
                 ' Each schema row describes one result column. DataType holds a System.Type, so
                 ' ToString gives e.g. "System.Int32", and Mid$ from position 8 drops "System." to
                 ' leave "Int32" for XlsColDataType.
-                strTempTable = DbRdr.GetSchemaTable
+                schemaTable = DbRdr.GetSchemaTable
 
 
                 If SetTransX Then
@@ -247,9 +247,9 @@ Partial Public Class frmMain
                     Else
                         Try
 
-                            For Each DRow In strTempTable.Rows
+                            For Each DRow In schemaTable.Rows
                                 strSql = "Insert into TempSet values ("
-                                For Each DColumn In strTempTable.Columns
+                                For Each DColumn In schemaTable.Columns
                                     If DColumn.ColumnName = "ColumnName" Then
                                         ColumnName = DRow(DColumn).ToString
                                     End If
@@ -412,13 +412,13 @@ Partial Public Class frmMain
                     ' XML doc.
                     XTable = vbLf & "<lookup-key/>" & vbLf & "<columns>"
 
-                    If oneTbl Then
+                    If fromChecks Then
                         Refresh()
                         prgrBarValue(50)
                     End If
 
-                    For Each DRow In strTempTable.Rows
-                        For Each DColumn In strTempTable.Columns
+                    For Each DRow In schemaTable.Rows
+                        For Each DColumn In schemaTable.Columns
                             If DColumn.ColumnName = "ColumnName" Then
                                 ColumnName = DRow(DColumn).ToString
                             End If
@@ -453,7 +453,7 @@ Partial Public Class frmMain
 
                 XTable = XTable & vbCrLf & "</columns>" & vbCrLf
 
-                If oneTbl Then
+                If fromChecks Then
                     Refresh()
                     prgrBarValue(90)
                 End If
@@ -475,7 +475,7 @@ Partial Public Class frmMain
 
             DbTableSet.Close()
 
-            If oneTbl Then
+            If fromChecks Then
                 Refresh()
                 prgrBarValue(100)
                 prgrBar.Visible = False
@@ -491,7 +491,7 @@ Partial Public Class frmMain
 
         Catch e As Exception
             ' Hides the progress controls before reporting any error from the conversion.
-            If oneTbl Then
+            If fromChecks Then
                 prgrBar.Visible = False
                 lblPrg.Visible = False
             End If
