@@ -14,8 +14,8 @@ Partial Public Class frmMain
     ''' result in the viewer. The searches depend on WriteXml's exact indentation and line ends.
     ''' </summary>
     Private Sub createXML()
-        Dim NodeName, tmpstr, ws, tmpws As String
-        Dim k, j, i, cntRec, cntRecL, SmNN, nno, ncnt As Integer
+        Dim NodeName, tmpstr, ws, gridTable As String
+        Dim k, j, i, cntRec, cntRecL, lastLev, tblCount, ncnt As Integer
         Try
             ' An empty tree makes this throw, which is taken to mean no source is open.
             NodeName = tvwData.TopNode.Text
@@ -23,14 +23,14 @@ Partial Public Class frmMain
             MessageBox.Show("Please open some Data Source before!", "XML Converter", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End Try
-        nno = DefineCheckedTbls()
-        If nno = 0 Then
+        tblCount = DefineCheckedTbls()
+        If tblCount = 0 Then
             MessageBox.Show("Please check some table(s) in left pane!", "XML Converter", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
         Try
             Dim setColumn As DataColumn
-            Dim strYes, dataPath, curTbl, newTagName As String
+            Dim cellText, dataPath, groupTags, newTagName As String
             Dim strXML As String
             Dim h As Integer
             Dim rowSource, rowDest As DataRow
@@ -42,7 +42,7 @@ Partial Public Class frmMain
             Dim OleDbDataAdapter As OleDbDataAdapter
             Dim dsV As DataSet
             Dim ShName, RowName As String
-            Dim NepTabl As DataTable
+            Dim scnrTable As DataTable
             Dim XSLName As String
             Dim flag As Boolean
             Dim kL, pos As Integer
@@ -57,7 +57,7 @@ Partial Public Class frmMain
             Dim i1 As Integer
             ' Remembers the table shown in the grid for source type 5, because the loop overwrites
             ' GlobModl.tableName. That table is reopened after the preview is shown.
-            tmpws = IIf(DataGrid1.Visible And GlobModl.fType = Frm_Type.frmOracle_Type, DataGrid1.DataMember.ToString, "")
+            gridTable = IIf(DataGrid1.Visible And GlobModl.fType = Frm_Type.frmOracle_Type, DataGrid1.DataMember.ToString, "")
             ReDim aLL(1, 2)
             prgrBar.Visible = True
             lblPrg.Visible = True
@@ -67,9 +67,9 @@ Partial Public Class frmMain
             ' Otherwise each table is opened here only to count its rows, because the row loop
             ' advances progress per row.
             If GlobModl.tag1Record = "" And GlobModl.tag2Record = "SourceTableName" And GlobModl.tag1Field = "" And GlobModl.tag2Field = "SourceColName" And GlobModl.tag3Field = "" And GlobModl.tag4Field = "" And GlobModl.Scenario = False Then
-                cntRecL = nno
+                cntRecL = tblCount
             Else
-                For k = 0 To nno - 1
+                For k = 0 To tblCount - 1
                     GlobModl.tableName = tblNames(k)
                     Call ConnectToData()
                     cntRecL = cntRecL + ds.Tables(GlobModl.tableName).Rows.Count
@@ -85,7 +85,7 @@ Partial Public Class frmMain
             ' connects to every checked table in turn and leaves ds, tableName and tagTableName on
             ' the last one.
             XSLName = DatabaseXMLName & ".xsl"
-            For k = 0 To nno - 1
+            For k = 0 To tblCount - 1
                 If GlobModl.tag1Record = "" And GlobModl.tag2Record = "SourceTableName" And GlobModl.tag1Field = "" And GlobModl.tag2Field = "SourceColName" And GlobModl.Scenario = False Then
                     cntRec = cntRec + 1
                     If cntRec / cntRecL < 90 Then prgrBarValue(10 + (cntRec) / cntRecL)
@@ -128,7 +128,7 @@ Partial Public Class frmMain
                     OleDbDataAdapter.Dispose()
                     OleDbDataAdapter = Nothing
                     objCommand.Cancel()
-                    NepTabl = dsV.Tables("ScnrSets")
+                    scnrTable = dsV.Tables("ScnrSets")
                     dsV.Dispose()
                     OleDbConnection.Close()
                     ' aLL is indexed by level up to the deepest Lvl found, which is at least 1.
@@ -136,7 +136,7 @@ Partial Public Class frmMain
                     ' row wrapper name.
                     aL = 1
                     nr = 1
-                    For Each rowSource In NepTabl.Rows
+                    For Each rowSource In scnrTable.Rows
                         Secun = CountMores(rowSource("Lvl").ToString)
                         If Secun > nr Then nr = Secun
                     Next rowSource
@@ -161,15 +161,15 @@ Partial Public Class frmMain
                             ' be told apart from a real apostrophe, which gets Chr(29).
                             ' Only EmptyTags writes a null: else it stays null and is left out.
                             If rowSource.IsNull(setColumn) And Not GlobModl.EmptyTags Then Continue For
-                            strYes = IIf(rowSource.IsNull(setColumn), "Null" & Chr(28), rowSource(setColumn).ToString)
+                            cellText = IIf(rowSource.IsNull(setColumn), "Null" & Chr(28), rowSource(setColumn).ToString)
                             If GlobModl.EncodeLow Then
-                                strYes = Replace(strYes, Chr(10), Chr(29) & Chr(10))
-                                strYes = Replace(strYes, "/", Chr(29) & "/")
-                                strYes = Replace(strYes, "-", Chr(29) & "-")
-                                strYes = Replace(strYes, "'", Chr(29) & "'")
-                                strYes = Replace(strYes, Chr(34), Chr(28) & "'")
+                                cellText = Replace(cellText, Chr(10), Chr(29) & Chr(10))
+                                cellText = Replace(cellText, "/", Chr(29) & "/")
+                                cellText = Replace(cellText, "-", Chr(29) & "-")
+                                cellText = Replace(cellText, "'", Chr(29) & "'")
+                                cellText = Replace(cellText, Chr(34), Chr(28) & "'")
                             End If
-                            rowDest(setColumn.ColumnName) = strYes
+                            rowDest(setColumn.ColumnName) = cellText
                         Next setColumn
                         dtD.Rows.Add(rowDest)
                     Next rowSource
@@ -270,7 +270,7 @@ Partial Public Class frmMain
                 If k = 0 Then
                     ' With RidDBtags and a single table, no outer root element is written. The
                     ' closing side and the DTD root declaration follow the same rule.
-                    Header = IIf(RidDBtags And nno = 1, "", "<" & StartTag(1, 0, "") & ">" & Chr(10)) & Header & Chr(10)
+                    Header = IIf(RidDBtags And tblCount = 1, "", "<" & StartTag(1, 0, "") & ">" & Chr(10)) & Header & Chr(10)
                 End If
                 If k = 0 Then
                     Header = IIf(bConsoleApp = True And Not WritMeth = 2, "<!-- This XML file is generated by DrareRen XML Converter evaluation version -->" & Chr(10), "") & Header & Chr(10)
@@ -281,8 +281,8 @@ Partial Public Class frmMain
                 If k = 0 Then
                     Header = "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes"" ?>" & Chr(10) & Header & Chr(10)
                 End If
-                If k = (nno - 1) Then
-                    Header = Header & Chr(10) & IIf(RidDBtags And nno = 1, "", "</" & EndTag(1, 0) & ">")
+                If k = (tblCount - 1) Then
+                    Header = Header & Chr(10) & IIf(RidDBtags And tblCount = 1, "", "</" & EndTag(1, 0) & ">")
                 End If
                 ' Removes $ and apostrophes from the table name wherever its encoded form occurs,
                 ' so Sheet1$ becomes Sheet1.
@@ -345,56 +345,56 @@ Partial Public Class frmMain
                                     Secun = 1
                                     If GlobModl.Scenario Then
 
-                                        SmNN = 1
+                                        lastLev = 1
                                         flag = True
-                                        For Each rowSource In NepTabl.Rows
+                                        For Each rowSource In scnrTable.Rows
                                             curLev = CountMores(rowSource("Lvl").ToString)
                                             tagColumnName = XmlConvert.EncodeName(rowSource("ColumnName").ToString)
                                             ShName = XmlConvert.EncodeName(Replace(Replace(Replace(Replace(Replace(rowSource("SubTagName").ToString, "$", ""), "'", ""), "&", " AND "), "#", "No"), "@", " at "))
                                             RowName = IIf(rowSource("RowFlag"), XmlConvert.EncodeName(Replace(Replace(Replace(Replace(Replace(Replace(rowSource("RowsTagName").ToString, "$", ""), "'", ""), "&", " AND "), "#", "No"), "@", " at "), " ", "_")), "")
-                                            curTbl = ""
+                                            groupTags = ""
                                             ' Going deeper opens the row wrapper, if any, and the
                                             ' sub-tag for the new level before this column. Going
-                                            ' shallower closes each level from SmNN down to curLev
+                                            ' shallower closes each level from lastLev down to curLev
                                             ' + 1. On the same level, a new sub-tag name closes
                                             ' the old group and opens the new one.
-                                            If SmNN < curLev Then
+                                            If lastLev < curLev Then
                                                 aLL(curLev, 1) = IIf(rowSource("SubTagName").ToString = String.Empty, "SubTag" & CStr(curLev), ShName)
                                                 aLL(curLev, 2) = RowName
                                                 If aLL(curLev, 2) <> String.Empty Then
-                                                    curTbl = vbLf & Space((SmNN - 1) * 2 + 4) & "<" & aLL(curLev, 2) & ">"
+                                                    groupTags = vbLf & Space((lastLev - 1) * 2 + 4) & "<" & aLL(curLev, 2) & ">"
                                                 End If
-                                                curTbl = curTbl & vbLf & Space((SmNN - 1) * 2 + 4) & "<" & aLL(curLev, 1) & ">"
-                                                strRd = Replace(strRd, vbLf & "    <" & tagColumnName & ">", curTbl & vbLf & "    <" & tagColumnName & ">")
-                                                strRd = Replace(strRd, vbLf & "    <" & tagColumnName & " />", curTbl & vbLf & "    <" & tagColumnName & " />")
-                                            ElseIf SmNN > curLev Then
-                                                For nr = SmNN To curLev + 1 Step -1
+                                                groupTags = groupTags & vbLf & Space((lastLev - 1) * 2 + 4) & "<" & aLL(curLev, 1) & ">"
+                                                strRd = Replace(strRd, vbLf & "    <" & tagColumnName & ">", groupTags & vbLf & "    <" & tagColumnName & ">")
+                                                strRd = Replace(strRd, vbLf & "    <" & tagColumnName & " />", groupTags & vbLf & "    <" & tagColumnName & " />")
+                                            ElseIf lastLev > curLev Then
+                                                For nr = lastLev To curLev + 1 Step -1
                                                     ' The indent is (level - 2) * 2 + 4 spaces, so level
                                                     ' 2 gets 4 and level 3 gets 6.
-                                                    curTbl = curTbl & vbLf & Space((nr - 2) * 2 + 4) & "</" & aLL(nr, 1) & ">"
+                                                    groupTags = groupTags & vbLf & Space((nr - 2) * 2 + 4) & "</" & aLL(nr, 1) & ">"
                                                     If aLL(nr, 2) <> String.Empty Then
-                                                        curTbl = curTbl & vbLf & Space((nr - 2) * 2 + 4) & "</" & aLL(nr, 2) & ">"
+                                                        groupTags = groupTags & vbLf & Space((nr - 2) * 2 + 4) & "</" & aLL(nr, 2) & ">"
                                                     End If
                                                 Next nr
-                                                strRd = Replace(strRd, vbLf & "    <" & tagColumnName & ">", curTbl & vbLf & "    <" & tagColumnName & ">")
-                                                strRd = Replace(strRd, vbLf & "    <" & tagColumnName & " />", curTbl & vbLf & "    <" & tagColumnName & " />")
+                                                strRd = Replace(strRd, vbLf & "    <" & tagColumnName & ">", groupTags & vbLf & "    <" & tagColumnName & ">")
+                                                strRd = Replace(strRd, vbLf & "    <" & tagColumnName & " />", groupTags & vbLf & "    <" & tagColumnName & " />")
                                             ElseIf aLL(curLev, 1) <> ShName And ShName <> String.Empty Then
-                                                curTbl = vbLf & Space((curLev - 2) * 2 + 4) & "</" & aLL(curLev, 1) & ">"
+                                                groupTags = vbLf & Space((curLev - 2) * 2 + 4) & "</" & aLL(curLev, 1) & ">"
                                                 If aLL(curLev, 2) <> RowName And RowName <> String.Empty Then
                                                     If aLL(curLev, 2) <> String.Empty Then
-                                                        curTbl = curTbl & vbLf & Space((curLev - 2) * 2 + 4) & "</" & aLL(curLev, 2) & ">"
+                                                        groupTags = groupTags & vbLf & Space((curLev - 2) * 2 + 4) & "</" & aLL(curLev, 2) & ">"
                                                     End If
                                                     If RowName <> String.Empty Then
-                                                        curTbl = curTbl & vbLf & Space((curLev - 2) * 2 + 4) & "<" & RowName & ">"
+                                                        groupTags = groupTags & vbLf & Space((curLev - 2) * 2 + 4) & "<" & RowName & ">"
                                                         aLL(curLev, 2) = RowName
                                                     End If
                                                 End If
-                                                curTbl = curTbl & vbLf & Space((curLev - 2) * 2 + 4) & "<" & ShName & ">"
-                                                strRd = Replace(strRd, vbLf & "    <" & tagColumnName & ">", curTbl & vbLf & "    <" & tagColumnName & ">")
-                                                strRd = Replace(strRd, vbLf & "    <" & tagColumnName & " />", curTbl & vbLf & "    <" & tagColumnName & " />")
+                                                groupTags = groupTags & vbLf & Space((curLev - 2) * 2 + 4) & "<" & ShName & ">"
+                                                strRd = Replace(strRd, vbLf & "    <" & tagColumnName & ">", groupTags & vbLf & "    <" & tagColumnName & ">")
+                                                strRd = Replace(strRd, vbLf & "    <" & tagColumnName & " />", groupTags & vbLf & "    <" & tagColumnName & " />")
                                                 aLL(curLev, 1) = ShName
                                             End If
-                                            SmNN = curLev
+                                            lastLev = curLev
                                             ' A row whose columns so far were all empty and which
                                             ' reaches a RowFlag column is folded into the previous
                                             ' row. strRd is cut to start at the current sub-tag.
@@ -404,23 +404,23 @@ Partial Public Class frmMain
                                             ' content continues inside groups that are already
                                             ' open.
                                             If flag And rowSource("RowFlag") And Len(ws) > 0 Then
-                                                nr = InStr(strRd, "<" & aLL(SmNN, 1) & ">")
+                                                nr = InStr(strRd, "<" & aLL(lastLev, 1) & ">")
                                                 If nr > 0 Then
-                                                    strRd = Space((SmNN - 2) * 2 + 4) & Mid(strRd, nr)
+                                                    strRd = Space((lastLev - 2) * 2 + 4) & Mid(strRd, nr)
                                                     ' Len(ws) - 1 ignores the final character, so
                                                     ' InStrRev finds the line feed before the last line
                                                     ' rather than a trailing one.
                                                     nr = InStrRev(Mid(ws, 1, Len(ws) - 1), Chr(10))
                                                     If nr > 0 And InStr(Mid(ws, nr), Chr(10) & "  </" & EndTag(3, ncnt - 1) & ">") > 0 Then ws = Mid(ws, 1, nr)
-                                                    If aLL(SmNN - 1, 2) <> String.Empty Then
+                                                    If aLL(lastLev - 1, 2) <> String.Empty Then
                                                         nr = InStrRev(Mid(ws, 1, Len(ws) - 1), Chr(10))
-                                                        If nr > 0 And InStr(Mid(ws, nr), "  </" & aLL(SmNN - 1, 2) & ">") > 0 Then ws = Mid(ws, 1, nr)
+                                                        If nr > 0 And InStr(Mid(ws, nr), "  </" & aLL(lastLev - 1, 2) & ">") > 0 Then ws = Mid(ws, 1, nr)
                                                     End If
                                                     nr = InStrRev(Mid(ws, 1, Len(ws) - 1), Chr(10))
-                                                    If nr > 0 And InStr(Mid(ws, nr), "  </" & aLL(SmNN - 1, 1) & ">") > 0 Then ws = Mid(ws, 1, nr)
-                                                    If aLL(SmNN, 2) <> String.Empty Then
+                                                    If nr > 0 And InStr(Mid(ws, nr), "  </" & aLL(lastLev - 1, 1) & ">") > 0 Then ws = Mid(ws, 1, nr)
+                                                    If aLL(lastLev, 2) <> String.Empty Then
                                                         nr = InStrRev(Mid(ws, 1, Len(ws) - 1), Chr(10))
-                                                        If nr > 0 And InStr(Mid(ws, nr), "  </" & aLL(SmNN, 2) & ">") > 0 Then ws = Mid(ws, 1, nr)
+                                                        If nr > 0 And InStr(Mid(ws, nr), "  </" & aLL(lastLev, 2) & ">") > 0 Then ws = Mid(ws, 1, nr)
                                                     End If
                                                 End If
                                             End If
@@ -439,24 +439,24 @@ Partial Public Class frmMain
                                             ' TagName, and the closing tags of the open groups
                                             ' below are attached after that last column.
                                             tagColumnName = rowSource("TagName").ToString
-                                            strRd = Replace(strRd, Chr(10) & "    <" & newTag & ">", Chr(10) & Space((SmNN - 1) * 2) & "    <" & StartTag(4, Secun, rowSource("ColDataType").ToString) & ">")
-                                            strRd = Replace(strRd, Chr(10) & "    <" & newTag & " />", Chr(10) & Space((SmNN - 1) * 2) & "    <" & StartTag(4, Secun, rowSource("ColDataType").ToString) & " />")
+                                            strRd = Replace(strRd, Chr(10) & "    <" & newTag & ">", Chr(10) & Space((lastLev - 1) * 2) & "    <" & StartTag(4, Secun, rowSource("ColDataType").ToString) & ">")
+                                            strRd = Replace(strRd, Chr(10) & "    <" & newTag & " />", Chr(10) & Space((lastLev - 1) * 2) & "    <" & StartTag(4, Secun, rowSource("ColDataType").ToString) & " />")
                                             ' Only end tags followed by CR LF are renamed.
                                             strRd = Replace(strRd, "</" & newTag & ">" & Chr(13) & Chr(10), "</" & EndTag(4, Secun) & ">" & Chr(10))
                                             Secun = Secun + 1
                                         Next rowSource
-                                        curTbl = ""
-                                        For nr = SmNN To 1 Step -1
+                                        groupTags = ""
+                                        For nr = lastLev To 1 Step -1
                                             If aLL(nr, 1) <> String.Empty Then
-                                                curTbl = curTbl & vbLf & Space((nr - 2) * 2 + 4) & "</" & aLL(nr, 1) & ">"
+                                                groupTags = groupTags & vbLf & Space((nr - 2) * 2 + 4) & "</" & aLL(nr, 1) & ">"
                                             End If
                                             If aLL(nr, 2) <> String.Empty Then
-                                                curTbl = curTbl & vbLf & Space((nr - 2) * 2 + 4) & "</" & aLL(nr, 2) & ">"
+                                                groupTags = groupTags & vbLf & Space((nr - 2) * 2 + 4) & "</" & aLL(nr, 2) & ">"
                                             End If
                                         Next nr
-                                        If Not curTbl = "" Then
-                                            strRd = Replace(strRd, "</" & tagColumnName & ">" & Chr(10), "</" & tagColumnName & ">" & curTbl & Chr(10))
-                                            strRd = Replace(strRd, "    <" & tagColumnName & " />", "    <" & tagColumnName & " />" & curTbl)
+                                        If Not groupTags = "" Then
+                                            strRd = Replace(strRd, "</" & tagColumnName & ">" & Chr(10), "</" & tagColumnName & ">" & groupTags & Chr(10))
+                                            strRd = Replace(strRd, "    <" & tagColumnName & " />", "    <" & tagColumnName & " />" & groupTags)
                                         End If
                                     Else
                                         For Each setColumn In ds.Tables.Item(GlobModl.tableName).Columns
@@ -579,7 +579,7 @@ Partial Public Class frmMain
                     ' element is declared to hold any number of the table sequence, with the
                     ' trailing ", " cut from newTagName, so "A, B, " gives ((A, B)*). Its encoded
                     ' spaces become _ as they did in the tags.
-                    Header = Mid(Header, 1, i) & "<!DOCTYPE DTDSchema [" & Chr(10) & IIf(RidDBtags And nno = 1, "", "<!ELEMENT " & EndTag(1, 0) & " ((" & Mid(newTagName, 1, Len(newTagName) - 2) & ")*)>" & Chr(10)) & Replace(XMLVw.rchTextBox.Text, "_x0020_", "_") & "]>" & Chr(10) & Mid(Header, i + 1)
+                    Header = Mid(Header, 1, i) & "<!DOCTYPE DTDSchema [" & Chr(10) & IIf(RidDBtags And tblCount = 1, "", "<!ELEMENT " & EndTag(1, 0) & " ((" & Mid(newTagName, 1, Len(newTagName) - 2) & ")*)>" & Chr(10)) & Replace(XMLVw.rchTextBox.Text, "_x0020_", "_") & "]>" & Chr(10) & Mid(Header, i + 1)
                     h = FreeFile()
                     FileOpen(h, AppPath & "Temp.xml", OpenMode.Binary)
                     FilePut(h, Header)
@@ -615,8 +615,8 @@ Partial Public Class frmMain
             XMLVw.PopulateTabs(AppPath & "Temp.xml", 0, "")
             prgrBar.Visible = False
             lblPrg.Visible = False
-            If Not tmpws = "" Then
-                GlobModl.tableName = tmpws
+            If Not gridTable = "" Then
+                GlobModl.tableName = gridTable
                 Call ConnectToOracle()
             End If
         Catch ex As Exception
