@@ -29,7 +29,7 @@ Partial Public Class frmMain
         Dim tmpConn As OleDbConnection
         Dim dsSource As DataSet
         Dim da As OleDbDataAdapter = New OleDbDataAdapter
-        Dim b As String = ""
+        Dim viewHint As String = ""
 
         ' The script panel is hidden first. Only view, package and trigger nodes, or a missing
         ' view, show it again.
@@ -59,7 +59,7 @@ Partial Public Class frmMain
                     If Mid(e.Node.Tag, 1, 4) = "View" Then
 
                         ' This hint is prefixed to any generic error raised while loading a view.
-                        b = "Please adjust the view SQL script." & vbLf
+                        viewHint = "Please adjust the view SQL script." & vbLf
 
                         pnlScript.Visible = True
                         lblScript.Text = "View - " & e.Node.Text
@@ -244,9 +244,9 @@ Partial Public Class frmMain
                     rchScript.Focus()
 
                 Else
-                    ' b carries the view hint only when the failing node was a view. Otherwise it
+                    ' viewHint is set only when the failing node was a view. Otherwise it
                     ' is empty.
-                    MessageBox.Show(b & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show(viewHint & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
 
             End Try
