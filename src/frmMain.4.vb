@@ -520,8 +520,8 @@ Partial Public Class frmMain
 					
 					SysTable = aRow.Item("NAME")
 					' A change in Type+Name marks a new object. sOldVal starts as Nothing, which
-					' CStr turns into "", so the first row always starts an object.
-					If CStr(sOldVal) <> aRow.Item("Type") + SysTable Then
+					' compares as "", so the first row always starts an object.
+					If sOldVal <> aRow.Item("Type") + SysTable Then
 						' now we are looking for the separate items
 						sOldVal = aRow.Item("Type") + SysTable
 						nNode = New TreeNode(SysTable)
