@@ -37,7 +37,6 @@ Partial Public Class frmMain
 		Dim bIsAccess As Boolean
 		Dim strProv As String
 		Dim dbCon As OleDbConnection
-		Dim sFullPath As String
 		Dim msFile As IO.FileInfo
 		Dim msCmd As OleDbCommand
 		Dim strSql As String
@@ -394,9 +393,7 @@ Partial Public Class frmMain
 					
 					sSQL = "Select * from MySqlSet"
 					
-					sFullPath = AppPath & "TableSet.mdb"
-					
-					msFile = New IO.FileInfo(sFullPath)
+					msFile = New IO.FileInfo(AppPath & "TableSet.mdb")
 					
 					' When TableSet.mdb is absent it is created by copying AccessXML.dll. Without
 					' either file, no MySQL views are loaded.
