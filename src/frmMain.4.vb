@@ -40,7 +40,7 @@ Partial Public Class frmMain
 		Dim msFile As IO.FileInfo
 		Dim msCmd As OleDbCommand
 		Dim strSql As String
-		Dim sMDBPath As IO.FileInfo
+		Dim dllFile As IO.FileInfo
 		Dim sOldVal As String
 		
 		' TabPage2 can be missing from the tab control, so it is put back before every open.
@@ -398,12 +398,12 @@ Partial Public Class frmMain
 					' When TableSet.mdb is absent it is created by copying AccessXML.dll. Without
 					' either file, no MySQL views are loaded.
 					If Not (msFile.Exists()) Then
-						sMDBPath = New IO.FileInfo(AppPath & "AccessXML.dll")
-						If Not (sMDBPath.Exists()) Then
+						dllFile = New IO.FileInfo(AppPath & "AccessXML.dll")
+						If Not (dllFile.Exists()) Then
 							MessageBox.Show("The 'AccessXML.dll' library does not exist!", "XML Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
 							bIsAccess = False
 						Else
-							sMDBPath.CopyTo(AppPath & "TableSet.mdb", True)
+							dllFile.CopyTo(AppPath & "TableSet.mdb", True)
 						End If
 					End If
 					
