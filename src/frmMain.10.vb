@@ -220,9 +220,9 @@ Partial Public Class frmMain
         ' The Edit menu goes in at the second position.
         MainMenu1.MenuItems.Add(1, XMLVw.MenuItemEdit)
         Dim mnu As MenuItem
-        For Each mnu In MenuItemOracleView.MenuItems
+        For Each mnu In MenuItemDatabase.MenuItems
             ' Clones are added because a menu item can belong to only one menu. The originals stay
-            ' under the Oracle View menu.
+            ' under the Database menu.
             mnutvwData.MenuItems.Add(mnu.CloneMenu())
         Next mnu
         MenuItem15.Visible = False

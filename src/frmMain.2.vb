@@ -23,7 +23,7 @@ Partial Public Class frmMain
         Me.MenuItem11 = New System.Windows.Forms.MenuItem
         Me.MenuItem17 = New System.Windows.Forms.MenuItem
         Me.MenuItem19 = New System.Windows.Forms.MenuItem
-        Me.MenuItemOracleView = New System.Windows.Forms.MenuItem
+        Me.MenuItemDatabase = New System.Windows.Forms.MenuItem
         Me.mnuCreateTable = New System.Windows.Forms.MenuItem
         Me.mnuDeleteTable = New System.Windows.Forms.MenuItem
         Me.MenuItem36 = New System.Windows.Forms.MenuItem
@@ -98,7 +98,7 @@ Partial Public Class frmMain
         '
         'MainMenu1
         '
-        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1, Me.MenuItem2, Me.MenuItemOracleView, Me.MenuItem3, Me.MenuItem5})
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1, Me.MenuItem2, Me.MenuItemDatabase, Me.MenuItem3, Me.MenuItem5})
         Me.MenuItem1.Index = 0
         Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem7, Me.MenuItem30, Me.MenuItem8, Me.MenuItem12, Me.MenuItem13, Me.MenuItem14})
         Me.MenuItem1.Text = "&File"
@@ -129,9 +129,9 @@ Partial Public Class frmMain
         Me.MenuItem17.Text = "-"
         Me.MenuItem19.Index = 4
         Me.MenuItem19.Text = "Create &TransX"
-        Me.MenuItemOracleView.Index = 2
-        Me.MenuItemOracleView.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuCreateTable, Me.mnuDeleteTable, Me.MenuItem36, Me.mnuCreateView, Me.mnuDeleteView, Me.MenuItem37, Me.mnuCreateProc, Me.mnuDeleteProc, Me.MenuItem39, Me.mnuCreateFunction, Me.mnuDeleteFunction, Me.MenuItem40, Me.mnuCreatePackage, Me.mnuDeletePackage, Me.MenuItem43, Me.mnuCreateTrigger, Me.mnuDeleteTrigger})
-        Me.MenuItemOracleView.Text = "D&atabase"
+        Me.MenuItemDatabase.Index = 2
+        Me.MenuItemDatabase.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuCreateTable, Me.mnuDeleteTable, Me.MenuItem36, Me.mnuCreateView, Me.mnuDeleteView, Me.MenuItem37, Me.mnuCreateProc, Me.mnuDeleteProc, Me.MenuItem39, Me.mnuCreateFunction, Me.mnuDeleteFunction, Me.MenuItem40, Me.mnuCreatePackage, Me.mnuDeletePackage, Me.MenuItem43, Me.mnuCreateTrigger, Me.mnuDeleteTrigger})
+        Me.MenuItemDatabase.Text = "D&atabase"
         Me.mnuCreateTable.Index = 0
         Me.mnuCreateTable.Text = "Create Table..."
         Me.mnuDeleteTable.Index = 1

@@ -70,7 +70,7 @@ Partial Public Class frmMain
     Friend WithEvents MenuItem16 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
     Friend WithEvents lblScript As System.Windows.Forms.Label
-    Friend WithEvents MenuItemOracleView As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemDatabase As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
     Friend WithEvents rchScript As System.Windows.Forms.RichTextBox
     Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
