@@ -36,7 +36,6 @@ Partial Public Class frmMain
             Dim rowSource, rowDest As DataRow
             Dim rowLev, Secun, RelRownum, curLev As Integer
             Dim dsNew As DataSet
-            Dim nms As String
             Dim objCommand As OleDbCommand
             Dim OleDbConnection As OleDbConnection
             Dim OleDbDataAdapter As OleDbDataAdapter
@@ -111,8 +110,7 @@ Partial Public Class frmMain
                     OleDbConnection.Open()
                     OleDbDataAdapter = New OleDbDataAdapter()
                     OleDbDataAdapter.TableMappings.Add("Table", "ScnrSets")
-                    nms = "Select * from ScnrSets where fileName=? and tableName=? order by ColIdx"
-                    objCommand = New OleDbCommand(nms, OleDbConnection)
+                    objCommand = New OleDbCommand("Select * from ScnrSets where fileName=? and tableName=? order by ColIdx", OleDbConnection)
                     objCommand.CommandType = CommandType.Text
                     ' OLE DB binds ? markers by position, so these two parameters must stay in
                     ' this order. Their names play no part in matching.
