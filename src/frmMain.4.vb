@@ -29,7 +29,7 @@ Partial Public Class frmMain
 		
 		Dim nNode As TreeNode
 		Dim myds As DataSet
-		Dim managerment As frmOpenDB
+		Dim fmOpenDB As frmOpenDB
 		
 		Dim myCommand As OleDbCommand
 		Dim iCount As Integer
@@ -37,11 +37,10 @@ Partial Public Class frmMain
 		Dim bIsAccess As Boolean
 		Dim strProv As String
 		Dim dbCon As OleDbConnection
-		Dim sFullPath As String
 		Dim msFile As IO.FileInfo
 		Dim msCmd As OleDbCommand
 		Dim strSql As String
-		Dim sMDBPath As IO.FileInfo
+		Dim dllFile As IO.FileInfo
 		Dim sOldVal As String
 		
 		' TabPage2 can be missing from the tab control, so it is put back before every open.
@@ -52,11 +51,11 @@ Partial Public Class frmMain
 		Try
 			
 			If Not mode Then
-				managerment = New frmOpenDB
-				managerment.ShowDialog()
-				managerment.Dispose()
+				fmOpenDB = New frmOpenDB
+				fmOpenDB.ShowDialog()
+				fmOpenDB.Dispose()
 				Me.Refresh()
-				If Not managerment.ReturnCode Then Exit Sub
+				If Not fmOpenDB.ReturnCode Then Exit Sub
 				
 				DatabaseXMLName = db_ConnStr & "." & db_UserName
 			End If
@@ -394,19 +393,17 @@ Partial Public Class frmMain
 					
 					sSQL = "Select * from MySqlSet"
 					
-					sFullPath = AppPath & "TableSet.mdb"
-					
-					msFile = New IO.FileInfo(sFullPath)
+					msFile = New IO.FileInfo(AppPath & "TableSet.mdb")
 					
 					' When TableSet.mdb is absent it is created by copying AccessXML.dll. Without
 					' either file, no MySQL views are loaded.
 					If Not (msFile.Exists()) Then
-						sMDBPath = New IO.FileInfo(AppPath & "AccessXML.dll")
-						If Not (sMDBPath.Exists()) Then
+						dllFile = New IO.FileInfo(AppPath & "AccessXML.dll")
+						If Not (dllFile.Exists()) Then
 							MessageBox.Show("The 'AccessXML.dll' library does not exist!", "XML Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
 							bIsAccess = False
 						Else
-							sMDBPath.CopyTo(AppPath & "TableSet.mdb", True)
+							dllFile.CopyTo(AppPath & "TableSet.mdb", True)
 						End If
 					End If
 					
@@ -520,8 +517,8 @@ Partial Public Class frmMain
 					
 					SysTable = aRow.Item("NAME")
 					' A change in Type+Name marks a new object. sOldVal starts as Nothing, which
-					' CStr turns into "", so the first row always starts an object.
-					If CStr(sOldVal) <> aRow.Item("Type") + SysTable Then
+					' compares as "", so the first row always starts an object.
+					If sOldVal <> aRow.Item("Type") + SysTable Then
 						' now we are looking for the separate items
 						sOldVal = aRow.Item("Type") + SysTable
 						nNode = New TreeNode(SysTable)
@@ -707,7 +704,7 @@ Partial Public Class frmMain
 			' Expand the root node by default
 			tvwData.Nodes(0).Expand()
 			
-			Me.lblSource.Text = "Source: " & IIf(fType = 5, "Oracle", IIf(fType = 7, "MySQL", "SQL Server")) & " - " & DatabaseXMLName
+			Me.lblSource.Text = "Source: " & IIf(fType = Frm_Type.frmOracle_Type, "Oracle", IIf(fType = Frm_Type.frmMySQL_Type, "MySQL", "SQL Server")) & " - " & DatabaseXMLName
 			prgrBar.Visible = False
 			lblPrg.Visible = False
 		Catch ex As Exception

@@ -9,17 +9,17 @@ Partial Public Class frmMain
 	Inherits System.Windows.Forms.Form
 	
 	Private Sub createDTD()
-		Dim strcomp As String
+		Dim topText As String
 		Try
 			' Reading TopNode throws when the tree is empty, so this doubles as the check that a
 			' data source is open.
-			strcomp = tvwData.TopNode.Text
+			topText = tvwData.TopNode.Text
 		Catch excep As Exception
 			MessageBox.Show("Please open some Data Source before!", "XML Converter", MessageBoxButtons.OK, MessageBoxIcon.Information)
 			Exit Sub
 		End Try
 		Dim intCheck As Integer = DefineCheckedTbls
-		Dim xKounter As Integer
+		Dim cntr As Integer
 		If intCheck = 0 Then
 			MessageBox.Show("Please check some table(s) in left pane!", "XML Converter", MessageBoxButtons.OK, MessageBoxIcon.Information)
 			Exit Sub
@@ -39,12 +39,12 @@ Partial Public Class frmMain
 			Me.Refresh()
 			Call prgrBarValue(10)
 			
-			For xKounter = 0 To intCheck - 1
-				tableName = tblNames(xKounter)
+			For cntr = 0 To intCheck - 1
+				tableName = tblNames(cntr)
 				' Brackets wrap the table name unless fType is 5 or 7.
-				myStrTbleDTD = "SELECT * FROM " & IIf(fType <> 5 And fType <> 7, "[", "") & tableName & IIf(fType <> 5 And fType <> 7, "]", "")
+				myStrTbleDTD = "SELECT * FROM " & IIf(fType <> Frm_Type.frmOracle_Type And fType <> Frm_Type.frmMySQL_Type, "[", "") & tableName & IIf(fType <> Frm_Type.frmOracle_Type And fType <> Frm_Type.frmMySQL_Type, "]", "")
 				myConTbleDTD = New OleDbConnection(strConn)
-				If dbType = 2 And fType = 7 Then
+				If dbType = DatabaseType.MySQL And fType = Frm_Type.frmMySQL_Type Then
 					Dim oNode As TreeNode
 					For Each oNode In tvwData.Nodes(0).Nodes(2).Nodes
 						If oNode.Text = tableName Then
@@ -116,7 +116,7 @@ Partial Public Class frmMain
 				Call prgrBarValue(90)
 				' For fType 2, '$' and quotes are removed from the encoded table name, so
 				' "'Sheet1$'" becomes "Sheet1".
-				If fType = 2 Then myStrTbleDTDConst = Replace(myStrTbleDTDConst, XmlConvert.EncodeName(tableName), XmlConvert.EncodeName(Replace(Replace(tableName, "$", ""), "'", "")))
+				If fType = TFILETYPE.xlsFile Then myStrTbleDTDConst = Replace(myStrTbleDTDConst, XmlConvert.EncodeName(tableName), XmlConvert.EncodeName(Replace(Replace(tableName, "$", ""), "'", "")))
 				DTDScript = DTDScript & myStrTbleDTDConst
 				myRdrTbleDTD.Close()
 				myConTbleDTD.Close()
@@ -142,7 +142,7 @@ Partial Public Class frmMain
 		Try
 			Dim myScn As New frmScenario
 			' Same view lookup as in createDTD, using the current tableName.
-			If dbType = 2 And fType = 7 Then
+			If dbType = DatabaseType.MySQL And fType = Frm_Type.frmMySQL_Type Then
 				Dim oNode As TreeNode
 				For Each oNode In tvwData.Nodes(0).Nodes(2).Nodes
 					If oNode.Text = tableName Then
