@@ -24,11 +24,11 @@ Public Class frmOpenDB
         ' The MySQL choice is shown only when bConsoleApp is set.
         rbMySQL.Visible = bConsoleApp
         shownDbType = dbType
-        rbOracle.Checked = (dbType = 0)
-        rbSQLServer.Checked = (dbType = 1)
-        rbMySQL.Checked = (dbType = 2)
-        txbxInitCtlg.Enabled = dbType > 0
-        Label5.Enabled = dbType > 0
+        rbOracle.Checked = (dbType = DatabaseType.Oracle)
+        rbSQLServer.Checked = (dbType = DatabaseType.MSSQL)
+        rbMySQL.Checked = (dbType = DatabaseType.MySQL)
+        txbxInitCtlg.Enabled = dbType > DatabaseType.Oracle
+        Label5.Enabled = dbType > DatabaseType.Oracle
         chbSaveInfo.Checked = dbSaveInfo
         ' When saving is off, the stored settings are cleared so the dialog opens with empty
         ' fields.
@@ -54,11 +54,11 @@ Public Class frmOpenDB
         Dim strMess As String
         ' The user name and password go in double quotes, with any quote in them doubled, so a ;
         ' or = in them stays part of the value.
-        If dbType = 0 Then
+        If dbType = DatabaseType.Oracle Then
             strConnection = "Provider=MSDAORA; Data Source=" _
                             & txbxConnStr.Text & "; User ID=""" & Replace(txbxUserName.Text, """", """""") _
                             & """; Password=""" & Replace(txbxPassword.Text, """", """""") & """;"
-        ElseIf dbType = 1 Then
+        ElseIf dbType = DatabaseType.MSSQL Then
             strConnection = "Provider=SQLOLEDB.1;Password=""" & _
                                                 Replace(txbxPassword.Text, """", """""") & """;" & _
                                                 "Persist Security Info=True;User ID=""" & _
@@ -89,11 +89,11 @@ Public Class frmOpenDB
             cnValidConnection.Close()
             ' dbType is taken again from the radio buttons here, with 0 for Oracle, 2 for MySQL
             ' and 1 for anything else.
-            dbType = IIf(rbOracle.Checked, 0, IIf(rbMySQL.Checked, 2, 1))
+            dbType = IIf(rbOracle.Checked, DatabaseType.Oracle, IIf(rbMySQL.Checked, DatabaseType.MySQL, DatabaseType.MSSQL))
             dbSaveInfo = chbSaveInfo.Checked
             ' Oracle user names are kept in upper case; the other providers keep the text as
             ' typed.
-            db_UserName = IIf(dbType = 0, UCase(txbxUserName.Text), txbxUserName.Text)
+            db_UserName = IIf(dbType = DatabaseType.Oracle, UCase(txbxUserName.Text), txbxUserName.Text)
             GlobModl.db_Password = txbxPassword.Text
             GlobModl.db_ConnStr = txbxConnStr.Text
             GlobModl.db_InitCtlg = txbxInitCtlg.Text
@@ -204,14 +204,14 @@ Public Class frmOpenDB
 
     Private Sub rbOracle_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbOracle.CheckedChanged
         lblMySQL.Visible = False
-        dbType = IIf(rbOracle.Checked, 0, 1)
+        dbType = IIf(rbOracle.Checked, DatabaseType.Oracle, DatabaseType.MSSQL)
         txbxInitCtlg.Enabled = Not rbOracle.Checked
         Label5.Enabled = Not rbOracle.Checked
     End Sub
 
     Private Sub rbSQLServer_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbSQLServer.CheckedChanged
         lblMySQL.Visible = False
-        dbType = IIf(rbSQLServer.Checked, 1, 0)
+        dbType = IIf(rbSQLServer.Checked, DatabaseType.MSSQL, DatabaseType.Oracle)
         txbxInitCtlg.Enabled = rbSQLServer.Checked
         Label5.Enabled = rbSQLServer.Checked
         Label5.Text = "Initial Catalog"
@@ -219,7 +219,7 @@ Public Class frmOpenDB
 
     Private Sub rbMySQL_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbMySQL.CheckedChanged
         If rbMySQL.Checked Then
-            dbType = 2
+            dbType = DatabaseType.MySQL
             txbxInitCtlg.Enabled = True
             Label5.Enabled = True
             lblMySQL.Visible = True
