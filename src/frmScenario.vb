@@ -92,7 +92,7 @@ Partial Class frmScenario
             ' name and type.
             If dt.Rows.Count = 0 Then
                 If conSQLStr = "" Then
-                    conSQLStr = "SELECT * FROM " & IIf(fType <> 5 And fType <> 7, "[", "") & tableName & IIf(fType <> 5 And fType <> 7, "]", "")
+                    conSQLStr = "SELECT * FROM " & IIf(fType <> Frm_Type.frmOracle_Type And fType <> Frm_Type.frmMySQL_Type, "[", "") & tableName & IIf(fType <> Frm_Type.frmOracle_Type And fType <> Frm_Type.frmMySQL_Type, "]", "")
                 End If
                 Dim cnData As New OleDbConnection(strConn)
                 cmd1 = New OleDbCommand(conSQLStr, cnData)
