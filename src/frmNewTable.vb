@@ -21,8 +21,8 @@ Public Class frmNewTable
     End Sub
 
     Private Sub frmNewTable_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Any dbType other than ORA or MySQL is labelled MS SQL Server.
-        Me.Label1.Text = "Insert SQL Script to create a New " & IIf(GlobModl.dbType = GlobModl.dbTypeEnum.ORA, "Oracle", IIf(GlobModl.dbType = GlobModl.dbTypeEnum.MySQL, "MySQL", "MS SQL Server")) & " Table:"
+        ' Any dbType other than Oracle or MySQL is labelled MS SQL Server.
+        Me.Label1.Text = "Insert SQL Script to create a New " & IIf(GlobModl.dbType = DatabaseType.Oracle, "Oracle", IIf(GlobModl.dbType = DatabaseType.MySQL, "MySQL", "MS SQL Server")) & " Table:"
         ' Preloads the shared SQLScript over the designer text, so reopening shows the last
         ' confirmed script.
         rtxBox.Text = SQLScript

@@ -21,8 +21,8 @@ Public Class frmNewView
     End Sub
 
     Private Sub frmNewView_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Any dbType other than ORA or MySQL is labelled MS SQL Server.
-        Label1.Text = "Insert a Name for New " & IIf(GlobModl.dbType = GlobModl.dbTypeEnum.ORA, "Oracle", IIf(GlobModl.dbType = GlobModl.dbTypeEnum.MySQL, "MySQL", "MS SQL Server")) & " View:"
+        ' Any dbType other than Oracle or MySQL is labelled MS SQL Server.
+        Label1.Text = "Insert a Name for New " & IIf(GlobModl.dbType = DatabaseType.Oracle, "Oracle", IIf(GlobModl.dbType = DatabaseType.MySQL, "MySQL", "MS SQL Server")) & " View:"
     End Sub
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
