@@ -109,10 +109,6 @@ Module GlobModl
   Public EditStyle As String = "Regular"
   Public EditSize As String = "8"
 
-  Public Enum dbTypeEnum
-    ORA = 0
-    MySQL = 2
-  End Enum
   Public dbType As Integer = 0
   Public db_UserName As String = ""
   Public db_Password As String = ""
