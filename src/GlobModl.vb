@@ -109,7 +109,7 @@ Module GlobModl
   Public EditStyle As String = "Regular"
   Public EditSize As String = "8"
 
-  Public dbType As Integer = 0
+  Public dbType As Integer = DatabaseType.Oracle
   Public db_UserName As String = ""
   Public db_Password As String = ""
   Public db_ConnStr As String = ""
