@@ -48,9 +48,8 @@ Public Class frmOpenDB
         Dim strConnection As String
         Dim cnValidConnection As System.Data.OleDb.OleDbConnection
         Dim exErr As Exception
-        ' This local shadows the module-level db_ConnStr, which is why the saves and restores
-        ' below spell out GlobModl. Here it only carries extra text for the error message.
-        Dim db_ConnStr As String
+        ' Extra text for the error message: the MySQL provider install hint, or nothing.
+        Dim strHint As String
         Dim strMess As String
         ' The user name and password go in double quotes, with any quote in them doubled, so a ;
         ' or = in them stays part of the value.
@@ -100,11 +99,11 @@ Public Class frmOpenDB
             ReturnCode = True
             Close()
         Catch exErr
-            db_ConnStr = ""
+            strHint = ""
             ' An error message that names MySqlProv means the MySQL OLE DB provider could not be
             ' loaded, so an install hint is added.
             If InStr(exErr.Message, "MySqlProv") > 0 Then
-                db_ConnStr = vbLf & "You must install MySQL OLEDB connection provider on this PC." _
+                strHint = vbLf & "You must install MySQL OLEDB connection provider on this PC." _
                 & vbLf & "Please refer to MySQL website and download the provider."
             End If
             Label1.Text = strMess
@@ -117,7 +116,7 @@ Public Class frmOpenDB
             txbxConnStr.Text = GlobModl.db_ConnStr
             txbxInitCtlg.Text = GlobModl.db_InitCtlg
             Refresh()
-            MessageBox.Show(exErr.Message & db_ConnStr, "Connection Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(exErr.Message & strHint, "Connection Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
