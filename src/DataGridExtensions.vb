@@ -214,8 +214,7 @@ Namespace XMLConverter
         End Sub
 
         Protected Overrides Function GetMinimumHeight() As Integer
-            Dim hgt As Integer = Btn.Height + Me.yMargin
-            Return hgt
+            Return Btn.Height + Me.yMargin
         End Function
 
         Protected Overrides Function GetPreferredHeight(ByVal g As System.Drawing.Graphics, ByVal Value As Object) As Integer
@@ -247,12 +246,10 @@ Namespace XMLConverter
         End Sub
 
         Protected Overrides Sub Paint(ByVal g As System.Drawing.Graphics, ByVal Bounds As System.Drawing.Rectangle, ByVal Source As System.Windows.Forms.CurrencyManager, ByVal RowNum As Integer, ByVal AlignToRight As Boolean)
-            Dim o As Object = Me.GetColumnValueAtRow(Source, RowNum)
             Me.PaintText(g, Bounds, Me.GetText(GetColumnValueAtRow(Source, RowNum)), AlignToRight)
         End Sub
 
         Protected Overrides Sub Paint(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Source As CurrencyManager, ByVal RowNum As Integer, ByVal BackBrush As Brush, ByVal ForeBrush As Brush, ByVal AlignToRight As Boolean)
-            Dim o As Object = Me.GetColumnValueAtRow(Source, RowNum)
             Me.PaintText(g, Bounds, Me.GetText(GetColumnValueAtRow(Source, RowNum)), BackBrush, ForeBrush, AlignToRight)
         End Sub
 

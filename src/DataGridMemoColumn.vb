@@ -108,17 +108,13 @@ Public Class DataGridMemoColumn
 
     Protected Overrides Sub Paint(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Source As CurrencyManager, ByVal RowNum As Integer, ByVal AlignToRight As Boolean)
 
-        Dim val As String = Me.GetText(Me.GetColumnValueAtRow(Source, RowNum))
-
-        Me.PaintText(g, Bounds, val, AlignToRight)
+        Me.PaintText(g, Bounds, Me.GetText(Me.GetColumnValueAtRow(Source, RowNum)), AlignToRight)
 
     End Sub
 
     Protected Overrides Sub Paint(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Source As CurrencyManager, ByVal RowNum As Integer, ByVal BackBrush As Brush, ByVal ForeBrush As Brush, ByVal AlignToRight As Boolean)
 
-        Dim val As String = Me.GetText(Me.GetColumnValueAtRow(Source, RowNum))
-
-        Me.PaintText(g, Bounds, val, BackBrush, ForeBrush, AlignToRight)
+        Me.PaintText(g, Bounds, Me.GetText(Me.GetColumnValueAtRow(Source, RowNum)), BackBrush, ForeBrush, AlignToRight)
 
     End Sub
 
