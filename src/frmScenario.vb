@@ -159,7 +159,7 @@ Partial Class frmScenario
                 End With
 
                 'Lvl: one "> " per level, moved by clicks
-                cs.Add(CType(New DataGridButtonColumnStyle(DataGrid1.PreferredRowHeight, cm, DataGrid1), DataGridColumnStyle))
+                cs.Add(New DataGridButtonColumnStyle(DataGrid1.PreferredRowHeight, cm, DataGrid1))
                 With cs(3)
                     .MappingName = "Lvl"
                     .HeaderText = "Level"

@@ -122,7 +122,7 @@ Partial Class frmTransXSetTbl
                 End With
 
                 'Type
-                cs.Add(CType(New DataGridComboBoxColumnStyle(dt, 0, 0), DataGridColumnStyle))
+                cs.Add(New DataGridComboBoxColumnStyle(dt, 0, 0))
 
                 With cs(1)
                     .MappingName = "Type"
@@ -143,7 +143,7 @@ Partial Class frmTransXSetTbl
                 End With
 
                 'Virtual
-                cs.Add(CType(New DataGridComboBoxColumnStyle(dt1, 0, 0), DataGridColumnStyle))
+                cs.Add(New DataGridComboBoxColumnStyle(dt1, 0, 0))
 
                 With cs(3)
                     .MappingName = "Virtual"
