@@ -95,17 +95,17 @@ Namespace XMLConverter
         ''' </summary>
         Private Function CountMores(ByVal Mores As String) As Integer
 
-            Dim Morectr As Integer = 0, LinCtr As Integer = 0
+            Dim iPos As Integer = 0, nCount As Integer = 0
             While True
                 ' InStr is 1-based and returns 0 when there is no match. Starting one past the
                 ' last hit resumes the search after it.
-                Morectr = InStr(Morectr + 1, Mores, ">", CompareMethod.Binary)
-                If Morectr = 0 Then
+                iPos = InStr(iPos + 1, Mores, ">", CompareMethod.Binary)
+                If iPos = 0 Then
                     Exit While
                 End If
-                LinCtr += 1
+                nCount += 1
             End While
-            Return LinCtr
+            Return nCount
 
         End Function
 

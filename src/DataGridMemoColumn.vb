@@ -133,7 +133,7 @@ Public Class DataGridMemoColumn
     Private Sub PaintText(ByVal g As Graphics, ByVal TextBounds As Rectangle, ByVal Text As String, ByVal BackBrush As Brush, ByVal ForeBrush As Brush, ByVal AlignToRight As Boolean)
 
         Dim rect As Rectangle = TextBounds
-        Dim backBrushRect As RectangleF = rect
+        Dim textRect As RectangleF = rect
 
         Dim format As StringFormat = New StringFormat()
         If AlignToRight Then
@@ -156,7 +156,7 @@ Public Class DataGridMemoColumn
         format.FormatFlags = format.FormatFlags Or StringFormatFlags.NoWrap
         ' The background is filled first so the text is drawn over it.
         g.FillRectangle(BackBrush, rect)
-        g.DrawString(Text, MyBase.DataGridTableStyle.DataGrid.Font, ForeBrush, backBrushRect, format)
+        g.DrawString(Text, MyBase.DataGridTableStyle.DataGrid.Font, ForeBrush, textRect, format)
         format.Dispose()
 
     End Sub
