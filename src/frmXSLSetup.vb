@@ -360,13 +360,13 @@ Public Class frmXSLSetup
     ''' Maps a style string to a FontStyle, e.g. "Bold, Italic" gives Bold Or Italic, and an empty
     ''' string gives Regular. Underline and Strikeout are ignored.
     ''' </summary>
-    Private Function FontValue(ByVal FontName As String) As FontStyle
+    Private Function FontValue(ByVal StyleText As String) As FontStyle
 
-        If InStr(UCase(FontName), "BOLD") > 0 And InStr(UCase(FontName), "ITALIC") > 0 Then
+        If InStr(UCase(StyleText), "BOLD") > 0 And InStr(UCase(StyleText), "ITALIC") > 0 Then
             FontValue = FontStyle.Bold Or FontStyle.Italic
-        ElseIf InStr(UCase(FontName), "ITALIC") > 0 Then
+        ElseIf InStr(UCase(StyleText), "ITALIC") > 0 Then
             FontValue = FontStyle.Italic
-        ElseIf InStr(UCase(FontName), "BOLD") > 0 Then
+        ElseIf InStr(UCase(StyleText), "BOLD") > 0 Then
             FontValue = FontStyle.Bold
         Else
             FontValue = FontStyle.Regular
