@@ -12,10 +12,10 @@ Public Class frmXlsConvertMode
         shownFastXls = FastXls
         rbFastXls1.Checked = FastXls
         rbFastXls2.Checked = Not FastXls
-        lblText()
+        ShowModeText()
     End Sub
 
-    Private Sub lblText()
+    Private Sub ShowModeText()
         If FastXls Then
             lbl.Text = "Fast converting mode" & vbLf & _
             "MS Excel sheets will be transformed much faster. " & _
@@ -49,15 +49,15 @@ Public Class frmXlsConvertMode
     End Sub
 
     Private Sub rbFastXls1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbFastXls1.CheckedChanged
-        ' FastXls is updated first because lblText reads it, not the radio buttons.
+        ' FastXls is updated first because ShowModeText reads it, not the radio buttons.
         FastXls = rbFastXls1.Checked
-        lblText()
+        ShowModeText()
     End Sub
 
     Private Sub rbFastXls2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbFastXls2.CheckedChanged
         ' Both buttons share Panel4, so rbFastXls1 alone tells which one is checked.
         FastXls = rbFastXls1.Checked
-        lblText()
+        ShowModeText()
     End Sub
 End Class
 End Namespace
