@@ -25,7 +25,7 @@ Public Class frmTagSetup
         Dim sCurSchema As String = GetSchemaString()
 
         chbRidDBtags.Checked = RidDBtags
-        IdentifyTagBoxes()
+        FillTagBoxes()
         Try
             ' GetAllSettings returns Nothing when no schema was ever saved. LBound then throws,
             ' the Catch ends the update, and arSchTags stays Nothing, which btnOk_Click checks.
@@ -60,7 +60,7 @@ Public Class frmTagSetup
     ''' Rebuilds every tag box from the built-in choices plus the current globals, then selects the
     ''' global values. Clearing Text first keeps typed text from a previous schema from lingering.
     ''' </summary>
-    Private Sub IdentifyTagBoxes()
+    Private Sub FillTagBoxes()
         cbxDatabase1.Text = ""
         'fill the Database1 combobox contents for selection
         cbxDatabase1.Items.Clear()
@@ -204,7 +204,7 @@ Public Class frmTagSetup
     'Database button clicked
     Private Sub btnDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDatabase.Click
         cbxDatabase1.SelectedIndex = cbxDatabase1.FindStringExact("database name=")
-        ' Index 0 is "SourceDBName", the first item IdentifyTagBoxes adds.
+        ' Index 0 is "SourceDBName", the first item FillTagBoxes adds.
         cbxDatabase2.SelectedIndex = 0
         btnRefresh.PerformClick()
     End Sub
@@ -503,7 +503,7 @@ Public Class frmTagSetup
             nTo = InStr(sSchema, Chr(10))
             tag4Field = Mid(sSchema, nFrom, nTo - nFrom)
 
-            IdentifyTagBoxes()
+            FillTagBoxes()
             btnRefresh.PerformClick()
         End If
     End Sub
