@@ -95,17 +95,17 @@ Namespace XMLConverter
         ''' </summary>
         Private Function CountMores(ByVal Mores As String) As Integer
 
-            Dim Morectr As Integer = 0, LinCtr As Integer = 0
+            Dim iPos As Integer = 0, nCount As Integer = 0
             While True
                 ' InStr is 1-based and returns 0 when there is no match. Starting one past the
                 ' last hit resumes the search after it.
-                Morectr = InStr(Morectr + 1, Mores, ">", CompareMethod.Binary)
-                If Morectr = 0 Then
+                iPos = InStr(iPos + 1, Mores, ">", CompareMethod.Binary)
+                If iPos = 0 Then
                     Exit While
                 End If
-                LinCtr += 1
+                nCount += 1
             End While
-            Return LinCtr
+            Return nCount
 
         End Function
 
@@ -214,8 +214,7 @@ Namespace XMLConverter
         End Sub
 
         Protected Overrides Function GetMinimumHeight() As Integer
-            Dim hgt As Integer = Btn.Height + Me.yMargin
-            Return hgt
+            Return Btn.Height + Me.yMargin
         End Function
 
         Protected Overrides Function GetPreferredHeight(ByVal g As System.Drawing.Graphics, ByVal Value As Object) As Integer
@@ -247,12 +246,10 @@ Namespace XMLConverter
         End Sub
 
         Protected Overrides Sub Paint(ByVal g As System.Drawing.Graphics, ByVal Bounds As System.Drawing.Rectangle, ByVal Source As System.Windows.Forms.CurrencyManager, ByVal RowNum As Integer, ByVal AlignToRight As Boolean)
-            Dim o As Object = Me.GetColumnValueAtRow(Source, RowNum)
             Me.PaintText(g, Bounds, Me.GetText(GetColumnValueAtRow(Source, RowNum)), AlignToRight)
         End Sub
 
         Protected Overrides Sub Paint(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Source As CurrencyManager, ByVal RowNum As Integer, ByVal BackBrush As Brush, ByVal ForeBrush As Brush, ByVal AlignToRight As Boolean)
-            Dim o As Object = Me.GetColumnValueAtRow(Source, RowNum)
             Me.PaintText(g, Bounds, Me.GetText(GetColumnValueAtRow(Source, RowNum)), BackBrush, ForeBrush, AlignToRight)
         End Sub
 
