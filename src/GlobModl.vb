@@ -109,6 +109,10 @@ Module GlobModl
   Public EditStyle As String = "Regular"
   Public EditSize As String = "8"
 
+  Public Enum dbTypeEnum
+    ORA = 0
+    MySQL = 2
+  End Enum
   Public dbType As Integer = DatabaseType.Oracle
   Public db_UserName As String = ""
   Public db_Password As String = ""
