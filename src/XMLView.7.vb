@@ -8,14 +8,14 @@ Namespace XMLConverter
 Partial Public Class XMLView
     Inherits System.Windows.Forms.UserControl
 
-    Public Function FontValue(ByVal FontName As String) As System.Drawing.FontStyle
+    Public Function FontValue(ByVal StyleText As String) As System.Drawing.FontStyle
         ' Get the Font style based on the existing Name values.
 
-        If InStr(UCase(FontName), "BOLD") > 0 And InStr(UCase(FontName), "ITALIC") > 0 Then
+        If InStr(UCase(StyleText), "BOLD") > 0 And InStr(UCase(StyleText), "ITALIC") > 0 Then
             Return FontStyle.Bold Or FontStyle.Italic
-        ElseIf InStr(UCase(FontName), "ITALIC") > 0 Then
+        ElseIf InStr(UCase(StyleText), "ITALIC") > 0 Then
             Return FontStyle.Italic
-        ElseIf InStr(UCase(FontName), "BOLD") > 0 Then
+        ElseIf InStr(UCase(StyleText), "BOLD") > 0 Then
             Return FontStyle.Bold
         Else
             Return FontStyle.Regular
