@@ -103,8 +103,8 @@ Public Class OpenFileTests
                                           Assert.Equal("DataBase Type=MS Word", root.Nodes(0).Nodes(0).Text)
                                           Assert.Equal("DBProperties,people", Names(root.Nodes))
                                           Assert.Equal("PROPERTIES,people", Names(root.Nodes(1).Nodes))
-                                          ' Doc2Mdb finds no end marker right after this file's text (see the
-                                          ' note of issue 4), so binary rows follow the table's cells.
+                                          ' Doc2Mdb finds no end marker right after this file's text, so
+                                          ' binary rows follow the table's cells.
                                           Assert.StartsWith("Name,City,Age,Null,Anna,Oslo,31,Null,Piotr,Rome,45,Null,", Column(Grid(main, root.Nodes(1)), "people"))
                                           ' Its lines longer than the width are split with no empty piece after them.
                                           Assert.DoesNotContain(Grid(main, root.Nodes(1)).Rows.Cast(Of DataRow)(), Function(r) "".Equals(r("people")))
