@@ -33,7 +33,7 @@ Partial Public Class frmMain
 
                 frmView.NewViewName = _
                 IIf(InStr("0123456789_", Mid(frmView.NewViewName, 1, 1)) <> 0, "A", "") & _
-                IIf((dbType = 0), UCase(frmView.NewViewName), frmView.NewViewName)
+                IIf((dbType = DatabaseType.Oracle), UCase(frmView.NewViewName), frmView.NewViewName)
 
                 'Finds out the number of view objects in the target TreeView
                 For Each newNode In tvwData.Nodes.Item(0).Nodes
@@ -65,8 +65,8 @@ Partial Public Class frmMain
                                 MessageBox.Show("An object with this Name - '" & _
                                 frmView.NewViewName & _
                                 "' already exist in your " & _
-                                IIf((dbType = 0), "Oracle", IIf((dbType = 2), "MySQL", "MS SQL Server")) & " database", _
-                                                IIf((dbType = 0), "Oracle", IIf((dbType = 2), "MySQL", "MS SQL Server")) & " Database Error", _
+                                IIf((dbType = DatabaseType.Oracle), "Oracle", IIf((dbType = DatabaseType.MySQL), "MySQL", "MS SQL Server")) & " database", _
+                                                IIf((dbType = DatabaseType.Oracle), "Oracle", IIf((dbType = DatabaseType.MySQL), "MySQL", "MS SQL Server")) & " Database Error", _
                                                 MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                 Exit Sub
                             Else
@@ -115,18 +115,18 @@ Partial Public Class frmMain
                 ' it both to find the node ("View" & Tag) and to read and update the saved script.
                 lblScript.Tag = iViewNo
 
-                If (dbType = 0) Then
+                If (dbType = DatabaseType.Oracle) Then
 
                     ' The Oracle template is only a query, because the create clause is added when
                     ' the script is saved.
                     rchScript.Text = "select * from ..."
 
-                ElseIf (dbType = 1) Then
+                ElseIf (dbType = DatabaseType.MSSQL) Then
 
                     rchScript.Text = _
                     "create view " & Chr(34) & frmView.NewViewName & Chr(34) & " AS select * from ..."
 
-                ElseIf (dbType = 2) Then
+                ElseIf (dbType = DatabaseType.MySQL) Then
 
                 End If
 
@@ -191,7 +191,7 @@ Partial Public Class frmMain
                     Next
 
                     'Creates or alters the view for the target database
-                    If (dbType = 0) Then
+                    If (dbType = DatabaseType.Oracle) Then
 
                         ' On Oracle the editor holds only the query, and the statement is built
                         ' here from the tree node's name. SQL Server and MySQL send the editor
@@ -200,11 +200,11 @@ Partial Public Class frmMain
                         "Create or replace View " & viewNode.Text & _
                         " as " & rchScript.Text
 
-                    ElseIf (dbType = 1) Then
+                    ElseIf (dbType = DatabaseType.MSSQL) Then
 
                         ResultString = rchScript.Text
 
-                    ElseIf (dbType = 2) Then
+                    ElseIf (dbType = DatabaseType.MySQL) Then
 
                         ResultString = rchScript.Text
 
@@ -233,7 +233,7 @@ Partial Public Class frmMain
                             .Dispose()
                         End Try
 
-                        If dbType = 0 Then
+                        If dbType = DatabaseType.Oracle Then
 
                             Dim oraComTableCommit As New OleDbCommand("COMMIT", dsConn)
 
@@ -249,10 +249,10 @@ Partial Public Class frmMain
                     'Modifies the contents as saved in the view contents array
                     'Selects the view node in the target tree
                     arrViewText(lblScript.Tag) = rchScript.Text
-                    tvwData.SelectedNode = tvwData.Nodes.Item(0).Nodes.Item(IIf(dbType = 0, 3, 2))
+                    tvwData.SelectedNode = tvwData.Nodes.Item(0).Nodes.Item(IIf(dbType = DatabaseType.Oracle, 3, 2))
                     tvwData.SelectedNode = viewNode
 
-                    If dbType = 1 Then
+                    If dbType = DatabaseType.MSSQL Then
 
                         ' After a successful save on SQL Server, a script that began with CREATE
                         ' VIEW is rewritten as ALTER VIEW, so the next save changes the existing
@@ -270,7 +270,7 @@ Partial Public Class frmMain
 
                         End If
 
-                    ElseIf (dbType = 2) Then
+                    ElseIf (dbType = DatabaseType.MySQL) Then
 
                     End If
                 End If
@@ -278,7 +278,7 @@ Partial Public Class frmMain
 
                 ' MySQL errors are recognised only by these codes in the message text. Any other
                 ' MySQL error shows no message, but the editor is still reset below.
-                If (dbType = 2) Then
+                If (dbType = DatabaseType.MySQL) Then
 
                     If InStr(Excp.Message, "40E37") > 0 Then
 
@@ -293,7 +293,7 @@ Partial Public Class frmMain
 
                 Else
 
-                    MessageBox.Show(Excp.Message, IIf(dbType = 0, "Oracle", IIf(dbType = 2, "MySQL", "MS SQL Server")) & " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    MessageBox.Show(Excp.Message, IIf(dbType = DatabaseType.Oracle, "Oracle", IIf(dbType = DatabaseType.MySQL, "MySQL", "MS SQL Server")) & " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
                 End If
 
@@ -345,17 +345,17 @@ Partial Public Class frmMain
                 'Displays the confirmation message
                 iResult = MessageBox.Show("Are you sure you want to delete the " & _
                 strObjectName & " " & sType & " permanently?", _
-                "Delete " & IIf((dbType = 0), "Oracle", IIf((dbType = 2), "MySQL", "MS SQL Server")) & " " & sType, _
+                "Delete " & IIf((dbType = DatabaseType.Oracle), "Oracle", IIf((dbType = DatabaseType.MySQL), "MySQL", "MS SQL Server")) & " " & sType, _
                 MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
 
                 'If user clicks on the 'Yes' button
                 If iResult = vbYes Then
 
                     If MessageBox.Show("The " & strObjectName & " " & sType & " will be dropped permanently!", _
-                    "Delete " & IIf((dbType = 0), "Oracle", IIf((dbType = 2), "MySQL", "MS SQL Server")) & " " & sType, _
+                    "Delete " & IIf((dbType = DatabaseType.Oracle), "Oracle", IIf((dbType = DatabaseType.MySQL), "MySQL", "MS SQL Server")) & " " & sType, _
                     MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = vbYes Then
 
-                        If (dbType < 2 And objectType = 1) Or objectType = 0 Then
+                        If (dbType < DatabaseType.MySQL And objectType = 1) Or objectType = 0 Then
 
                             ' The node text is used as the object name exactly as shown, giving
                             ' for example "Drop Table EMP".
@@ -384,7 +384,7 @@ Partial Public Class frmMain
 
                             End With
 
-                        ElseIf (dbType = 2 And objectType = 1) Then
+                        ElseIf (dbType = DatabaseType.MySQL And objectType = 1) Then
 
                             ' A MySQL view is a row of MySqlSet in TableSet.mdb (the tree's SQLViews
                             ' are read from it), so dropping it deletes that row.
@@ -408,7 +408,7 @@ Partial Public Class frmMain
 
                         'Displays confirmation message for successful operation
                         MessageBox.Show("The " & strObjectName & " has been dropped", _
-                        "Delete " & IIf((dbType = 0), "Oracle", IIf((dbType = 2), "MySQL", "MS SQL Server")) & " View", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        "Delete " & IIf((dbType = DatabaseType.Oracle), "Oracle", IIf((dbType = DatabaseType.MySQL), "MySQL", "MS SQL Server")) & " View", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 
                     End If
@@ -425,7 +425,7 @@ Partial Public Class frmMain
 
         Catch Excp As Exception
 
-            MessageBox.Show(Excp.Message, IIf((dbType = 0), "Oracle", IIf((dbType = 2), "MySQL", "MS SQL Server")) & " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show(Excp.Message, IIf((dbType = DatabaseType.Oracle), "Oracle", IIf((dbType = DatabaseType.MySQL), "MySQL", "MS SQL Server")) & " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
         End Try
     End Sub
@@ -483,7 +483,7 @@ Partial Public Class frmMain
                     If strTableName = "" Then
 
                         MessageBox.Show("Not appropriate SQL statement!", _
-                        IIf((dbType = 0), "Oracle", IIf((dbType = 2), "MySQL", "MS SQL Server")) & " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        IIf((dbType = DatabaseType.Oracle), "Oracle", IIf((dbType = DatabaseType.MySQL), "MySQL", "MS SQL Server")) & " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Exit Sub
                     End If
 
@@ -493,7 +493,7 @@ Partial Public Class frmMain
                     'Where dbType = 2 is a MySQL database
                     strNewTableName = _
                     IIf(InStr("0123456789_", Mid(strTableName, 1, 1)) <> 0, "A", "") & _
-                    IIf((dbType = 0), UCase(strTableName), strTableName)
+                    IIf((dbType = DatabaseType.Oracle), UCase(strTableName), strTableName)
 
 
                     'Finds out the number of 'Table' objects in the target TreeView
@@ -522,8 +522,8 @@ Partial Public Class frmMain
                                     MessageBox.Show("An object with this Name - '" & _
                                     strNewTableName & _
                                     "' already exist in your " & _
-                                    IIf((dbType = 0), "Oracle", IIf((dbType = 2), "MySQL", "MS SQL Server")) & " database", _
-                                                    IIf((dbType = 0), "Oracle", IIf((dbType = 2), "MySQL", "MS SQL Server")) & " Database Error", _
+                                    IIf((dbType = DatabaseType.Oracle), "Oracle", IIf((dbType = DatabaseType.MySQL), "MySQL", "MS SQL Server")) & " database", _
+                                                    IIf((dbType = DatabaseType.Oracle), "Oracle", IIf((dbType = DatabaseType.MySQL), "MySQL", "MS SQL Server")) & " Database Error", _
                                                     MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                     Exit Sub
 
@@ -564,7 +564,7 @@ Partial Public Class frmMain
 
                     OpenDB(True)
                     ' OpenDB lists no MySQL tables, so there is no new table node to find.
-                    If dbType = 2 Then Exit Sub
+                    If dbType = DatabaseType.MySQL Then Exit Sub
 
                     'Expands the table node right away
                     tvwData.Nodes.Item(0).Nodes.Item(iTableNode).Expand()
@@ -587,7 +587,7 @@ Partial Public Class frmMain
 
         Catch Excp As Exception
 
-            If (dbType = 2) Then
+            If (dbType = DatabaseType.MySQL) Then
 
                 If InStr(Excp.Message, "40E37") > 0 Then
 
@@ -602,7 +602,7 @@ Partial Public Class frmMain
 
             Else
 
-                MessageBox.Show("Not appropriate SQL statement!" & vbLf & Excp.Message, IIf((dbType = 0), "Oracle", IIf((dbType = 2), "MySQL", "MS SQL Server")) & " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show("Not appropriate SQL statement!" & vbLf & Excp.Message, IIf((dbType = DatabaseType.Oracle), "Oracle", IIf((dbType = DatabaseType.MySQL), "MySQL", "MS SQL Server")) & " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
             End If
 
