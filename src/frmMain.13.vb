@@ -25,7 +25,7 @@ Partial Public Class frmMain
 
         ' The active table is captured before the loop, because the loop overwrites tableName. It
         ' is put back after the file is written.
-        ActiveTbl = IIf(DataGrid1.Visible And fType = 5, DataGrid1.DataMember.ToString, "")
+        ActiveTbl = IIf(DataGrid1.Visible And fType = Frm_Type.frmOracle_Type, DataGrid1.DataMember.ToString, "")
         TagNo = ""
 
         ' False is returned when no table is checked, and after the message box of a caught
@@ -456,7 +456,7 @@ Partial Public Class frmMain
 
                 'Create XSL Doc...
 
-                If fType = 2 Then
+                If fType = TFILETYPE.xlsFile Then
                     ' This is a plain text replace over this table's part only. Every occurrence
                     ' of the encoded name, not just the select path, loses its $ and ' characters.
                     Tag = Replace(Tag, _

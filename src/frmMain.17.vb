@@ -300,7 +300,7 @@ Partial Public Class frmMain
         Dim vDbs As TreeNode
         Dim vSyns As TreeNode
 
-        If (fType < 5) And ((tvwData.Nodes.Item(0).Checked And Not allChecked) Or (Not tvwData.Nodes.Item(0).Checked And allChecked)) Then
+        If (fType < Frm_Type.frmOracle_Type) And ((tvwData.Nodes.Item(0).Checked And Not allChecked) Or (Not tvwData.Nodes.Item(0).Checked And allChecked)) Then
             allChecked = tvwData.Nodes.Item(0).Checked
             For Each node In tvwData.Nodes.Item(0).Nodes
                 node.Checked = allChecked

@@ -398,7 +398,7 @@ Partial Public Class frmMain
             UpdateDB = True
             ' UpdateOracle runs before DGrowNum, DGcolNum and DGCellValue are overwritten, so it
             ' still sees the cell being left.
-            If fType = 5 Then UpdateDB = UpdateOracle() ' Update Oracle DB goes here
+            If fType = Frm_Type.frmOracle_Type Then UpdateDB = UpdateOracle() ' Update Oracle DB goes here
             If ds.Tables(0).Rows.Count > 0 Then
                 If Not UpdateDB Then
                     ' A failed save moves the cursor back to the cell that could not be saved.
