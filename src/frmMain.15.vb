@@ -10,13 +10,10 @@ Partial Public Class frmMain
         'Var.: ColType - Typ kolumny
         'Ret.:1-Tekst,2-Data,3-Liczba
 		
-        Dim retValue As Integer
-        Dim tmpColType As String
         
         XlsColDataType = 4
         ' Matching ignores case. Names not listed, like the variant group, give 4.
-        tmpColType = VB.UCase(ColType)
-        Select Case tmpColType
+        Select Case VB.UCase(ColType)
             Case Is = "WLONGVARCHAR", "LONGVARCHAR", "ADLONGVARCHAR", "ADLONGVARWCHAR"
                 XlsColDataType = 0
             Case Is = "STRING", "CHAR", "WVARCHAR", "WSTR", "STR", "BSTR", _
@@ -47,8 +44,6 @@ Partial Public Class frmMain
             Case Else
                 XlsColDataType = 4
         End Select
-        retValue = XlsColDataType
-        XlsColDataType = retValue
 	End Function
 	
     

@@ -262,12 +262,9 @@ Partial Public Class frmMain
             Refresh()
             prgrBarValue(30)
 
-            Dim strConnect As String
             Dim conn As System.Data.OleDb.OleDbConnection
 
-            strConnect = "Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=" & AppPath & "TEMP_XLS.mdb"
-
-            conn = New System.Data.OleDb.OleDbConnection(strConnect)
+            conn = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=" & AppPath & "TEMP_XLS.mdb")
             conn.Open()
 
             Refresh()
@@ -312,7 +309,7 @@ Partial Public Class frmMain
                                 If tmpstr = "" Then
                                     col_names(iPos) = "F" & iPos + 1
                                 Else
-                                    col_names(iPos) = RightFieldName(tmpstr.ToString())
+                                    col_names(iPos) = RightFieldName(tmpstr)
                                     For i = 0 To colCount - 1
                                         If Not i = iPos And col_names(i) = col_names(iPos) Then
                                             col_names(iPos) = col_names(iPos) & "_F" & iPos + 1

@@ -172,9 +172,7 @@ Partial Public Class frmMain
 
             prgrBarValue(30)
 
-            Dim connstring As String
-            connstring = "Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=" & AppPath & "TEMP_XLS.mdb"
-            Dim myOSconnection As New System.Data.OleDb.OleDbConnection(connstring)
+            Dim myOSconnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=" & AppPath & "TEMP_XLS.mdb")
 
             myOSconnection.Open()
 
@@ -409,9 +407,7 @@ Partial Public Class frmMain
             tempTag1 = tempTag1 & """"""
         End If
 
-        Dim tempTag0 As String = Trim(tempTag1)
-
-        Return tempTag0
+        Return Trim(tempTag1)
     End Function
 
     Private Function EndTag(ByVal tagLevel As Integer, Optional ByVal argNum As Integer = 0) As String
@@ -453,9 +449,7 @@ Partial Public Class frmMain
             End Select
         End If
 
-        Dim eTag0 As String = Trim(eTag)
-
-        Return eTag0
+        Return Trim(eTag)
     End Function
 #End Region
 

@@ -91,7 +91,7 @@ Partial Public Class frmMain
                 'then it should be added into the tree for creation
                 newNode = New TreeNode(frmView.NewViewName)
 
-                newNode.Tag = "View" & CType(iViewNo, String)
+                newNode.Tag = "View" & iViewNo
                 ' The saved text starts empty, so the first save always counts as a change and
                 ' runs.
                 arrViewText(iViewNo) = ""
