@@ -19,19 +19,19 @@ Partial Public Class frmMain
 
         Dim col_names() As String       'column names
         Dim Field() As String           'insert values of each row
-        Dim coltest(,) As String        'holds all values in text file by row and column
-        Dim Period As String            'holds value of delimeter during and after gathering
+        Dim cellValues(,) As String     'holds all values in text file by row and column
+        Dim Separator As String         'holds value of delimeter during and after gathering
         Dim Line As String              'temp string to store each line of input
         Dim rowCount As Long, colCount As Long    'row and column counts
         Dim strSQL As String            'sql statement
         Dim ret As String               'holds text results from input file
-        Dim Dlftifdelimited As Boolean  'indicates text qualifiers are used
+        Dim bQualified As Boolean       'indicates text qualifiers are used
         Dim tmpstr As String            'temp string for holding data
-        Dim typ As String               'holds column name
+        Dim colName As String           'holds column name
         Dim LenValues() As String       'holds max size of fields within column
         Dim mytype() As String          'holds type to create table with
         Dim t1 As Integer, t2 As Integer    'locations of separators in a row
-        Dim col_nameStr As String
+        Dim colType As String
         Dim WhiteSpc As Long
         Dim i As Integer
         Dim iPos As Long                'position in text / column index
@@ -39,7 +39,7 @@ Partial Public Class frmMain
         Dim iFound As Long              'offset of the next line end or delimiter
         Dim row As Integer
         Dim fileLength As Long
-        Dim WordCount As Long
+        Dim LineLen As Long
         Dim ColomnNo As Integer
         Dim rowNo As Integer
         Dim Txt_File As String
@@ -122,9 +122,9 @@ Partial Public Class frmMain
 
         rowCount = 0
         colCount = 1
-        ReDim coltest(0 To 0, 0 To 1)
-        Period = IIf(Trim(UCase(DelimitedChr)) = "TAB", Chr(9), DelimitedChr) '(comma)
-        Dlftifdelimited = False
+        ReDim cellValues(0 To 0, 0 To 1)
+        Separator = IIf(Trim(UCase(DelimitedChr)) = "TAB", Chr(9), DelimitedChr) '(comma)
+        bQualified = False
 
         Try
             If Delimited = True Then
@@ -145,14 +145,14 @@ Partial Public Class frmMain
                     'Test 1
                     iPos = 1
                     Do
-                        iFound = InStr(Mid(Line, iPos), Period)
+                        iFound = InStr(Mid(Line, iPos), Separator)
                         If iFound = 0 Then Exit Do
 
                         'Check for text qualifier
                         Try
-                            Dlftifdelimited = Mid(Line, 1, 1) = Mid(Line, iPos + iFound - 2, 1) And Mid(Line, iPos, 1) = Mid(Line, 1, 1)
+                            bQualified = Mid(Line, 1, 1) = Mid(Line, iPos + iFound - 2, 1) And Mid(Line, iPos, 1) = Mid(Line, 1, 1)
                         Catch
-                            Dlftifdelimited = False
+                            bQualified = False
                         End Try
 
                         iPos = iPos + iFound
@@ -161,20 +161,20 @@ Partial Public Class frmMain
                     Loop
 
                     If colCount = 1 Then
-                        If (UCase(Mid(strPath, Len(strPath) - 2)) = "CSV") Then Period = ","
-                        If (UCase(Mid(strPath, Len(strPath) - 2)) = "TXT") Then Period = vbTab
+                        If (UCase(Mid(strPath, Len(strPath) - 2)) = "CSV") Then Separator = ","
+                        If (UCase(Mid(strPath, Len(strPath) - 2)) = "TXT") Then Separator = vbTab
 
                         'Test 2
                         iPos = 1
                         Do
-                            iFound = InStr(Mid(Line, iPos), Period)
+                            iFound = InStr(Mid(Line, iPos), Separator)
                             If iFound = 0 Then Exit Do
 
                             'Check for text qualifier
                             Try
-                                Dlftifdelimited = Mid(Line, 1, 1) = Mid(Line, iPos + iFound - 2, 1) And Mid(Line, iPos, 1) = Mid(Line, 1, 1)
+                                bQualified = Mid(Line, 1, 1) = Mid(Line, iPos + iFound - 2, 1) And Mid(Line, iPos, 1) = Mid(Line, 1, 1)
                             Catch
-                                Dlftifdelimited = False
+                                bQualified = False
                             End Try
                             iPos = iPos + iFound
 
@@ -183,7 +183,7 @@ Partial Public Class frmMain
                     End If
 
 
-                    ReDim coltest(0 To rowCount, 0 To colCount)
+                    ReDim cellValues(0 To rowCount, 0 To colCount)
 
                     'b. Split each line into its columns
                     rowNo = 0
@@ -192,16 +192,16 @@ Partial Public Class frmMain
                         iFound = InStr(Mid(ret, iPos), vbLf)
                         If iFound = 0 Then Exit Do
                         Line = Replace(Mid(ret, iPos, iFound - 1), vbLf, "")
-                        If VB.Right(Line, Len(Period)) <> Period Then Line = Line & Period
+                        If VB.Right(Line, Len(Separator)) <> Separator Then Line = Line & Separator
 
                         ColomnNo = 0
                         colPos = 1
                         Do
                             Try
-                                WhiteSpc = InStr(Mid(Line, colPos), Period)
+                                WhiteSpc = InStr(Mid(Line, colPos), Separator)
                                 If WhiteSpc = 0 Then Exit Do
 
-                                coltest(rowNo, ColomnNo) = Mid(Line, colPos + IIf(Dlftifdelimited, 1, 0), WhiteSpc - 1 - IIf(Dlftifdelimited, 2, 0))
+                                cellValues(rowNo, ColomnNo) = Mid(Line, colPos + IIf(bQualified, 1, 0), WhiteSpc - 1 - IIf(bQualified, 2, 0))
                                 colPos = colPos + WhiteSpc
                                 ColomnNo = ColomnNo + 1
                             Catch
@@ -294,7 +294,7 @@ Partial Public Class frmMain
                         For iPos = 0 To colCount - 1
                             'a. Spot a field, then polish it
                             Try
-                                tmpstr = coltest(row - 1, iPos)
+                                tmpstr = cellValues(row - 1, iPos)
                                 tmpstr = Replace(Replace(Replace(tmpstr, Chr(146), "'"), Chr(180), "'"), Chr(150), "-")
                                 tmpstr = Replace(tmpstr, "'", Chr(29) & "'")
                                 tmpstr = Replace(tmpstr, """", Chr(28) & "'")
@@ -371,23 +371,23 @@ Partial Public Class frmMain
                 End If
 
                 For iPos = 0 To colCount - 1
-                    typ = col_names(iPos)
+                    colName = col_names(iPos)
 
                     LenValues(iPos) = IIf(CInt(LenValues(iPos)) = 0, "1", LenValues(iPos))
 
                     If mytype(iPos) = "Long" Then
-                        col_nameStr = "Double"
+                        colType = "Double"
                     ElseIf mytype(iPos) = "Text" Then
-                        col_nameStr = "Text(" & Trim(LenValues(iPos)) & ")"
+                        colType = "Text(" & Trim(LenValues(iPos)) & ")"
                     Else
-                        col_nameStr = mytype(iPos)
+                        colType = mytype(iPos)
                     End If
 
                     If CInt(LenValues(iPos)) > 255 Then
-                        col_nameStr = "Memo"
+                        colType = "Memo"
                     End If
 
-                    strSQL = strSQL & typ & " " & col_nameStr & IIf(iPos = (colCount - 1), "", ", ")
+                    strSQL = strSQL & colName & " " & colType & IIf(iPos = (colCount - 1), "", ", ")
                 Next iPos
             End If
 
@@ -406,21 +406,21 @@ Partial Public Class frmMain
                     strSQL = "Create table " & DatabaseDBName & " ("
 
                     For iPos = 0 To colCount - 1
-                        typ = col_names(iPos) & IIf(col_names(iPos).ToString.Length < 57, "_fielD_", "")
+                        colName = col_names(iPos) & IIf(col_names(iPos).ToString.Length < 57, "_fielD_", "")
 
                         LenValues(iPos) = IIf(CInt(LenValues(iPos)) = 0, "1", LenValues(iPos))
 
                         If mytype(iPos) = "Long" Then
-                            col_nameStr = "Double"
+                            colType = "Double"
                         ElseIf mytype(iPos) = "Text" Then
-                            col_nameStr = "Text(" & Trim(LenValues(iPos)) & ")"
+                            colType = "Text(" & Trim(LenValues(iPos)) & ")"
                         Else
-                            col_nameStr = mytype(iPos)
+                            colType = mytype(iPos)
                         End If
 
-                        If CInt(LenValues(iPos)) > 255 Then col_nameStr = "Memo"
+                        If CInt(LenValues(iPos)) > 255 Then colType = "Memo"
 
-                        strSQL = strSQL & typ & " " & col_nameStr & IIf(iPos = (colCount - 1), ")", ", ")
+                        strSQL = strSQL & colName & " " & colType & IIf(iPos = (colCount - 1), ")", ", ")
                     Next iPos
 
                     dbCmd = New System.Data.OleDb.OleDbCommand(strSQL, conn)
@@ -450,9 +450,9 @@ Partial Public Class frmMain
                     Line = Replace(Mid(ret, iPos, iFound - 1), vbLf, "")
 
                     'B. Read line length
-                    WordCount = Len(Line)
+                    LineLen = Len(Line)
 
-                    If WordCount <= WordWdth Then
+                    If LineLen <= WordWdth Then
                         strSQL = "Insert into " & DatabaseDBName & " values (" & "'" & Line & "')"
                         Try
                             dbCmd = New System.Data.OleDb.OleDbCommand(strSQL, conn)
@@ -469,7 +469,7 @@ Partial Public Class frmMain
                         'Split long lines into pieces, breaking at a space where possible
                         colPos = 1
                         WhiteSpc = WordWdth
-                        Do While colPos <= WordCount
+                        Do While colPos <= LineLen
                             'Find next nearest space
 
                             WhiteSpc = WordWdth
