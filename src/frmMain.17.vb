@@ -13,26 +13,26 @@ Partial Public Class frmMain
         Dim oFileLen As Long
         Dim returnString As String
         Dim counter As Long
-        Dim end1, end2 As Long
-        Dim newSql As String
-        Dim sourceData As String
+        Dim end1, codeBegin As Long
+        Dim cleanText As String
+        Dim tblName As String
         Dim fileN As Integer
         Dim oFile As System.IO.FileInfo = Nothing
         Dim oSourceFile As System.IO.FileInfo = Nothing
-        Dim n, n2, n3, n4 As Long
+        Dim n, n2, rowLen, codeEnd As Long
         Dim sql As String
 
         '-- strip ALL but the original table and column names
-        sourceData = DatabaseXMLName
+        tblName = DatabaseXMLName
 
         strSearch = ""
-        startPos = InStrRev(sourceData, ".")
+        startPos = InStrRev(tblName, ".")
 
         If startPos > 0 Then
-            sourceData = Strings.Left(sourceData, startPos - 1)
+            tblName = Strings.Left(tblName, startPos - 1)
         End If
 
-        sourceData = RightFieldName(sourceData)
+        tblName = RightFieldName(tblName)
 
         Try
             oFileLen = FileLen(strPath)
@@ -120,16 +120,16 @@ Partial Public Class frmMain
             End If
 
             ' replace quotes and strip control characters
-            newSql = Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(returnString, "'", Chr(34)), Chr(146), Chr(34)), Chr(160) & vbCr, ""), vbCr & Chr(7), ""), Chr(7), vbLf), vbBack, ""), Chr(25) & " ", Chr(34)), Chr(28), ""), Chr(29), "")
+            cleanText = Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(returnString, "'", Chr(34)), Chr(146), Chr(34)), Chr(160) & vbCr, ""), vbCr & Chr(7), ""), Chr(7), vbLf), vbBack, ""), Chr(25) & " ", Chr(34)), Chr(28), ""), Chr(29), "")
 
-            If Len(newSql) > 0 Then
-                If CStr(Asc(Mid(newSql, 1, 1))) = "63" AndAlso CStr(Asc(Mid(newSql, 2, 1))) = "160" Then
-                    newSql = "- " & Mid(newSql, 3)
+            If Len(cleanText) > 0 Then
+                If CStr(Asc(Mid(cleanText, 1, 1))) = "63" AndAlso CStr(Asc(Mid(cleanText, 2, 1))) = "160" Then
+                    cleanText = "- " & Mid(cleanText, 3)
                 End If
             End If
 
             '-- a record is terminated with vbLf
-            returnString = Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(newSql, vbCr, ""), Chr(150), "-"), Chr(183) & Chr(240), "*"), Chr(133), "..."), Chr(160), ""), Chr(1), ""), Chr(151), "-"), Chr(147), Chr(34)), Chr(148), Chr(34))
+            returnString = Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(cleanText, vbCr, ""), Chr(150), "-"), Chr(183) & Chr(240), "*"), Chr(133), "..."), Chr(160), ""), Chr(1), ""), Chr(151), "-"), Chr(147), Chr(34)), Chr(148), Chr(34))
 
             ' data has been cleaned of max sql characters and the end of each field (vbLf) is denoted
 
@@ -179,7 +179,7 @@ Partial Public Class frmMain
             Me.Refresh()  '-- update
 
             prgrBarValue(50)
-            sql = "Create table " & sourceData & " (" & sourceData & " Text(255))"
+            sql = "Create table " & tblName & " (" & tblName & " Text(255))"
 
             Try
                 Dim myOSCommand As New System.Data.OleDb.OleDbCommand(sql, myOSconnection)
@@ -191,7 +191,7 @@ Partial Public Class frmMain
                 Return False
             End Try
 
-            Dim m_rowstr As String
+            Dim rowStr As String
 
             '-- iterate through returnString (xls data)
             counter = 1
@@ -207,32 +207,32 @@ Partial Public Class frmMain
                 If counter + 1 > oFileLen Then Exit Do
 
                 '-- strip arbitrary formatting charactors
-                m_rowstr = Replace(Mid(returnString, counter, end1 - 1), vbLf, "")
+                rowStr = Replace(Mid(returnString, counter, end1 - 1), vbLf, "")
 
                 '-- ascii char 19 <D13> is code for subscripted(?) superscripted(?) text begin
                 '-- ascii char 20 <D14> is code for subscripted(?) superscripted(?) text end
                 '-- remove all text between these codes
 
-                end2 = InStr(m_rowstr, Chr(19) & " ")   '-- find begin code
-                If end2 > 0 Then
-                    n4 = InStr(m_rowstr, Chr(20))   '-- find end code
+                codeBegin = InStr(rowStr, Chr(19) & " ")   '-- find begin code
+                If codeBegin > 0 Then
+                    codeEnd = InStr(rowStr, Chr(20))   '-- find end code
 
-                    If n4 > end2 Then   '-- make sure it is right
+                    If codeEnd > codeBegin Then   '-- make sure it is right
                         '-- remove text between the begin and end codes
-                        m_rowstr = Replace(Mid(m_rowstr, 1, end2 - 1) & Mid(m_rowstr, n4 + 1), Chr(21), "")
+                        rowStr = Replace(Mid(rowStr, 1, codeBegin - 1) & Mid(rowStr, codeEnd + 1), Chr(21), "")
                     End If
                 End If
 
                 ' ascii char 21 <D15> is code for subscripted(?) superscripted(?) text end
 
-                n3 = Len(m_rowstr)
-                If n3 <= GlobModl.WordWdth Then
-                    sql = "Insert into " & sourceData & " values (?)"
+                rowLen = Len(rowStr)
+                If rowLen <= GlobModl.WordWdth Then
+                    sql = "Insert into " & tblName & " values (?)"
 
                     Try
 
                         Dim myOSCommand As New System.Data.OleDb.OleDbCommand(sql, myOSconnection)
-                        myOSCommand.Parameters.AddWithValue("@rowText", m_rowstr)
+                        myOSCommand.Parameters.AddWithValue("@rowText", rowStr)
                         myOSCommand.ExecuteNonQuery()
                         myOSCommand.Cancel()
 
@@ -248,11 +248,11 @@ Partial Public Class frmMain
                     n = 1
                     n2 = GlobModl.WordWdth
 
-                    Do While n <= n3
+                    Do While n <= rowLen
                         n2 = GlobModl.WordWdth
 
-                        If Not (Strings.Right(Mid(m_rowstr, n, n2), 1) = " " Or Mid(m_rowstr, n + n2, 1) = " ") Then
-                            n2 = InStrRev(Mid(m_rowstr, n, n2), " ")
+                        If Not (Strings.Right(Mid(rowStr, n, n2), 1) = " " Or Mid(rowStr, n + n2, 1) = " ") Then
+                            n2 = InStrRev(Mid(rowStr, n, n2), " ")
 
                             If n2 = 0 Or n2 < CInt(GlobModl.WordWdth / 2) Then
                                 n2 = GlobModl.WordWdth
@@ -261,11 +261,11 @@ Partial Public Class frmMain
 
                         ' appears to insert the above data into a mdb file
 
-                        sql = "Insert into " & sourceData & " values (?)"
+                        sql = "Insert into " & tblName & " values (?)"
 
                         Try
                             Dim myOSCommand As New System.Data.OleDb.OleDbCommand(sql, myOSconnection)
-                            myOSCommand.Parameters.AddWithValue("@rowText", Mid(m_rowstr, n, n2))
+                            myOSCommand.Parameters.AddWithValue("@rowText", Mid(rowStr, n, n2))
                             myOSCommand.ExecuteNonQuery()
                             myOSCommand.Cancel()
 
