@@ -38,21 +38,21 @@ Partial Public Class frmMain
 
     Private Sub mnutvwData_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnutvwData.Popup
         Dim cMenu As ContextMenu, cMenuItem As MenuItem
-        Dim cReturn As String
+        Dim nodeTag As String
         cMenu = sender
         For Each cMenuItem In cMenu.MenuItems
             ' Deactivate all not necessary menus.
             If cMenuItem.Index > 4 Then cMenuItem.Visible = False
             If cMenuItem.Index Mod 3 <> 0 Then cMenuItem.Enabled = False
         Next
-        ' With no node selected, the exception is ignored and cReturn stays Nothing, so only the
+        ' With no node selected, the exception is ignored and nodeTag stays Nothing, so only the
         ' defaults apply.
         Try
-            cReturn = tvwData.SelectedNode.Tag
+            nodeTag = tvwData.SelectedNode.Tag
         Catch ex As Exception
         End Try
         ' A SQL Server table's tag carries its id ("Table1977058079"), so only the prefix is matched.
-        Select Case IIf(Mid(cReturn, 1, 5) = "Table", "Table", cReturn)
+        Select Case IIf(Mid(nodeTag, 1, 5) = "Table", "Table", nodeTag)
             Case "DBTables"
                 cMenu.MenuItems.Item(0).Enabled = True
             Case "Table"
@@ -62,7 +62,7 @@ Partial Public Class frmMain
                 cMenu.MenuItems.Item(3).Enabled = True
         End Select
         ' This is a prefix test, so any tag starting with "View" enables items 3 and 4.
-        If Mid(cReturn, 1, 4) = "View" Then
+        If Mid(nodeTag, 1, 4) = "View" Then
             cMenu.MenuItems.Item(3).Enabled = True
             cMenu.MenuItems.Item(4).Enabled = True
         End If
@@ -86,17 +86,17 @@ Partial Public Class frmMain
         Next
 
         If WasUTFEncoded Then
-            Dim SLnInt As Integer = 1
+            Dim progValue As Integer = 1
             prgrBarValue(10)
-            ' Progress is 10 + i/SLnChr and steps about 10 at a time. Example: 8000 characters
-            ' give SLnChr = 100, so the first update is at i=101 (11%) and the next at i=1101
-            ' (21%). The i/SLnChr < 80 test keeps it below 90%.
-            Dim SLnChr As Long = CLng(Len(SourceStr) / 80)
+            ' Progress is 10 + i/progStep and steps about 10 at a time. Example: 8000 characters
+            ' give progStep = 100, so the first update is at i=101 (11%) and the next at i=1101
+            ' (21%). The i/progStep < 80 test keeps it below 90%.
+            Dim progStep As Long = CLng(Len(SourceStr) / 80)
             iDest = 1  ' IMPORTANT: Dest string is always shorter or equal to source string
             For i = 1 To Len(SourceStr)
-                If i / SLnChr < 80 And i / SLnChr > SLnInt Then
-                    SLnInt = Int(10 + i / SLnChr)
-                    prgrBarValue(SLnInt)
+                If i / progStep < 80 And i / progStep > progValue Then
+                    progValue = Int(10 + i / progStep)
+                    prgrBarValue(progValue)
                 End If
                 Tmp = Mid(SourceStr, (i), 1)
                 ' A lead counts only when the continuation characters (128 to 191) it calls for
@@ -165,7 +165,7 @@ Partial Public Class frmMain
 
     Private Function UpdateOracle() As Boolean
         ' Backup datagrid current row to be updated into the oracle DB in a separate table
-        Dim DGcolTypeName As Integer
+        Dim DGcolType As Integer
         Dim DGrowBackup As DataRow
         Dim i As Integer
         Dim tblDGdef As System.Data.DataTable
@@ -173,7 +173,7 @@ Partial Public Class frmMain
         ' the default False.
         If Not (fType > 4 And ds.Tables(tableName).Prefix = "Table") Then Exit Function
 
-        Dim UpdExists As Boolean
+        Dim bInsert As Boolean
         Dim GridColStyle As DataGridColumnStyle
         Dim GridDataVal As String
 
@@ -217,17 +217,17 @@ Partial Public Class frmMain
         tblDGdef = ds.Tables(0)
         GridColStyle = DataGrid1.TableStyles(0).GridColumnStyles(DGcolNum)
 
-        UpdExists = False
+        bInsert = False
         Try
             ' In case data is modified in a cell of an added record (just now)
             ' get those records from the database. If they are missing
             ' then do not try to update.
             ' Next will execute an insert sql statement.
             Dim sCmd As String
-            Dim ChangedDataSet As DataSet
+            Dim CountDataSet As DataSet
             Dim Adapter As System.Data.OleDb.OleDbDataAdapter
             Dim cmd2 As OleDb.OleDbCommand
-            ChangedDataSet = New DataSet
+            CountDataSet = New DataSet
             Adapter = New OleDb.OleDbDataAdapter
             With Adapter
                 ' The whole table is read again only to count its rows in the database. If the
@@ -238,12 +238,12 @@ Partial Public Class frmMain
                 cmd2 = New OleDb.OleDbCommand(sCmd, dsConn)
                 cmd2.CommandType = CommandType.Text
                 .SelectCommand = cmd2
-                .Fill(ChangedDataSet)
+                .Fill(CountDataSet)
                 .Dispose()
             End With
-            ChangedDataSet.AcceptChanges()
+            CountDataSet.AcceptChanges()
             cmd2.Cancel()
-            With ChangedDataSet.Tables("RCnt")
+            With CountDataSet.Tables("RCnt")
                 Dim rCnt As Long = .Rows.Count
                 ' VB array bounds are inclusive, so these arrays have one more slot than there are
                 ' columns. The last slot is not used.
@@ -258,13 +258,13 @@ Partial Public Class frmMain
                         DBRowVals(i) = "Null"
                         Continue For
                     End If
-                    DGcolTypeName = XlsColDataType(Mid(.Columns(i).DataType.ToString, 8))
+                    DGcolType = XlsColDataType(Mid(.Columns(i).DataType.ToString, 8))
 
-                    If DGcolTypeName < 2 Then  ' alphanumeric/string
+                    If DGcolType < 2 Then  ' alphanumeric/string
                         DBRowVals(i) = "?"
                         ' The text is bound as it is, apostrophes included.
                         DBRowParams(i) = CStr(DataGrid1.Item(DGrowNum, i))
-                    ElseIf DGcolTypeName = 2 Then  ' date or datetime
+                    ElseIf DGcolType = 2 Then  ' date or datetime
                         Dim DateVal As String = CStr(DataGrid1.Item(DGrowNum, i))
                         DBRowParams(i) = DateVal
                         If InStr(DateVal, "/") <> 0 Then ' Date/Time
@@ -275,29 +275,29 @@ Partial Public Class frmMain
                             DBRowVals(i) = "?"
                         End If
 
-                    ElseIf DGcolTypeName = 3 Then  ' number, 3 or 15 decimal places
+                    ElseIf DGcolType = 3 Then  ' number, 3 or 15 decimal places
                         DBRowVals(i) = "?"
                         DBRowParams(i) = CStr(DataGrid1.Item(DGrowNum, i))
-                    ElseIf DGcolTypeName = 4 Then  ' boolean
+                    ElseIf DGcolType = 4 Then  ' boolean
                         ' Boolean columns are always written as Null.
                         DBRowVals(i) = "Null"
-                    ElseIf (DGcolTypeName = 6) Then
+                    ElseIf (DGcolType = 6) Then
                         DBRowVals(i) = "?"
                         DBRowParams(i) = CStr(DataGrid1.Item(DGrowNum, i))
-                    ElseIf (DGcolTypeName = 7) Then  ' Integer
+                    ElseIf (DGcolType = 7) Then  ' Integer
                         DBRowVals(i) = "?"
                         DBRowParams(i) = CStr(DataGrid1.Item(DGrowNum, i))
-                    ElseIf DGcolTypeName = 8 Then  ' Decimal, Float
+                    ElseIf DGcolType = 8 Then  ' Decimal, Float
                         DBRowVals(i) = "?"
                         DBRowParams(i) = CStr(DataGrid1.Item(DGrowNum, i))
-                    ElseIf DGcolTypeName = 9 Then  ' Real
+                    ElseIf DGcolType = 9 Then  ' Real
                         DBRowVals(i) = "?"
                         DBRowParams(i) = CStr(DataGrid1.Item(DGrowNum, i))
                     End If
                 Next
 
                 If rCnt <= DGrowNum Then ' insert new record
-                    UpdExists = True
+                    bInsert = True
                     ' The INSERT has no column list, so values must follow the table's column
                     ' order. That is the same order select * returned.
                     sCmd = "INSERT into " & tableName & " values("
@@ -339,7 +339,7 @@ Partial Public Class frmMain
             cmd4.ExecuteNonQuery()
             cmd4.Cancel()
 
-            If UpdExists Then
+            If bInsert Then
                 ConnectToOracle()
                 DataGrid1.SetDataBinding(ds, tableName)
                 DataGrid1.Refresh()
@@ -349,7 +349,7 @@ Partial Public Class frmMain
         Catch Excp As Exception
             MessageBox.Show(Excp.Message, "Oracle Database Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             ' If the insert failed, the unsaved row is removed from the grid's table.
-            If UpdExists Then ' insert new record or delete a lastly added null record from DataGrid 
+            If bInsert Then ' insert new record or delete a lastly added null record from DataGrid 
                 Try
                     Try
                         DGrowBackup = tblDGdef.Rows(DGrowNum)
