@@ -147,7 +147,7 @@ Partial Public Class frmMain
 
         Dim frmIns As frmRegister
         Dim iViewNode As Integer
-        Dim ResultString As String
+        Dim strViewStmt As String
         Dim newNode As TreeNode
         Dim viewNode As TreeNode
 
@@ -196,17 +196,17 @@ Partial Public Class frmMain
                         ' On Oracle the editor holds only the query, and the statement is built
                         ' here from the tree node's name. SQL Server and MySQL send the editor
                         ' text as the whole statement.
-                        ResultString = _
+                        strViewStmt = _
                         "Create or replace View " & viewNode.Text & _
                         " as " & rchScript.Text
 
                     ElseIf (dbType = DatabaseType.MSSQL) Then
 
-                        ResultString = rchScript.Text
+                        strViewStmt = rchScript.Text
 
                     ElseIf (dbType = DatabaseType.MySQL) Then
 
-                        ResultString = rchScript.Text
+                        strViewStmt = rchScript.Text
 
                     End If
 
@@ -220,7 +220,7 @@ Partial Public Class frmMain
                     End Try
 
                     ' Create a OleDbCommand
-                    Dim oraComTable As New OleDbCommand(ResultString, dsConn)
+                    Dim oraComTable As New OleDbCommand(strViewStmt, dsConn)
 
                     With oraComTable
 
@@ -617,19 +617,19 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function CountMores(ByVal Mores As String) As Integer
 
-        Dim LoopNo, GetMore As Integer
+        Dim iPos, nMores As Integer
 
-        LoopNo = 0
-        GetMore = 0
+        iPos = 0
+        nMores = 0
 
         Do While True
 
-            LoopNo = InStr(LoopNo + 1, Mores, ">")
+            iPos = InStr(iPos + 1, Mores, ">")
 
-            If LoopNo = 0 Then
-                Return GetMore
+            If iPos = 0 Then
+                Return nMores
             Else
-                GetMore = GetMore + 1
+                nMores = nMores + 1
             End If
 
         Loop
