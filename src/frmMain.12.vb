@@ -82,7 +82,7 @@ Inherits System.Windows.Forms.Form
 	Private Sub MenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem14.Click
 		Me.Close()
 	End Sub
-	Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal eArs As System.EventArgs) Handles MenuItem4.Click
+	Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
 		' AppPath is joined directly to the file name, so it must already end with a path
 		' separator.
 		Process.Start("file:///" & AppPath & "XMLConverterDoc.htm")

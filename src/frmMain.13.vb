@@ -334,14 +334,14 @@ Partial Public Class frmMain
                                      IIf(c = 1, "1", "0") & """>" & ControlChars.Lf
 
                         For Each xc In tbl.Columns
-                            Dim Str2 As String
+                            Dim valuePath As String
 
                             EncNode = XmlConvert.EncodeName( _
                                             IIf(bOleDbException, Replace(xc.ColumnName, "_fielD_", ""), xc.ColumnName))
                             ' MappMeth = 2 reads each value from an attribute instead of a child
                             ' element. The trailing line feed ends up inside the select and test
                             ' expressions, where XPath ignores whitespace.
-                            Str2 = IIf(MappMeth = 2, "@", "") & _
+                            valuePath = IIf(MappMeth = 2, "@", "") & _
                                     EncNode & ControlChars.Lf
 
                             Tag = Tag & ControlChars.Tab & ControlChars.Tab & _
@@ -359,10 +359,10 @@ Partial Public Class frmMain
                             ' recursive template. Other values are written directly.
                             If bReplaceChrMnemCode Then
                                 Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:choose>" & ControlChars.Lf
-                                Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:when test=""contains(" & Str2 & ",'_x0')"">" & ControlChars.Lf
+                                Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:when test=""contains(" & valuePath & ",'_x0')"">" & ControlChars.Lf
 
                                 Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:call-template name=""ReplaceChrMnemCode"">" & ControlChars.Lf
-                                Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:with-param name=""String"" select=""" & Str2 & """/>" & ControlChars.Lf
+                                Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:with-param name=""String"" select=""" & valuePath & """/>" & ControlChars.Lf
                                 ' Str-1 starts empty and carries the character held back from the
                                 ' previous step.
                                 Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:with-param name=""Str-1"" select=""''""/>" & ControlChars.Lf
@@ -372,7 +372,7 @@ Partial Public Class frmMain
                                 Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:otherwise>" & ControlChars.Lf
                             End If
 
-                            Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:value-of select=""" & Str2 & """/>" & ControlChars.Lf
+                            Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:value-of select=""" & valuePath & """/>" & ControlChars.Lf
 
                             If bReplaceChrMnemCode Then
                                 Tag = Tag & ControlChars.Tab & ControlChars.Tab & "</xsl:otherwise>" & ControlChars.Lf

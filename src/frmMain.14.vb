@@ -128,7 +128,7 @@ Partial Public Class frmMain
         Dim fName As String
 ' Dir is restarted after each delete, so the loop ends only when no temp* file is left in AppPath.
 ' The first failed delete ends the handler and leaves the remaining files in place.
-ReName:
+DeleteTemp:
 
 
 
@@ -139,7 +139,7 @@ ReName:
             Catch ex As System.Exception
                 Exit Sub
             End Try
-            GoTo ReName
+            GoTo DeleteTemp
         Else
             Exit Sub
         End If
