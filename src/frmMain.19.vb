@@ -220,9 +220,9 @@ Partial Public Class frmMain
                     End Try
 
                     ' Create a OleDbCommand
-                    Dim oraComTable As New OleDbCommand(strViewStmt, dsConn)
+                    Dim sqlCmd As New OleDbCommand(strViewStmt, dsConn)
 
-                    With oraComTable
+                    With sqlCmd
 
                         ' Execute the OleDbCommand against the database
                         .ExecuteNonQuery()
@@ -369,9 +369,9 @@ Partial Public Class frmMain
                             End Try
 
                             ' Create a OleDbCommand
-                            Dim oraComTable As New OleDbCommand(strStatement, dsConn)
+                            Dim sqlCmd As New OleDbCommand(strStatement, dsConn)
 
-                            With oraComTable
+                            With sqlCmd
 
                                 ' Execute the OleDbCommand against the database
                                 .ExecuteNonQuery()
@@ -441,7 +441,7 @@ Partial Public Class frmMain
         Dim iY As Integer
         Dim iZ As Integer
         Dim iTableNode As Integer
-        Dim oraComTable As OleDbCommand
+        Dim sqlCmd As OleDbCommand
         Dim TableNode As TreeNode
         Dim strTableName As String
         Dim strNewTableName As String
@@ -546,9 +546,9 @@ Partial Public Class frmMain
                     End Try
 
                     ' Create a OleDbCommand
-                    oraComTable = New OleDbCommand(strTableStmt, dsConn)
+                    sqlCmd = New OleDbCommand(strTableStmt, dsConn)
 
-                    With oraComTable
+                    With sqlCmd
 
                         ' ExecuteNonQuery the OleDbCommand against the database
                         .ExecuteNonQuery()
