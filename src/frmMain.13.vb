@@ -25,7 +25,7 @@ Partial Public Class frmMain
 
         ' The active table is captured before the loop, because the loop overwrites tableName. It
         ' is put back after the file is written.
-        ActiveTbl = IIf(DataGrid1.Visible And fType = 5, DataGrid1.DataMember.ToString, "")
+        ActiveTbl = IIf(DataGrid1.Visible And fType = Frm_Type.frmOracle_Type, DataGrid1.DataMember.ToString, "")
         TagNo = ""
 
         ' False is returned when no table is checked, and after the message box of a caught
@@ -334,14 +334,14 @@ Partial Public Class frmMain
                                      IIf(c = 1, "1", "0") & """>" & ControlChars.Lf
 
                         For Each xc In tbl.Columns
-                            Dim Str2 As String
+                            Dim valuePath As String
 
                             EncNode = XmlConvert.EncodeName( _
                                             IIf(bOleDbException, Replace(xc.ColumnName, "_fielD_", ""), xc.ColumnName))
                             ' MappMeth = 2 reads each value from an attribute instead of a child
                             ' element. The trailing line feed ends up inside the select and test
                             ' expressions, where XPath ignores whitespace.
-                            Str2 = IIf(MappMeth = 2, "@", "") & _
+                            valuePath = IIf(MappMeth = 2, "@", "") & _
                                     EncNode & ControlChars.Lf
 
                             Tag = Tag & ControlChars.Tab & ControlChars.Tab & _
@@ -359,10 +359,10 @@ Partial Public Class frmMain
                             ' recursive template. Other values are written directly.
                             If bReplaceChrMnemCode Then
                                 Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:choose>" & ControlChars.Lf
-                                Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:when test=""contains(" & Str2 & ",'_x0')"">" & ControlChars.Lf
+                                Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:when test=""contains(" & valuePath & ",'_x0')"">" & ControlChars.Lf
 
                                 Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:call-template name=""ReplaceChrMnemCode"">" & ControlChars.Lf
-                                Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:with-param name=""String"" select=""" & Str2 & """/>" & ControlChars.Lf
+                                Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:with-param name=""String"" select=""" & valuePath & """/>" & ControlChars.Lf
                                 ' Str-1 starts empty and carries the character held back from the
                                 ' previous step.
                                 Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:with-param name=""Str-1"" select=""''""/>" & ControlChars.Lf
@@ -372,7 +372,7 @@ Partial Public Class frmMain
                                 Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:otherwise>" & ControlChars.Lf
                             End If
 
-                            Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:value-of select=""" & Str2 & """/>" & ControlChars.Lf
+                            Tag = Tag & ControlChars.Tab & ControlChars.Tab & "<xsl:value-of select=""" & valuePath & """/>" & ControlChars.Lf
 
                             If bReplaceChrMnemCode Then
                                 Tag = Tag & ControlChars.Tab & ControlChars.Tab & "</xsl:otherwise>" & ControlChars.Lf
@@ -456,7 +456,7 @@ Partial Public Class frmMain
 
                 'Create XSL Doc...
 
-                If fType = 2 Then
+                If fType = TFILETYPE.xlsFile Then
                     ' This is a plain text replace over this table's part only. Every occurrence
                     ' of the encoded name, not just the select path, loses its $ and ' characters.
                     Tag = Replace(Tag, _
