@@ -337,7 +337,7 @@ Partial Public Class XMLView
         Dim output As StringWriter = New StringWriter()
         schema.Write(output)
 
-        ' Show the compiled XSD schema, less the utf-16 label a string gives it (see frmMain.8.vb).
+        ' Show the compiled XSD schema, less the utf-16 label a string gives it (see frmMain.Toolbar.vb).
         If showTxt = True Then
             Me.rchTextBox.Text = Replace(output.ToString, "<?xml version=""1.0"" encoding=""utf-16""?>", "<?xml version=""1.0""?>")
             Me.rchTextBox.Modified = False
