@@ -529,6 +529,10 @@ Partial Public Class frmMain
                     Exit Sub
                 End Try
                 Try
+                    ' The grid rebuilds its rows on Delete, with the new-row line only if it is not
+                    ' read-only; the cell being left no longer holds a value to write back.
+                    DataGrid1.ReadOnly = False
+                    DGCellValue = Nothing
                     dRow.Delete()
                     ' AcceptChanges removes the deleted row outright instead of leaving it
                     ' pending.
